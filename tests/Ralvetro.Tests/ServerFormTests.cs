@@ -1,0 +1,55 @@
+using System.IO;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class ServerFormTests
+    {
+        static int FreePort()
+        {
+            var l = new TcpListener(IPAddress.Loopback, 0);
+            l.Start();
+            int port = ((IPEndPoint)l.LocalEndpoint).Port;
+            l.Stop();
+            return port;
+        }
+
+        static byte[] Get(string url, out string contentType)
+        {
+            for (int i = 0; ; i++)
+            {
+                try
+                {
+                    using (var client = new WebClient())
+                    {
+                        byte[] body = client.DownloadData(url);
+                        contentType = client.ResponseHeaders["Content-Type"];
+                        return body;
+                    }
+                }
+                catch (WebException) when (i < 50) { Thread.Sleep(100); }
+            }
+        }
+
+        [Fact]
+        public void ServesFilesAndFallsBackToTheDefaultPage()
+        {
+            string root = Path.Combine(Path.GetTempPath(), "ralvetro-web-" + FreePort());
+            Directory.CreateDirectory(root);
+            File.WriteAllText(Path.Combine(root, "page.htm"), "<p>hello</p>");
+            File.WriteAllText(Path.Combine(root, "default.htm"), "<p>default</p>");
+            var server = new ServerForm();
+            int port = FreePort();
+            server.StartServer(port, root);
+            server.SetDefaultFile(Path.Combine(root, "default.htm"));
+            string url = "http://127.0.0.1:" + port + "/";
+            string type;
+            Assert.Equal("<p>hello</p>", System.Text.Encoding.ASCII.GetString(Get(url + "page.htm", out type)));
+            Assert.Equal("text/html", type);
+            Assert.Equal("<p>default</p>", System.Text.Encoding.ASCII.GetString(Get(url + "missing.htm", out type)));
+        }
+    }
+}
