@@ -9,9 +9,6 @@ using System.Drawing.Printing;
 using System.Drawing.Imaging;
 using System.Diagnostics;
 
-using ResourceLibrary;
-using ShellLibrary;
-using ActiproSoftware.UIStudio.Wizard;
 
 namespace Ralvetro 
 { 

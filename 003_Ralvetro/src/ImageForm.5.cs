@@ -6,40 +6,8 @@ using System.Windows.Forms;
 namespace Ralvetro 
 {
 	
-	public class ImageForm : System.Windows.Forms.UserControl
+	public partial class ImageForm : System.Windows.Forms.UserControl
 	{
-		
-		private Bitmap m_Bitmap;
-		private MenuItem Image;
-		/// <summary>
-		/// Screen pixels per image pixel. Coordinates are divided by it, so it must not be zero.
-		/// </summary>
-		private double Zoom = 1.0;
-		
-		/// <summary>
-		/// iOpacity is the divisor of every blend and must not be zero. iRadiusSize is the number
-		/// of rings drawn, with ring distances from 0 to iRadiusSize - 1 image pixels.
-		/// </summary>
-		int iOpacity = 9, iRayCount = 1, iRadiusSize = 5;
-
-		public byte Point {get;set;}
-
-		public byte Brush {get;set;}
-
-		public byte DrawImage {get;set;}
-
-		Color PaletteColor, PaletteBackgroundColor;
-
-		/// <summary>
-		/// Written only by "Air Sprayer Old" and kept between calls.
-		/// </summary>
-		byte
-			cFloodColorB = 0,
-			cFloodColorG = 0,
-			cFloodColorR = 0;
-
-		bool bBrushing = false;
-
 		// draw a bitmap on the window surface
 		unsafe private void DrawBrush( MouseEventArgs e, bool bModelVertices, string sPaintMode ) 
 		{

@@ -317,7 +317,7 @@ namespace Ralvetro
 		private void Listen()
 		{
             string ComputerName = "";
-            ComputerName = Dns.GetHostName();
+            ComputerName = System.Configuration.ConfigurationManager.AppSettings["ServerHostName"] ?? Dns.GetHostName();
             System.Net.IPHostEntry localhost = Dns.GetHostByName(ComputerName);
             System.Net.IPAddress[] ListAddress = localhost.AddressList;
             WriteLog("Address Count " + ListAddress.Length.ToString());
@@ -730,9 +730,9 @@ namespace Ralvetro
 			try
 			{
 				string sRoot = System.IO.Path.GetFullPath(string.IsNullOrEmpty(this.sMyWebServerRoot) ? "." : this.sMyWebServerRoot);
-				if (!sRoot.EndsWith("\\"))
+				if (!sRoot.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()))
 				{
-					sRoot += "\\";
+					sRoot += System.IO.Path.DirectorySeparatorChar;
 				}
 				string sFull = System.IO.Path.GetFullPath(sFilePath);
 				return sFull.StartsWith(sRoot, StringComparison.OrdinalIgnoreCase);

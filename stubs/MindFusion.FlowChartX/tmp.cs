@@ -1,0 +1,1 @@
+namespace MindFusion.FlowChartX { public class Dummy {} } namespace MindFusion.FlowChartX.LayoutSystem { public class Dummy {} }

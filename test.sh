@@ -1,0 +1,26 @@
+#!/usr/bin/env bash
+# Builds every project and runs every test assembly under Mono and Xvfb; ends with the line "N passed, N failed".
+set -uo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build Ralvetro.slnx -nologo -v q || exit 1
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  xvfb=$!
+  trap 'kill $xvfb' EXIT
+  export DISPLAY=:97
+  sleep 2
+fi
+runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+passed=0 failed=0
+for dll in tests/*/bin/*.Tests.dll; do
+  out=$(timeout 1800 mono "$runner" "$dll" -noshadow 2>&1 | tr -d '\0')
+  grep -a -E '\[FAIL\]|^\s+(Assert|Expected|Actual)|Total:' <<<"$out"
+  totals=$(grep -a -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' <<<"$out" | tail -1)
+  read -r total errors fails skipped < <(tr -dc '0-9 ' <<<"$totals" | tr -s ' ')
+  if [ -z "${total:-}" ]; then echo "$dll: no totals"; failed=$((failed + 1)); continue; fi
+  passed=$((passed + total - fails - skipped))
+  failed=$((failed + fails + errors))
+done
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ] && [ "$passed" -gt 0 ]
