@@ -11,10 +11,13 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:97
   sleep 2
 fi
-runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48
 passed=0 failed=0
 for dll in tests/*/bin/*.Tests.dll; do
-  out=$(timeout 1800 mono "$runner" "$dll" -noshadow 2>&1 | tr -d '\0')
+  # The runner starts from the test's folder, so the program finds its data files beside the
+  # executable there.
+  cp -n "$runner"/xunit.* "$(dirname "$dll")"/
+  out=$(timeout 1800 mono "$(dirname "$dll")"/xunit.console.exe "$dll" -noshadow 2>&1 | tr -d '\0')
   grep -a -E '\[FAIL\]|^\s+(Assert|Expected|Actual)|Total:' <<<"$out"
   totals=$(grep -a -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' <<<"$out" | tail -1)
   read -r total errors fails skipped < <(tr -dc '0-9 ' <<<"$totals" | tr -s ' ')

@@ -26,7 +26,7 @@ Partial Public Class DiagramForm
         ' is created, so every box from this paste uses them.
         fcx.AntiAlias = SmoothingMode.AntiAlias
         fcx.BoxStyle = EBoxStyle.Custom
-        fcx.BoxBrush = New LinearGradientBrush(Color.Yellow, Color.BurlyWood)
+        fcx.BoxBrush = New MindFusion.FlowChartX.LinearGradientBrush(Color.Yellow, Color.BurlyWood)
 
 
         '''''''''''''''''''''''''' Paste Table/Box object ''''''''''''''''''''''''''''''''''''

@@ -270,6 +270,7 @@ Partial Public Class DiagramForm
 				BoxChoice1.Resize(iLastSizeX, iLastSizeY)
 				BoxChoice2.Resize(iLastSizeX, iLastSizeY)
 				BoxChoice1.Move(iLastX, iLastY)
+				NextLocation()
 				BoxChoice2.Move(iLastX, iLastY)
 				NextLocation()
 

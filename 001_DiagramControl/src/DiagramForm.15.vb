@@ -442,7 +442,7 @@ Partial Class DiagramForm
 		If Not fcx.Selection.Objects.Contains(node) Then Return -1
 
 		Dim i As Integer
-		For i = 0 To fcx.Objects.Count - 1
+		For i = 0 To fcx.Selection.Objects.Count - 1
 			If fcx.Selection.Objects.Item(i) Is node Then Return i
 		Next
 

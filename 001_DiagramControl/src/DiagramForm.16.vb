@@ -138,7 +138,6 @@ Partial Public Class DiagramForm
 				' Rows go into the most recently created table, so the outline must open with a
 				' non-indented heading line before any tab-indented line.
 				If sCommand = "CreateRow" Then
-					ctlTable.AddRow()
 					Dim iRowIndex As Integer
 					iRowIndex = ctlTable.AddRow
 					' Numbering is 1-based for display, while iRowCount is the 0-based cell row.

@@ -218,7 +218,6 @@ Partial Public Class DiagramForm
                 MsgBox("Objects attached to selected main object are now ungrouped")
             End If
         Next
-        fcx.DestroyGroup(fcx.Groups(iCnt))
     End Sub
     ''' <summary>
     ''' Any failure, such as a missing folder or a bad pattern, returns Nothing instead of raising
@@ -345,6 +344,7 @@ exit_path:
             llFolderName.Text = Value
         End Set
     End Property
+    Public Property CreateFolder As Boolean
     Public Sub FolderChanged(ByVal source As Object, ByVal e As FileSystemEventArgs)
 
         Dim changeType As String

@@ -142,7 +142,7 @@ Partial Public Class DiagramForm
     Private Sub Height9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Height9.Click
         fcx.AlignToGrid = True
         fcx.ShowGrid = True
-        fcx.GridSize = fcx.Width / 9
+        fcx.GridSize = fcx.Height / 9
     End Sub
 
 

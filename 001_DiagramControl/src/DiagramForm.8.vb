@@ -131,6 +131,7 @@ Partial Public Class DiagramForm
             For i = 0 To fcx.Objects.Count - 1
                 If TypeOf fcx.Objects(i) Is Box Then
                     Box = CType(fcx.Objects(i), Box)
+                    sHTMLElement = ""
 
                     Select Case Box.Text
                         Case "GIS"

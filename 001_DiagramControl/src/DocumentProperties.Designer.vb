@@ -337,7 +337,7 @@ Partial Public Class DocumentProperties
         Me.Tabloid.Name = "Tabloid"
         Me.Tabloid.Size = New System.Drawing.Size(112, 23)
         Me.Tabloid.TabIndex = 27
-        Me.Tabloid.Text = "Tabloid 792 x 1024"
+        Me.Tabloid.Text = "Tabloid 792 x 1224"
         '
         'Legal
         '

@@ -134,7 +134,7 @@ Public Class DocumentProperties
 
     Private Sub Tabloid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tabloid.Click
         DocumentWidth.Text = "792"
-        DocumentHeight.Text = "1024"
+        DocumentHeight.Text = "1224"
         MeasureUnit.Text = "Point"
     End Sub
 

@@ -90,7 +90,7 @@ public partial class ImageForm : UserControl {
                 // For "C:\\pics\\cat.png" the directory is "C:\\pics\\" and the name is "cat", so
                 // the suggested file is "C:\\pics\\cat.x". Replace removes every occurrence of the
                 // directory and extension text, not just the leading and trailing ones.
-                String sCurrentModelDirectory = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\") + 1);
+                String sCurrentModelDirectory = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1);
                 String sModelName = sCurrentFile.Replace(sCurrentModelDirectory, "").Replace(sCurrentFileExt, "");
 
                 saveModelDlg.InitialDirectory = sCurrentModelDirectory;
@@ -630,6 +630,8 @@ public partial class ImageForm : UserControl {
         MemoryStream OpenFileBuffStream = new MemoryStream(OpenFileBuffer);
 
         m_Bitmap = (Bitmap)System.Drawing.Image.FromStream(OpenFileBuffStream);
+        // Indexed images (GIFs) are drawn on, so they become 32 bpp.
+        if ((m_Bitmap.PixelFormat & PixelFormat.Indexed) != 0) m_Bitmap = new Bitmap(m_Bitmap);
 
         sCurrentFile = sOpenFile;
         // The extension is taken as the last four characters, so "cat.png" gives ".png" and
@@ -637,7 +639,7 @@ public partial class ImageForm : UserControl {
         sCurrentFileExt = sCurrentFile.Remove(0, sCurrentFile.Length - 4);
         // The directory keeps its trailing backslash. A path with no backslash gives LastIndexOf
         // -1 and an empty directory.
-        sCurrentDirectory = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\") + 1);
+        sCurrentDirectory = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1);
 
         this.AutoScroll = true;
         this.AutoScrollMinSize = new Size((int)(m_Bitmap.Width * Zoom), (int)(m_Bitmap.Height * Zoom));

@@ -35,7 +35,7 @@ namespace Ralvetro
     public string GetFileInfo() {
         string s = "";
         // Shows only the file name: the text after the last backslash.
-        s += sCurrentFile.Substring(sCurrentFile.LastIndexOf("\\") + 1);
+        s += sCurrentFile.Substring(sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1);
         s += "    dimensions: " + m_Bitmap.Width + " x " + m_Bitmap.Height;
         // The resolution is rounded to whole dots per inch.
         s += "    dpi: " + Math.Round(m_Bitmap.HorizontalResolution,0) + " x " + Math.Round(m_Bitmap.VerticalResolution,0);
@@ -46,7 +46,7 @@ namespace Ralvetro
     public string GetCurrentPath() {
         // The folder is returned without its trailing backslash. The path must contain a
         // backslash, otherwise Substring gets a length of -1 and throws.
-        string CurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\"));
+        string CurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar));
         return CurrentPath;
     }
 
@@ -106,6 +106,7 @@ namespace Ralvetro
         // A new picture is sized to the primary monitor's maximized window area.
         fullSize = SystemInformation.PrimaryMonitorMaximizedWindowSize; 
         m_Bitmap = new Bitmap (fullSize.Width, fullSize.Height); 
+        sCurrentFile = null; 
         this.AutoScroll = true; 
         // The scroll area follows the zoomed size, so a 1000 x 800 bitmap at Zoom 1.5 scrolls over
         // 1500 x 1200.
@@ -178,7 +179,7 @@ namespace Ralvetro
 sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
         string path2 = dirpath;
         string sCurrentFileSavename = sCurrentFile.Replace(path2, 
-"").Replace(sCurrentFileExt,"");
+"").Replace(".jpg","");
 
         switch (sTempExt) {
             case "jpg":
@@ -237,7 +238,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
             // The extension is the lowercased text after the last dot, without the dot.
             string sTempExt = sCurrentFile.Replace(sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(".") 
  + 1), "").ToLower();
-            string path = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\") + 1);
+            string path = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1);
             string filename = sCurrentFile.Replace(path, "").Replace(sCurrentFileExt,"");
 
 
@@ -253,7 +254,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
                     m_Bitmap.Save (fs, System.Drawing.Imaging.ImageFormat.Exif);
                     break;
                 case "ico":
-                    m_Bitmap.Save (fs, System.Drawing.Imaging.ImageFormat.Icon);
+                    Icon.FromHandle(m_Bitmap.GetHicon()).Save(fs);
                     break;
                 case "png":
                     m_Bitmap.Save (fs, System.Drawing.Imaging.ImageFormat.Png);
@@ -299,7 +300,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
         string AllFormatFilter = ""; 
         ArrayList al = new ArrayList(); 
         
-        for (int i = 0; i < info.GetUpperBound(0); i++) 
+        for (int i = 0; i <= info.GetUpperBound(0); i++) 
           { 
             AllFormatFilter += (i == 0 ? "" : ";") + info[i].FilenameExtension;
             al.Add(info[i].CodecName + " (" + info[i].FilenameExtension + ")|" + info[i].FilenameExtension);
@@ -309,7 +310,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
         ofd2.Filter = AllFormat + AllFormatFilter + "|" + AllFormatFilter + "|" + String.Join("|", (string[])al.ToArray(typeof(string)));
         ofd2.FileName = sCurrentFile; 
         if (sCurrentFile != null) {
-        ofd2.InitialDirectory = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\") + 1); 
+        ofd2.InitialDirectory = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1); 
         }
         ofd2.RestoreDirectory = true; 
         ofd2.Title = "Save Image As"; 
@@ -337,7 +338,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
                     m_Bitmap.Save(fsTemp, System.Drawing.Imaging.ImageFormat.Exif);
                     break;
                 case ".ico":
-                    m_Bitmap.Save(fsTemp, System.Drawing.Imaging.ImageFormat.Icon);
+                    Icon.FromHandle(m_Bitmap.GetHicon()).Save(fsTemp);
                     break;
                 case ".png":
                     m_Bitmap.Save(fsTemp, System.Drawing.Imaging.ImageFormat.Png);
@@ -367,7 +368,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
     public void FileSaveasWebPage(string sExtension) {
         SaveFileDialog ofd2 = new SaveFileDialog(); 
         ofd2.ShowHelp = false; 
-        string path = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\") + 1);
+        string path = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1);
         // This extension includes the dot. For "C:\a\pic.png" it is ".png", path is "C:\a\", and
         // filename is "pic".
         string sCurrentExt = sCurrentFile.Replace(sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(".")), ""); 
@@ -409,7 +410,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
 
 
 
-        string path = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\") + 1);
+        string path = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar) + 1);
         string filename = sCurrentFile.Replace(path, "").Replace(sCurrentFileExt, "");
 
 
@@ -456,7 +457,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
         {
             if (sCurrentFile != null)
             {
-                sCurrentFilePath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\"));
+                sCurrentFilePath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(Path.DirectorySeparatorChar));
             }
             else
             {
@@ -569,6 +570,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
         // the original pixels.
         Clipboard.SetDataObject(ImageForm.BitmapCopy (m_Bitmap, r));
 
+        m_Undo = (Bitmap)m_Bitmap.Clone();
         Graphics g = Graphics.FromImage (m_Bitmap);
         // Cut leaves white, not transparency, where the selection was.
         g.FillRectangle (new SolidBrush(Color.White), fromX, fromY, (x - fromX), (y - fromY));
@@ -689,11 +691,20 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
 
     public void ImageBorder() { 
         frmBorder f = new frmBorder();
-        f.ShowDialog();
+        if (DialogResult.OK != f.ShowDialog()) return;
         int ileft = f.GetLeft();
         int itop = f.GetTop();
         int iright = f.GetRight();
         int ibottom = f.GetBottom();
+        // The canvas grows by the border widths, which take the background colour.
+        m_Undo = (Bitmap)m_Bitmap.Clone();
+        m_Bitmap = new Bitmap(m_Undo.Width + ileft + iright, m_Undo.Height + itop + ibottom);
+        Graphics g = Graphics.FromImage(m_Bitmap);
+        g.Clear(PaletteBackgroundColor);
+        g.DrawImage(m_Undo, ileft, itop, m_Undo.Width, m_Undo.Height);
+        g.Dispose();
+        this.AutoScrollMinSize = new Size((int)(m_Bitmap.Width * Zoom), (int)(m_Bitmap.Height * Zoom));
+        this.Invalidate();
     } 
 
     public void ImageAdjustColor() { 

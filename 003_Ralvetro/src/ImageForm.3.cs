@@ -28,7 +28,7 @@ namespace Ralvetro
 			string sAllFilter = "All Supported Bitmap Files (";
 			String sExtString = "";
 			ArrayList eachFilter = new ArrayList();
-			for (int n=0;n<decoders.GetUpperBound(0);n++ )
+			for (int n=0;n<=decoders.GetUpperBound(0);n++ )
 			{
 				sExtString += (n==0?"":";") + decoders[n].FilenameExtension;
 				eachFilter.Add(decoders[n].CodecName + " (" + decoders[n].FilenameExtension + ")|" + decoders[n].FilenameExtension);
@@ -187,9 +187,8 @@ namespace Ralvetro
 		{
 			if ( sType == "Rotate" )
 			{
-				// The Rotate branch ignores xAmount and yAmount and always turns 90 degrees.
-				m_Bitmap = RotateImage(m_Bitmap, 90.0F);
-				Invalidate();
+				// xAmount 1 turns 90 degrees clockwise, -1 counter-clockwise.
+				Rotate(90.0F * xAmount);
 				return;
 			}
 

@@ -859,7 +859,7 @@ public partial class ImageForm : UserControl
 					G = *(p + 1);
 					B = *(p + 2);
 
-					*p = *(p + 1) = *(p + 2) = (byte)( B *.5 + G *.5 + R * .5);
+					*p = *(p + 1) = *(p + 2) = (byte)Math.Min(255, B *.5 + G *.5 + R * .5);
 					
 					if ( *p > 90)
 						*p = *(p + 1) = *(p + 2) = (byte) 0;

@@ -30,8 +30,8 @@ namespace Ralvetro
 			{
 				quantizedImage = quantizer.Quantize(smallImage);
 
-				// Set before the dialog opens, so it holds the suggested name even if the user
-				// cancels or picks another name. mTransparentGIF_Click loads from this value.
+				// Set before the dialog opens, so it holds the suggested name if the user cancels;
+				// a chosen name replaces it. mTransparentGIF_Click loads from this value.
 				sCurrentFileStep = sNewFile;
 
 				SaveFileDialog saveFileDialog1 = new SaveFileDialog();
@@ -63,7 +63,7 @@ namespace Ralvetro
 	
 				if(DialogResult.OK == saveFileDialog1.ShowDialog()) 
 				{
-					sCurrentFile = saveFileDialog1.FileName;
+					sCurrentFile = sCurrentFileStep = sNewFile = saveFileDialog1.FileName;
 					// Keeps the last four characters, so "C:\img\a.tiff" gives "tiff" and
 					// "C:\img\a.jpg" gives ".jpg". This is why the "exif" and "tiff" cases have no
 					// leading dot.

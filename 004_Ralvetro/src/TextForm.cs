@@ -111,10 +111,10 @@ namespace Ralvetro
 		/// </summary>
 		private static string error = "" ;
 		/// <summary>
-		/// Prefix joined directly to file names such as "ActiproSoftware.CSharp.xml", so if set it
-		/// must end with a path separator. Empty means the working directory.
+		/// Prefix joined directly to file names such as "ActiproSoftware.CSharp.xml", so it
+		/// must end with a path separator: the Languages folder beside the program.
 		/// </summary>
-		private string languagePath = "";
+		private string languagePath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Languages\\");
 		/// <summary>
 		/// Empty until LoadFile, FileOpen or FileSaveAs assigns it; GetCurrentPath, GetFileInfo and
 		/// FileExplore slice it at the last backslash.
@@ -1116,6 +1116,7 @@ namespace Ralvetro
 			this.editor.WordWrap = ActiproSoftware.SyntaxEditor.WordWrapType.Whitespace;
 			this.editor.DragOver += new System.Windows.Forms.DragEventHandler(this.editor_DragOver);
 			this.editor.DocumentSyntaxLanguageLoading += new ActiproSoftware.SyntaxEditor.SyntaxLanguageEventHandler(this.editor_DocumentSyntaxLanguageLoading);
+			this.editor.DocumentTextChanged += new ActiproSoftware.SyntaxEditor.DocumentModificationEventHandler(this.editor_DocumentTextChanged);
 			this.editor.DragDrop += new System.Windows.Forms.DragEventHandler(this.editor_DragDrop);
 
 			this.editor.MouseHover += new System.EventHandler(this.editor_MouseHover);
@@ -1794,9 +1795,8 @@ namespace Ralvetro
 		public string GetCurrentPath()
 		{
 
-			// Needs a backslash in sCurrentFile; with none, LastIndexOf gives -1 and Substring
-			// throws. Example: "C:\docs\a.txt" gives "C:\docs".
-			string s = sCurrentFile.Substring(0,sCurrentFile.LastIndexOf("\\"));
+			// Example: "C:\docs\a.txt" gives "C:\docs"; a name with no folder gives "".
+			string s = sCurrentFile.Substring(0,Math.Max(0,sCurrentFile.LastIndexOfAny(new char[] {'\\','/'})));
 			return s;
 		}
 		public void LoadStartupDocument(string sFileName )
@@ -4310,10 +4310,10 @@ namespace Ralvetro
 	
 				editor.Document.ChangeLineModificationMarkColor(editor.Document.LineModificationMarkingColor, System.Drawing.Color.Lime);
 				editor.Document.SaveFile(saveFileDialog.FileName, LineEndStyle.Native);
-				// bDirty is cleared even if the dialog is cancelled.
+				sCurrentFile = saveFileDialog.FileName;
 				editor.Document.Modified = false;
-			}
 			bDirty = false;			
+			}
 
 		}
 		public void  FileSaveNoDialog(string sFilename)
@@ -4353,11 +4353,10 @@ namespace Ralvetro
 
 				editor.Document.ChangeLineModificationMarkColor(editor.Document.LineModificationMarkingColor, System.Drawing.Color.Lime);
 				editor.Document.SaveFile(saveFileDialog.FileName, LineEndStyle.Native);
-			}
-			// sCurrentFile, Modified and bDirty are updated even when the dialog is cancelled.
 			sCurrentFile = saveFileDialog.FileName;		
 			editor.Document.Modified = false;
 			bDirty = false;
+			}
 		}
 		public string GetFilename()
 		{
@@ -4406,7 +4405,7 @@ namespace Ralvetro
 			if(sCurrentFile!="")
 			{
 				// sPath keeps the trailing backslash: "C:\a\b.cs" gives "C:\a\".
-				string sPath = sCurrentFile.Substring(0,sCurrentFile.LastIndexOf("\\")+1);
+				string sPath = sCurrentFile.Substring(0,sCurrentFile.LastIndexOfAny(new char[] {'\\','/'})+1);
 				string sExt = sCurrentFile.Replace(sCurrentFile.Substring(0,sCurrentFile.LastIndexOf(".")),"");
 				string sName = sCurrentFile.Replace(sPath,"").Replace("."+sExt,"");
 				saveFileDialog.FileName = sPath+sName+"."+sExtension;
@@ -4467,10 +4466,9 @@ namespace Ralvetro
 			string Folder = "";
 			if(sTargetURI!="")
 			{
-				// The else branch needs sCurrentFile null, but the outer test has already used it
-				// as non-empty.
-				if(sCurrentFile!=null)
-					Folder = sTargetURI.Substring(0,sTargetURI.LastIndexOf("\\"));
+				// A name with no folder is explored from the program's folder.
+				if(sCurrentFile.IndexOfAny(new char[] {'\\','/'})>=0)
+					Folder = sTargetURI.Substring(0,sTargetURI.LastIndexOfAny(new char[] {'\\','/'}));
 				else
 					Folder = Application.StartupPath;
 				ShellExecute firstshell = new ShellExecute();

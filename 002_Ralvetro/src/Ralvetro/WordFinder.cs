@@ -508,7 +508,7 @@ namespace Ralvetro
                 foreach (string o in sFile2)
                 {
                     // Substring test, so a list word also counts inside longer words on the line.
-                    if (o.ToLower().LastIndexOf(s.Replace("\r", "").ToLower()) > -1)
+                    if (s.Replace("\r", "").Length > 1 && o.ToLower().LastIndexOf(s.Replace("\r", "").ToLower()) > -1)
                     {
                         iHits++;
                     }

@@ -509,12 +509,11 @@ namespace Ralvetro {
 		#endregion
 
 		/// <summary>
-		/// Both model extensions share one class key. The .emd button maps .emd to a different
-		/// class, so whichever button was pressed last decides what .emd opens as.
+		/// Associates the extension typed in the box, named like the buttons' classes ("LOG File").
 		/// </summary>
 		private void button1_Click(object sender, System.EventArgs e) {
-			Associate(".emd","ExpertModeler File","ExpertModeler File");
-			Associate(".fns","ExpertModeler File","ExpertModeler File");
+			string sName = txtExtension.Text.TrimStart('.').ToUpper() + " File";
+			Associate(txtExtension.Text,sName,sName);
 		}
 
 		/// <summary>

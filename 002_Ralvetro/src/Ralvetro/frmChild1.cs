@@ -805,9 +805,9 @@ namespace Ralvetro
 				case Commands.File_New:
 					imageForm1.FileNew();
 					// The toolbar folder is found by replacing the executable's file name in its
-					// own path. If the executable has any other name, the path is left unchanged.
-					diagramForm1.pFolderName = Application.ExecutablePath.Replace("RalvetroStandard.exe", "Toolbars\\");
-					diagramForm1.LoadToolbar(Application.ExecutablePath.Replace("RalvetroStandard.exe", "Toolbars\\Templates.emd"));
+					// own path.
+					diagramForm1.pFolderName = Application.ExecutablePath.Replace(System.IO.Path.GetFileName(Application.ExecutablePath), "Toolbars\\");
+					diagramForm1.LoadToolbar(Application.ExecutablePath.Replace(System.IO.Path.GetFileName(Application.ExecutablePath), "Toolbars\\Templates.emd"));
 					break;
 				case Commands.File_Open:
 					// File Open expects the form "File Open|path". The path is the second '|'

@@ -111,7 +111,7 @@ namespace Ralvetro
 				// (1,1).
 				if(Size>0)
 				{
-					frmActiveChild.diagramForm1.SetShapeDimensionsWithShadow((float) SizeX, (float) SizeY);
+					frmActiveChild.diagramForm1.SetShapeDimensionsWithShadow(SizeX, SizeY);
 					frmActiveChild.diagramForm1.SetShapeLocation(1f,1f);
 					bmp=frmActiveChild.diagramForm1.GetBitmapRectangle(0, 0, SizeX+1, SizeY+1);
 					Rectangle section;

@@ -34,6 +34,7 @@ namespace Ralvetro
 				catch {
 				}
 			}
+			if (img == null) return;
 
 			O2S.Components.PDF4NET.PDFDocument objPdfDocument = new O2S.Components.PDF4NET.PDFDocument();
 			string strUserPassword = "";
@@ -222,16 +223,16 @@ namespace Ralvetro
 				if (frmPDF.MarginType.Text == "Inches") {
 					// 72 points per inch, so 0.5 gives 36. Convert.ToSingle throws on non-numeric
 					// text. Any unit other than these two keeps the 30-point defaults.
-					topmargin = 72 * Convert.ToSingle(frmPDF.tm.Text);
-					leftmargin = 72 * Convert.ToSingle(frmPDF.lm.Text);
-					rightmargin = 72 * Convert.ToSingle(frmPDF.rm.Text);
-					bottommargin = 72 * Convert.ToSingle(frmPDF.bm.Text);
+					topmargin = 72 * Convert.ToSingle(frmPDF.tm.Text, System.Globalization.CultureInfo.InvariantCulture);
+					leftmargin = 72 * Convert.ToSingle(frmPDF.lm.Text, System.Globalization.CultureInfo.InvariantCulture);
+					rightmargin = 72 * Convert.ToSingle(frmPDF.rm.Text, System.Globalization.CultureInfo.InvariantCulture);
+					bottommargin = 72 * Convert.ToSingle(frmPDF.bm.Text, System.Globalization.CultureInfo.InvariantCulture);
 				}
 				if (frmPDF.MarginType.Text == "Points") {
-					topmargin = Convert.ToSingle(frmPDF.tm.Text);
-					leftmargin = Convert.ToSingle(frmPDF.lm.Text);
-					rightmargin = Convert.ToSingle(frmPDF.rm.Text);
-					bottommargin = Convert.ToSingle(frmPDF.bm.Text);
+					topmargin = Convert.ToSingle(frmPDF.tm.Text, System.Globalization.CultureInfo.InvariantCulture);
+					leftmargin = Convert.ToSingle(frmPDF.lm.Text, System.Globalization.CultureInfo.InvariantCulture);
+					rightmargin = Convert.ToSingle(frmPDF.rm.Text, System.Globalization.CultureInfo.InvariantCulture);
+					bottommargin = Convert.ToSingle(frmPDF.bm.Text, System.Globalization.CultureInfo.InvariantCulture);
 				}
 
 				string sUserPassword = frmPDF.suserpassword.Text;

@@ -5,7 +5,6 @@ using System.Text.RegularExpressions;
 using Bitmap = System.Drawing.Bitmap;
 using Color = System.Drawing.Color;
 using Graphics = System.Drawing.Graphics;
-using RegionFlags = System.Drawing.RegionFlags;
 using SizeF = System.Drawing.SizeF;
 using SystemColors = System.Drawing.SystemColors;
 using Image = System.Drawing.Image;
@@ -15,7 +14,7 @@ using Microsoft.Win32;
 
 using Keyoti.RapidSpell;
 
-using SandBar;
+using TD.SandBar;
 
 using DiagramControl;
 using O2S.Components.PDF4NET;
@@ -415,7 +414,7 @@ namespace Ralvetro
 				sData = longText.Replace("<AIT>" + sImage + "</AIT>", "");
 
 				{
-					pdfPage.Canvas.DrawText(sHead, ttfheader, null, new O2S.Components.PDF4NET.Graphics.PDFBrush(new O2S.Components.PDF4NET.Graphics.PDFColor(0, 0, 0)), topMargin, leftMargin - 10, 0, O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Top | O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Left);
+					pdfPage.Canvas.DrawText(sHead, ttfheader, null, new O2S.Components.PDF4NET.Graphics.PDFBrush(new O2S.Components.PDF4NET.Graphics.PDFColor(0, 0, 0)), leftMargin - 10, topMargin, 0, O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Top | O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Left);
 				}
 
 				O2S.Components.PDF4NET.Graphics.Shapes.PDFHTMLTextBox box = new O2S.Components.PDF4NET.Graphics.Shapes.PDFHTMLTextBox(sData, (ttf), null, new O2S.Components.PDF4NET.Graphics.PDFBrush(new O2S.Components.PDF4NET.Graphics.PDFColor(0, 0, 0)), leftMargin, topMargin + 20, columnwidth, columnHeight, textOptions, 0);
@@ -431,7 +430,7 @@ namespace Ralvetro
 
 			sData = longText;
 
-			pdfPage.Canvas.DrawText(sHead, ttfheader, null, new O2S.Components.PDF4NET.Graphics.PDFBrush(new O2S.Components.PDF4NET.Graphics.PDFColor(0, 0, 0)), topMargin, leftMargin - 10, 0, O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Top | O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Left);
+			pdfPage.Canvas.DrawText(sHead, ttfheader, null, new O2S.Components.PDF4NET.Graphics.PDFBrush(new O2S.Components.PDF4NET.Graphics.PDFColor(0, 0, 0)), leftMargin - 10, topMargin, 0, O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Top | O2S.Components.PDF4NET.Graphics.Shapes.TextAlign.Left);
 			pdfPage.Canvas.DrawHTMLTextBox(longText, (ttf), null, new O2S.Components.PDF4NET.Graphics.PDFBrush(new O2S.Components.PDF4NET.Graphics.PDFColor(0, 0, 0)), leftMargin, topMargin + 20, columnwidth, columnHeight, textOptions, 0);
 
 			return;
@@ -803,7 +802,7 @@ namespace Ralvetro
 			{
 				try
 				{
-					frm.textForm1.CaseCorrect(true);
+					frm.textForm1.CaseCorrect(false);
 
 					frm.Text = "Stop Case Correct | ";
 				}

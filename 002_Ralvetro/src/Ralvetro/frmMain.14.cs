@@ -543,7 +543,7 @@ namespace Ralvetro
 			thisExe = System.Reflection.Assembly.GetExecutingAssembly();
 			// An unknown resource name gives a null stream, and the StreamReader constructor then
 			// throws.
-			System.IO.StreamReader file = new System.IO.StreamReader(thisExe.GetManifestResourceStream("MelnoTo." + sResource));
+			System.IO.StreamReader file = new System.IO.StreamReader(thisExe.GetManifestResourceStream("RalvetroStandard." + sResource));
 			string sSpeechSource = file.ReadToEnd();
 			file.Close();
 
@@ -582,3 +582,4 @@ namespace Ralvetro
 		}
 	}
 }
+namespace SWFScoutObject { } // frmMain.5.cs imports it; the SWFScout types stand in namespace SWFScout

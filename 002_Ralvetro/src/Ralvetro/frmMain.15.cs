@@ -876,7 +876,6 @@ namespace Ralvetro
                     if (SelectedForm.tab.SelectedTab == SelectedForm.tabDiagram)
                     {
                         SelectedForm.diagramForm1.EditCopyImage();
-                        SelectedForm.diagramForm1.EditCopyImage();
                     }
                 }
                 catch

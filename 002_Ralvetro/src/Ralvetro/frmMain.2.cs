@@ -5,16 +5,6 @@ using System.Drawing.Imaging;
 using System.Windows.Forms;
 using System.Runtime.InteropServices;
 
-using TalnoroObjectControls;
-using TalnoroLayerControls;
-using TalnoroPropertyGridControls;
-using TalnoroColorControls;
-using TalnoroColorPickerControls;
-using TalnoroWebControls;
-using TalnoroXMLStructuresControls;
-using WizardForm;
-using WizardForm.Pages;
-using Talnoro.Install;
 
 
 namespace Ralvetro {
@@ -55,7 +45,7 @@ namespace Ralvetro {
 		}
 		//-------------------------------------------------------------
 		public string GetExeName() {
-			return "MelnoTo.exe";
+			return System.IO.Path.GetFileName(Application.ExecutablePath);
 		}
 		//-------------------------------------------------------------
 		public string GetAppStatement() {

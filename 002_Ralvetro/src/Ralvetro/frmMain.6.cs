@@ -515,6 +515,7 @@ namespace Ralvetro
 			if (FileOpenDialog.ShowDialog() == DialogResult.OK)
 			{
 				string sFilename = FileOpenDialog.FileName;
+				if (ActiveMdiChild == null) FileNew("");
 				FileOpenLaunch(sFilename);
 			}
 			// FileName is read whether or not the dialog was confirmed, so sCurrentFile holds the
@@ -523,7 +524,7 @@ namespace Ralvetro
 			sCurrentFile = FileOpenDialog.FileName;
 			if(sCurrentFile.Length > 0)
 			{
-				sCurrentPath = sCurrentFile.Substring(0,sCurrentFile.LastIndexOf("\\"));
+				sCurrentPath = sCurrentFile.Substring(0,sCurrentFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar));
 			}
 		}
 

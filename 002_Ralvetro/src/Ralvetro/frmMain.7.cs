@@ -756,7 +756,7 @@ namespace Ralvetro
 			// gives 0.
 			ToolBarContainer[] containers = sandBarManager1.GetContainers();
 
-			foreach (ToolBar toolBar in sandBarManager1.GetToolBars())
+			foreach (TD.SandBar.ToolBar toolBar in sandBarManager1.GetToolBars())
 			{
 				// Only allow move of top-level toolbars, not those hosted by a menu.
 				if (toolBar.Parent is ToolBarContainer)
@@ -782,7 +782,7 @@ namespace Ralvetro
 
 
 
-			foreach (ToolBar toolBar in sandBarManager1.GetToolBars())
+			foreach (TD.SandBar.ToolBar toolBar in sandBarManager1.GetToolBars())
 			{
 				// Float the toolbar
 				toolBar.Float(sandBarManager1, new Point(pt1, pt2));
@@ -799,7 +799,7 @@ namespace Ralvetro
 
 
 			// Toolbars with no LastFixedContainer are left where they are.
-			foreach (ToolBar toolBar in sandBarManager1.GetToolBars())
+			foreach (TD.SandBar.ToolBar toolBar in sandBarManager1.GetToolBars())
 			{
 				// Re-dock the toolbar if it has a last fixed container
 				if (toolBar.LastFixedContainer != null)

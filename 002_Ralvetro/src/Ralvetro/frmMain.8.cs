@@ -1,14 +1,12 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using TD.SandDock;
 using TD.SandBar;
 using Keyoti.RapidSpell;
 using Keyoti.RapidSpell.ISpellDictionary;
 using Keyoti.Thesaurus;
 using Keyoti.Thesaurus.Dictionaries;
 using Keyoti.Thesaurus.Windows;
-using AIR.eBookUtilities;
 using O2S.Components.PDF4NET;
 using O2S.Components.PDF4NET.PDFFile;
 using Image = System.Drawing.Image;

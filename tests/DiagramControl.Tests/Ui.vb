@@ -1,0 +1,64 @@
+' Test helpers: a DiagramForm shown as frmChild1 shows it, its charts, and answers to the modal dialogs that its jobs open.
+Imports System.IO
+Imports DiagramControl
+Imports MindFusion.FlowChartX
+
+Module Ui
+    Function NewDiagram() As DiagramForm
+        Dim host As New Form
+        Dim d As New DiagramForm
+        d.Dock = DockStyle.Fill
+        host.Size = New Size(816, 600)
+        host.Controls.Add(d)
+        host.Show()
+        Application.DoEvents()
+        Return d
+    End Function
+
+    ' The chart ("fcx") or the palette ("fcxbar") inside the control.
+    Function Chart(ByVal d As DiagramForm, Optional ByVal name As String = "fcx") As FlowChart
+        Return d.Controls.Find(name, True)(0)
+    End Function
+
+    Function TempFile(ByVal name As String) As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        ' The control takes the folder as everything before the last backslash.
+        Return dir & "\" & name
+    End Function
+
+    ' Runs answer on the next modal form that shows: a dialog, a file dialog or a message box.
+    Sub OnDialog(ByVal answer As Action(Of Form))
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In New ArrayList(Application.OpenForms)
+                                   If f.Modal Then
+                                       t.Dispose()
+                                       answer(f)
+                                       Return
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Sub OnFileDialog(ByVal file As String)
+        OnDialog(Sub(f)
+                     Find(Of ComboBox)(f, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                     Click(f, If(Find(Of Button)(f, Function(b) b.Text = "Save") Is Nothing, "Open", "Save"))
+                 End Sub)
+    End Sub
+
+    Sub Click(ByVal c As Control, ByVal text As String)
+        Find(Of Button)(c, Function(b) b.Text.Replace("&", "") = text).PerformClick()
+    End Sub
+
+    Function Find(Of T As Control)(ByVal c As Control, ByVal match As Func(Of T, Boolean)) As T
+        For Each k As Control In c.Controls
+            If TypeOf k Is T AndAlso match(k) Then Return k
+            Dim r As T = Find(k, match)
+            If r IsNot Nothing Then Return r
+        Next
+        Return Nothing
+    End Function
+End Module

@@ -1,0 +1,4 @@
+using Xunit;
+
+// Windows Forms under Mono: one form at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]

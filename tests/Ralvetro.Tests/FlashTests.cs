@@ -1,0 +1,178 @@
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Drawing.Imaging;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Text;
+using System.Windows.Forms;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class FlashTests
+    {
+        static readonly string Dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ralvetro-flash")).FullName;
+
+        // frmMain started as Main starts it, with its first child on the given tab
+        static frmMain Main(Func<frmChild1, TabPage> tab)
+        {
+            var main = new frmMain("");
+            Run(main.Show, f => f.DialogResult = DialogResult.OK);
+            var child = (frmChild1)main.ActiveMdiChild;
+            child.tab.SelectedTab = tab(child);
+            return main;
+        }
+
+        // Runs frmMain's method, answering the modal dialogs it opens in turn (the rest are cancelled)
+        static void Run(frmMain main, string method, params Action<Form>[] answers)
+        {
+            Run(() => typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, new object[] { null, EventArgs.Empty }), answers);
+        }
+
+        static void Run(Action job, params Action<Form>[] answers)
+        {
+            int n = 0;
+            Form seen = null;
+            var timer = new System.Windows.Forms.Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
+                if (f == null || f == seen) return;
+                seen = f;
+                f.VisibleChanged += delegate { seen = null; };
+                if (n < answers.Length) answers[n](f); else f.DialogResult = DialogResult.Cancel;
+                n++;
+            };
+            timer.Start();
+            try { job(); }
+            catch (TargetInvocationException e) when (e.InnerException is Win32Exception) { } // no Flash player here to open the movie
+            finally { timer.Stop(); }
+        }
+
+        // Saves in Dir under a Windows-style path, as the page wrapper takes the name after the last backslash
+        static Action<Form> Save(string name)
+        {
+            File.Delete(Path.Combine(Dir, name));
+            return f =>
+            {
+                f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = Dir + "\\" + name;
+                f.Controls.OfType<Button>().First(b => b.Text == "Save").PerformClick();
+            };
+        }
+
+        static Action<Form> Text(string text)
+        {
+            return f => { ((GetText)f).txt.Text = text; f.DialogResult = DialogResult.OK; };
+        }
+
+        static Action<Form> Picture(Color color, string frames, string fade)
+        {
+            string path = Path.Combine(Dir, color.Name + ".jpg");
+            using (var bmp = new Bitmap(64, 48))
+            {
+                using (var g = Graphics.FromImage(bmp)) g.Clear(color);
+                bmp.Save(path, ImageFormat.Jpeg);
+            }
+            return f => { var a = (AddImage)f; a.FileName.Text = path; a.Duration.Text = frames; a.FadeDuration.Text = fade; f.DialogResult = DialogResult.OK; };
+        }
+
+        // Ten silent MPEG-1 layer III frames: 128 kbit/s, 44.1 kHz, 417 bytes and 1152 samples each
+        static Action<Form> Sound()
+        {
+            string path = Path.Combine(Dir, "silence.mp3");
+            byte[] mp3 = new byte[417 * 10];
+            for (int i = 0; i < mp3.Length; i += 417) { mp3[i] = 0xFF; mp3[i + 1] = 0xFB; mp3[i + 2] = 0x90; mp3[i + 3] = 0x44; }
+            File.WriteAllBytes(path, mp3);
+            return f => { var a = (AddSound)f; a.FileName.Text = path; a.StartFrame.Text = "0"; a.AutoLoop.Checked = true; f.DialogResult = DialogResult.OK; };
+        }
+
+        // The SWF header (frame size in twips, rate, frame count) and its tags as (code, body)
+        class Swf
+        {
+            public int Width, Height, Rate, Frames;
+            public List<Tuple<int, byte[]>> Tags = new List<Tuple<int, byte[]>>();
+
+            public Swf(string path)
+            {
+                byte[] b = File.ReadAllBytes(path);
+                Assert.Equal("FWS", Encoding.ASCII.GetString(b, 0, 3));
+                Assert.Equal(b.Length, BitConverter.ToInt32(b, 4));
+                int bit = 64, n = Bits(b, ref bit, 5);
+                int x0 = Bits(b, ref bit, n), x1 = Bits(b, ref bit, n), y0 = Bits(b, ref bit, n), y1 = Bits(b, ref bit, n);
+                Width = x1 - x0;
+                Height = y1 - y0;
+                int p = (bit + 7) / 8;
+                Rate = b[p + 1];
+                Frames = BitConverter.ToUInt16(b, p + 2);
+                for (p += 4; p < b.Length; )
+                {
+                    int code = BitConverter.ToUInt16(b, p) >> 6, length = BitConverter.ToUInt16(b, p) & 63;
+                    p += 2;
+                    if (length == 63) { length = BitConverter.ToInt32(b, p); p += 4; }
+                    Tags.Add(Tuple.Create(code, b.Skip(p).Take(length).ToArray()));
+                    p += length;
+                }
+                Assert.Equal(0, Tags.Last().Item1);
+                Assert.Equal(Frames, Of(1).Count());
+            }
+
+            public IEnumerable<byte[]> Of(int code) { return Tags.Where(t => t.Item1 == code).Select(t => t.Item2); }
+
+            // Depths of PlaceObject2 tags that place a character (0x02) or move one with a colour transform (0x09)
+            public int[] Placed(int flags) { return Of(26).Where(t => t[0] == flags).Select(t => (int)BitConverter.ToUInt16(t, 1)).ToArray(); }
+
+            // The first fill style of a DefineShape3: its type and the four bytes after it
+            public static byte[] Fill(byte[] shape) { return shape.Skip(2 + (5 + 4 * (shape[2] >> 3) + 7) / 8 + 1).Take(5).ToArray(); }
+
+            static int Bits(byte[] b, ref int bit, int n)
+            {
+                int v = 0;
+                for (int i = 0; i < n; i++, bit++) v = v << 1 | (b[bit >> 3] >> (7 - (bit & 7)) & 1);
+                return v;
+            }
+        }
+
+        [Fact]
+        public void FlashMovieHasTheTitleFadingOutUnderAGreenRectangleAtTheImageSize()
+        {
+            var main = Main(c => c.tabImage);
+            var child = (frmChild1)main.ActiveMdiChild;
+            Run(main, "SWfSlideshow_Activate", Save("title.swf"));
+            var swf = new Swf(Path.Combine(Dir, "title.swf"));
+            Assert.Equal(child.imageForm1.GetWidth() * 20, swf.Width);
+            Assert.Equal(child.imageForm1.GetHeight() * 20, swf.Height);
+            Assert.Equal(30, swf.Rate);
+            Assert.Equal(100, swf.Frames);
+            Assert.Contains("Ralvetro WiseDesign", Encoding.UTF8.GetString(swf.Of(37).Single()));
+            Assert.Equal(new byte[] { 0, 50, 255, 50, 255 }, Swf.Fill(swf.Of(32).Single()));
+            Assert.Equal(new[] { 1, 2 }, swf.Placed(0x02));
+            Assert.True(swf.Placed(0x09).Length > 0 && swf.Placed(0x09).All(d => d == 1));
+        }
+
+        [Fact]
+        public void FlashAnimationFromImagesLoopsTheSoundAndFadesAllButTheFirstImage()
+        {
+            var main = Main(c => c.tabText);
+            Run(main, "SWFTemplate_Activate", Save("images.swf"), Text("12"), Sound(), f => f.DialogResult = DialogResult.Cancel,
+                Picture(Color.Red, "6", "1"), Picture(Color.Blue, "6", "1"), f => f.DialogResult = DialogResult.Cancel, Text("20"));
+            var swf = new Swf(Path.Combine(Dir, "images.swf"));
+            Assert.Equal(640 * 20, swf.Width);
+            Assert.Equal(480 * 20, swf.Height);
+            Assert.Equal(12, swf.Rate);
+            Assert.Equal(6 + 6 + 20, swf.Frames);
+            byte[] sound = swf.Of(14).Single();
+            Assert.Equal(2, sound[2] >> 4); // MP3
+            Assert.Equal(11520, BitConverter.ToInt32(sound, 3));
+            Assert.Equal(4, swf.Of(15).Single()[2] & 4); // loops
+            Assert.Equal(2, swf.Of(21).Count());
+            Assert.All(swf.Of(32), s => Assert.Equal(0x41, Swf.Fill(s)[0])); // clipped bitmap fill
+            Assert.Equal(new[] { 1, 2 }, swf.Placed(0x02));
+            Assert.Equal(12, swf.Placed(0x09).Count(d => d == 2));
+            Assert.DoesNotContain(1, swf.Placed(0x09));
+            Assert.Contains("src=\"images.swf\"", File.ReadAllText(Path.Combine(Dir, "images.htm")));
+        }
+    }
+}

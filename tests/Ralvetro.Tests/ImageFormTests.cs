@@ -1,0 +1,401 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Drawing.Imaging;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class ImageFormTests
+    {
+        // An ImageForm shown in a window; the mouse is driven as a user drives it.
+        public class Canvas : ImageForm
+        {
+            public Form Window = new Form();
+
+            public Canvas(string file)
+            {
+                Dock = DockStyle.Fill;
+                Window.ClientSize = new Size(400, 300);
+                Window.Controls.Add(this);
+                Window.Show();
+                FileOpen(file);
+            }
+
+            public void Drag(MouseButtons b, params int[] xy)
+            {
+                OnMouseDown(new MouseEventArgs(b, 1, xy[0], xy[1], 0));
+                for (int i = 2; i < xy.Length; i += 2)
+                    OnMouseMove(new MouseEventArgs(b, 0, xy[i], xy[i + 1], 0));
+                OnMouseUp(new MouseEventArgs(b, 1, xy[xy.Length - 2], xy[xy.Length - 1], 0));
+            }
+
+            public void Hover(int x, int y)
+            {
+                OnMouseMove(new MouseEventArgs(MouseButtons.None, 0, x, y, 0));
+            }
+
+            public Bitmap Pixels { get { return GetBitmapRectangle(0, 0, GetWidth(), GetHeight()); } }
+        }
+
+        static readonly string Dir = Path.Combine(Path.GetTempPath(), "ralvetro-image-" + Guid.NewGuid().ToString("N"));
+        static readonly Color Blue = Color.FromArgb(60, 120, 180);
+
+        // A 40 x 30 picture: the left half blue-grey, the right half white, a black square at the top left.
+        static string Picture(string ext)
+        {
+            Directory.CreateDirectory(Dir);
+            string path = Path.Combine(Dir, Guid.NewGuid().ToString("N") + "." + ext);
+            using (Bitmap b = new Bitmap(40, 30))
+            {
+                using (Graphics g = Graphics.FromImage(b))
+                {
+                    g.Clear(Color.White);
+                    g.FillRectangle(new SolidBrush(Blue), 0, 0, 20, 30);
+                    g.FillRectangle(Brushes.Black, 0, 0, 6, 6);
+                }
+                b.Save(path, ext == "jpg" ? ImageFormat.Jpeg : ext == "gif" ? ImageFormat.Gif : ext == "bmp" ? ImageFormat.Bmp : ext == "tif" ? ImageFormat.Tiff : ImageFormat.Png);
+            }
+            return path;
+        }
+
+        static Color At(Canvas c, int x, int y)
+        {
+            using (Bitmap b = c.Pixels) return b.GetPixel(x, y);
+        }
+
+        static int Changed(Bitmap a, Bitmap b)
+        {
+            int n = 0;
+            for (int x = 0; x < a.Width; x++)
+                for (int y = 0; y < a.Height; y++)
+                    if (a.GetPixel(x, y) != b.GetPixel(x, y)) n++;
+            return n;
+        }
+
+        [Theory]
+        [InlineData("jpg")]
+        [InlineData("png")]
+        [InlineData("bmp")]
+        [InlineData("gif")]
+        [InlineData("tif")]
+        [InlineData("ico")]
+        public void OpensEditsAndSavesEachFormat(string ext)
+        {
+            string file = Picture(ext == "ico" ? "png" : ext);
+            if (ext == "ico")
+            {
+                string ico = Path.ChangeExtension(file, ".ico");
+                using (Bitmap b = new Bitmap(file))
+                using (FileStream fs = File.Create(ico))
+                    Icon.FromHandle(b.GetHicon()).Save(fs);
+                file = ico;
+            }
+            var c = new Canvas(file);
+            Assert.Equal(40, c.GetWidth());
+            c.ImageRotateClockwise();
+            c.FileSave();
+            c.FileNew();
+            c.FileOpen(file);
+            Assert.Equal(30, c.GetWidth());
+            Assert.Equal(40, c.GetHeight());
+            Assert.True(At(c, 27, 2).GetBrightness() < .2, "the black square turned with the picture");
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void NewPictureIsSavedUnderANewName()
+        {
+            string file = Picture("png");
+            var c = new Canvas(file);
+            c.FileNew();
+            Assert.Null(c.GetFilename());
+            Answer(Path.Combine(Dir, "new.png"));
+            c.FileSave();
+            Assert.Equal(40, new Bitmap(file).Width);
+            Assert.Equal(c.GetWidth(), new Bitmap(Path.Combine(Dir, "new.png")).Width);
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void Zooms()
+        {
+            var c = new Canvas(Picture("png"));
+            c.ViewZoomIn(.05f);
+            c.ViewZoomIn(.05f);
+            Assert.Equal(1.1, c.GetZoomAmount(), 3);
+            c.ViewZoomOut(.05f);
+            Assert.Equal(1.05, c.GetZoomAmount(), 3);
+            c.ViewFitInWindowWidth();
+            Assert.Equal(400 / 40.0 - .015, c.GetZoomAmount(), 3);
+            c.ViewFitInWindowHeight();
+            Assert.Equal(300 / 30.0 - .03, c.GetZoomAmount(), 3);
+            c.ViewActualSize();
+            Assert.Equal(1.0, c.GetZoomAmount(), 3);
+            c.Window.Dispose();
+        }
+
+        // Every tool frmChild1 sends that paints: a stroke changes the picture, and once the
+        // button is up, moving the mouse paints no more.
+        [Theory]
+        [InlineData("Pen Technical")] [InlineData("Pen Dip")] [InlineData("Pen Rollerball")]
+        [InlineData("Knife Diamond")] [InlineData("Knife Trowel")]
+        [InlineData("Pencil Black")] [InlineData("Pencil Colored")] [InlineData("Clay")]
+        [InlineData("ScriptLiner")] [InlineData("Highliner")] [InlineData("Round")] [InlineData("WhiteMop")]
+        [InlineData("BlackMop")] [InlineData("FlatBrush")] [InlineData("Filbert")] [InlineData("SquareWash")]
+        [InlineData("Skywash")] [InlineData("OvalWash")]
+        [InlineData("Brush Filbert Curved")] [InlineData("Brush Filbert Tongue")] [InlineData("Brush Wash 1")] [InlineData("Brush Wash 2")]
+        [InlineData("Eraser Hard")] [InlineData("Eraser Soft")] [InlineData("Air Brush")] [InlineData("Brush Fan")]
+        [InlineData("Darken Edges")] [InlineData("Lighten Edges")] [InlineData("Bleed")]
+        [InlineData("Dark Gradient")] [InlineData("Light Gradient")] [InlineData("White Mask")] [InlineData("Black Mask")]
+        public void DrawsWithEachTool(string tool)
+        {
+            var c = new Canvas(Picture("png"));
+            c.SetColor(Color.Red);
+            c.SetBackgroundColor(Color.Lime);
+            c.SetDiameter(4);
+            c.SetLength(90);
+            c.SetDrawMode(tool);
+            Bitmap before = c.Pixels;
+            var xy = new List<int>();
+            for (int i = 0; i < 20; i++) { xy.Add(5 + i + i % 2); xy.Add(5 + i); }
+            c.Drag(MouseButtons.Left, xy.ToArray());
+            Bitmap after = c.Pixels;
+            Assert.True(Changed(before, after) > 10, tool + " painted");
+            for (int i = 0; i < 10; i++)
+                c.Hover(30 + i, 15 + i % 3);
+            Assert.Equal(0, Changed(after, c.Pixels));
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void RightClickPicksTheColourThePenDraws()
+        {
+            var c = new Canvas(Picture("png"));
+            c.SetDrawMode("Pen Technical");
+            c.SetDiameter(3);
+            c.Drag(MouseButtons.Right, 5, 20);
+            c.Drag(MouseButtons.Left, 30, 10, 31, 11, 33, 12, 35, 14);
+            Assert.Equal(Blue.ToArgb(), At(c, 33, 12).ToArgb());
+            c.Window.Dispose();
+        }
+
+        // Each filter frmChild1 and frmMain call changes the picture, and EditUndo brings it back.
+        [Theory]
+        [InlineData("ImageModeBlackandWhite")] [InlineData("ImageModeGrayscale")] [InlineData("ImageAdjustmentsInvert")]
+        [InlineData("FilterBlur")] [InlineData("FilterSmooth")] [InlineData("FilterSharpen")] [InlineData("FilterSharpenEdges")]
+        [InlineData("ProcessEdgesEmboss")] [InlineData("ProcessEdgesOrientation")] [InlineData("ProcessEdgesThreshold")]
+        [InlineData("ProcessEdgesVertical")] [InlineData("ProcessEdgesHorizontal")] [InlineData("ProcessEdgesSmooth")]
+        [InlineData("ProcessEdgesSharp")] [InlineData("FilterPixelate")] [InlineData("FilterGrid")]
+        [InlineData("FilterSpherize")] [InlineData("FilterJitter")] [InlineData("PhotoToSketch")] [InlineData("EraseNoise")]
+        public void FiltersAndUndoes(string filter)
+        {
+            var c = new Canvas(Picture("png"));
+            Bitmap before = c.Pixels;
+            typeof(ImageForm).GetMethod(filter).Invoke(c, null);
+            Assert.True(Changed(before, c.Pixels) > 0);
+            c.EditUndo();
+            Assert.Equal(0, Changed(before, c.Pixels));
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void InvertsGreysAndThresholdsEachPixel()
+        {
+            var c = new Canvas(Picture("png"));
+            c.ImageAdjustmentsInvert();
+            Assert.Equal(Color.FromArgb(195, 135, 75).ToArgb(), At(c, 10, 20).ToArgb());
+            c.EditUndo();
+            c.ImageModeGrayscale();
+            Assert.Equal(Color.FromArgb(108, 108, 108).ToArgb(), At(c, 10, 20).ToArgb());
+            c.EditUndo();
+            c.SetColor(Color.FromArgb(200, 200, 200));
+            c.SetDrawMode("Select");
+            c.Drag(MouseButtons.Left, 22, 2, 28, 8, 30, 10);
+            c.FillRectangle();
+            c.ImageModeBlackandWhite();
+            Assert.Equal(Color.Black.ToArgb(), At(c, 25, 5).ToArgb());
+            Assert.Equal(Color.White.ToArgb(), At(c, 2, 2).ToArgb());
+            c.Window.Dispose();
+        }
+
+        [Theory]
+        [InlineData("ImageAdjustmentsBrightness", 100, 160, 220, "40")]
+        [InlineData("ImageAdjustmentsContrast", 0, 112, 230, "40")]
+        [InlineData("ImageAdjustmentsColor", 110, 120, 130, "50", "0", "-50")]
+        [InlineData("ImageAdjustmentsGamma", 124, 120, 180, "2", "1", "1")]
+        [InlineData("ImageAdjustColor", 110, 120, 130, "50", "0", "-50")]
+        [InlineData("ImageAdjustGamma", 124, 120, 180, "20", "10", "10")]
+        [InlineData("ImageAdjustBrightnessContrast", 100, 160, 220, "40", "0")]
+        public void AdjustsThroughItsDialog(string job, int r, int g, int b, params string[] answer)
+        {
+            var c = new Canvas(Picture("png"));
+            Answer(answer);
+            typeof(ImageForm).GetMethod(job).Invoke(c, null);
+            Assert.Equal(Color.FromArgb(r, g, b).ToArgb(), At(c, 10, 20).ToArgb());
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void ResizesRotatesFlipsCropsAndBorders()
+        {
+            var c = new Canvas(Picture("png"));
+            c.ImageRotateCounterClockwise();
+            Assert.Equal(30, c.GetWidth());
+            Assert.Equal(Color.Black.ToArgb(), At(c, 2, 37).ToArgb());
+            c.EditUndo();
+            c.ImageRotateFlipHorizontal();
+            Assert.Equal(Color.Black.ToArgb(), At(c, 37, 2).ToArgb());
+            c.ImageRotateFlipVertical();
+            Assert.Equal(Color.Black.ToArgb(), At(c, 37, 27).ToArgb());
+            c.SetBackgroundColor(Color.Red);
+            Answer("1", "2", "3", "4");
+            c.ImageBorder();
+            Assert.Equal(new Size(44, 36), new Size(c.GetWidth(), c.GetHeight()));
+            Assert.Equal(Color.Red.ToArgb(), At(c, 0, 0).ToArgb());
+            Answer("20", "15");
+            c.ImageResize();
+            Assert.Equal(new Size(20, 15), new Size(c.GetWidth(), c.GetHeight()));
+            c.SetDrawMode("Select");
+            c.Drag(MouseButtons.Left, 2, 3, 5, 5, 12, 8);
+            Assert.Equal("Selection 2, 3 - 10 x 5", c.GetRectangleInfo());
+            c.ImageCrop();
+            Assert.Equal(new Size(10, 5), new Size(c.GetWidth(), c.GetHeight()));
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void CopiesCutsAndUndoesTheSelection()
+        {
+            var c = new Canvas(Picture("png"));
+            c.SetDrawMode("Select");
+            c.Drag(MouseButtons.Left, 0, 0, 5, 5, 10, 10);
+            c.EditCopy();
+            c.EditCut();
+            Assert.Equal(Color.White.ToArgb(), At(c, 2, 2).ToArgb());
+            c.EditUndo();
+            Assert.Equal(Color.Black.ToArgb(), At(c, 2, 2).ToArgb());
+            c.Window.Dispose();
+        }
+
+        // frmMain's icon export: the picture is quantized, then a palette entry is made transparent.
+        [Fact]
+        public void QuantizesAndMakesATransparentGifAndIcon()
+        {
+            string file = Picture("png");
+            var c = new Canvas(file);
+            string gif = Path.Combine(Dir, "q.gif");
+            c.QuantizeFile(8, 16, 40, 30, ImageFormat.Gif, file, gif, true);
+            using (Bitmap q = new Bitmap(gif))
+            {
+                Assert.Equal(PixelFormat.Format8bppIndexed, q.PixelFormat);
+                Assert.Equal(Color.Black.ToArgb(), q.GetPixel(2, 2).ToArgb());
+                Assert.Equal(Color.White.ToArgb(), q.GetPixel(30, 20).ToArgb());
+            }
+            Assert.Equal(gif, c.GetFilename());
+            PickTransparent(Color.White, Path.Combine(Dir, "icon.gif"));
+            c.ImageModeTransparentIcon();
+            using (Bitmap t = new Bitmap(Path.Combine(Dir, "icon-Transparent.gif")))
+                Assert.Equal(0, t.GetPixel(30, 20).A);
+            using (Icon i = new Icon(Path.Combine(Dir, "icon16Color.ico")))
+                Assert.Equal(40, i.Width);
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void TransparentGifStartsFromTheChosenQuantizedFile()
+        {
+            var c = new Canvas(Picture("png"));
+            Answer(Path.Combine(Dir, "chosen.gif"));
+            PickTransparent(Color.White, Path.Combine(Dir, "page.gif"));
+            c.ImageModeTransparentGIF();
+            Assert.True(File.Exists(Path.Combine(Dir, "page-Transparent.gif")));
+            Assert.True(File.Exists(Path.Combine(Dir, "page16Color.ico")));
+            c.Window.Dispose();
+        }
+
+        // Answers the Transparent dialog: clicks the palette cell of colour, then Finish, then names the files.
+        static void PickTransparent(Color colour, string name)
+        {
+            Answer(f =>
+            {
+                if (!(f is Transparent)) { PickTransparent(colour, name); return; }
+                Panel p = All(f).OfType<Panel>().First();
+                PictureBox box = All(f).OfType<PictureBox>().First();
+                Color[] entries = box.Image.Palette.Entries;
+                int i = Array.FindIndex(entries, e => e.ToArgb() == colour.ToArgb());
+                var flags = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+                typeof(Control).GetMethod("OnMouseMove", flags).Invoke(p, new object[] { new MouseEventArgs(MouseButtons.None, 0, i % 16 * 9 + 4, i / 16 * 9 + 4, 0) });
+                typeof(Control).GetMethod("OnClick", flags).Invoke(p, new object[] { EventArgs.Empty });
+                Answer(name);
+                All(f).OfType<Button>().First(b => b.Text == "&Finish").PerformClick();
+            });
+        }
+
+        [Fact]
+        public void SavesTheScreenshotWithADateStamp()
+        {
+            var c = new Canvas(Picture("png"));
+            Environment.SetEnvironmentVariable("UserProfile", Dir);
+            c.EditScreenCopy();
+            c.EditPaste();
+            c.FileSaveDateStamp();
+            string shot = Directory.GetFiles(Dir).Single(f => f.Contains("Screenshot"));
+            using (Bitmap b = new Bitmap(shot))
+                Assert.Equal(ImageFormat.Jpeg.Guid, b.RawFormat.Guid);
+            c.Window.Dispose();
+        }
+
+        [Fact]
+        public void SavesAWebPageShowingThePicture()
+        {
+            string file = Picture("png");
+            var c = new Canvas(file);
+            Answer();
+            // The page then opens in iexplore.exe, which this machine lacks.
+            Record.Exception(() => c.FileSaveasWebPage(".htm"));
+            string page = File.ReadAllText(Path.ChangeExtension(file, ".htm"));
+            Assert.Contains("<img src=\"" + Path.GetFileName(file) + "\"", page);
+            c.Window.Dispose();
+        }
+
+        static IEnumerable<Control> All(Control c)
+        {
+            foreach (Control k in c.Controls)
+            {
+                yield return k;
+                foreach (Control j in All(k))
+                    yield return j;
+            }
+        }
+
+        // Answers the next modal dialog once it shows.
+        static void Answer(Action<Form> act)
+        {
+            var t = new Timer { Interval = 50 };
+            t.Tick += delegate
+            {
+                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
+                if (f == null) return;
+                t.Dispose();
+                act(f);
+            };
+            t.Start();
+        }
+
+        // Fills the dialog's boxes, sliders or file name in order, then presses OK or Save.
+        static void Answer(params string[] values)
+        {
+            Answer(f =>
+            {
+                var rows = All(f).Where(c => c is TextBox || c is TrackBar || (c.GetType() == typeof(ComboBox) && ((ComboBox)c).DropDownStyle == ComboBoxStyle.DropDown)).ToList();
+                for (int i = 0; i < values.Length; i++)
+                    if (rows[i] is TrackBar) ((TrackBar)rows[i]).Value = int.Parse(values[i]); else rows[i].Text = values[i];
+                (All(f).OfType<Button>().FirstOrDefault(b => b.Text == "Save") ?? (Button)f.AcceptButton).PerformClick();
+            });
+        }
+    }
+}

@@ -1,0 +1,239 @@
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+using PdfSharp.Pdf;
+using PdfSharp.Pdf.Content;
+using PdfSharp.Pdf.Content.Objects;
+using PdfSharp.Pdf.IO;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class PdfTests
+    {
+        const string Outline = "Chapter|0\nSection|1\n";
+        const string Text = "Intro\nChapter One\nFirst body text.\nSection A\nSecond body.\n";
+        static readonly string Dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ralvetro-pdf")).FullName;
+        static frmChild1 child;
+
+        static string Temp(string name)
+        {
+            string path = Path.Combine(Dir, name);
+            System.IO.File.Delete(path);
+            return path;
+        }
+
+        // frmMain started as Main starts it (going on unregistered), its child on the Writing tab with Text
+        static frmMain Main()
+        {
+            var main = new frmMain("");
+            Run(main.Show, f => f.DialogResult = DialogResult.OK);
+            child = (frmChild1)main.ActiveMdiChild;
+            child.tab.SelectedTab = child.tabText;
+            child.textForm1.SetText(Text);
+            return main;
+        }
+
+        // Runs frmMain's method, answering the modal dialogs it opens in turn (those beyond the answers
+        // are cancelled); returns how many it opened
+        static int Run(frmMain main, string method, object[] args, params Action<Form>[] answers)
+        {
+            return Run(() => typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, args), answers);
+        }
+
+        static int Run(Action job, params Action<Form>[] answers)
+        {
+            int n = 0;
+            Form seen = null;
+            var timer = new System.Windows.Forms.Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
+                if (f == null || f == seen) return;
+                seen = f;
+                f.VisibleChanged += delegate { seen = null; };
+                if (n < answers.Length) answers[n](f); else f.DialogResult = DialogResult.Cancel;
+                n++;
+            };
+            timer.Start();
+            try { job(); }
+            catch (TargetInvocationException e) when (e.InnerException is Win32Exception) { } // no PDF viewer here to open the result
+            finally { timer.Stop(); }
+            return n;
+        }
+
+        static void Ok(Form f) { f.DialogResult = DialogResult.OK; }
+        static void Cancel(Form f) { f.DialogResult = DialogResult.Cancel; }
+
+        static Action<Form> Password(string text)
+        {
+            return f => { ((GetText)f).txt.Text = text; f.DialogResult = DialogResult.OK; };
+        }
+
+        // Types the path into a file dialog and presses Open or Save
+        static Action<Form> Choose(string path)
+        {
+            return f =>
+            {
+                f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+                Find(f, "Open", "Save").PerformClick();
+            };
+        }
+
+        // The first button under c with one of the texts
+        static Button Find(Control c, params string[] texts)
+        {
+            foreach (Control k in c.Controls)
+            {
+                Button b = k as Button;
+                if (b != null && texts.Contains(b.Text) || (b = Find(k, texts)) != null) return b;
+            }
+            return null;
+        }
+
+        static int Texts(PdfPage page)
+        {
+            return ContentReader.ReadContent(page).OfType<COperator>().Count(o => o.OpCode.Name == "Tj");
+        }
+
+        static int ImageWidth(PdfPage page)
+        {
+            var image = (PdfSharp.Pdf.Advanced.PdfReference)page.Resources.Elements.GetDictionary("/XObject").Elements.Values.First();
+            return ((PdfDictionary)image.Value).Elements.GetInteger("/Width");
+        }
+
+        static string MakePdf(string name, params double[] widths)
+        {
+            var doc = new PdfDocument();
+            foreach (double w in widths) doc.AddPage().Width = PdfSharp.Drawing.XUnit.FromPoint(w);
+            string path = Temp(name);
+            doc.Save(path);
+            return path;
+        }
+
+        [Fact]
+        public void SingleColumnPdfHasAPageAndBookmarkPerHeadingWithMarginsReadInAnyCulture()
+        {
+            var main = Main();
+            string path = Temp("single.pdf");
+            CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+            try
+            {
+                Assert.Equal(2, Run(main, "PDF4NETSingleColumn", new object[] { Outline },
+                    f => { var w = (PDFWizard)f; w.lm.Text = w.rm.Text = w.tm.Text = w.bm.Text = "1.5"; Find(f, "Finish").PerformClick(); },
+                    Choose(path)));
+            }
+            finally { Thread.CurrentThread.CurrentCulture = culture; }
+            PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
+            Assert.Equal(2, pdf.PageCount);
+            Assert.Equal("Chapter One", pdf.Outlines[0].Title);
+            Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
+            Assert.Equal(3, Texts(pdf.Pages[0])); // heading, body line, page number
+        }
+
+        [Fact]
+        public void SingleColumnPdfWithBothPasswordsOpensOnlyWithThem()
+        {
+            var main = Main();
+            string path = Temp("single-secure.pdf");
+            Run(main, "PDF4NETSingleColumn", new object[] { Outline },
+                f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Find(f, "Finish").PerformClick(); },
+                Choose(path));
+            Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
+            Assert.Equal(2, PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).PageCount);
+            Assert.Equal(2, PdfReader.Open(path, "writer", PdfDocumentOpenMode.Import).PageCount);
+        }
+
+        [Fact]
+        public void TwoColumnPdfWithPasswordsHasAPagePerHeadingAndOpensOnlyWithThem()
+        {
+            var main = Main();
+            string path = Temp("two.pdf");
+            Assert.Equal(6, Run(main, "PDF4NET", new object[] { Outline },
+                Password("reader"), Password("writer"), Cancel, Ok, Ok, Choose(path)));
+            Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
+            PdfDocument pdf = PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import);
+            Assert.Equal(3, pdf.PageCount);
+            Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
+        }
+
+        [Fact]
+        public void PdfFromTheViewTakesTheImageTabAndSkipsATabWithoutOne()
+        {
+            var main = Main();
+            Assert.Equal(0, Run(main, "PDFImage", null));
+            string png = Temp("view.png"), path = Temp("view.pdf");
+            using (var bmp = new Bitmap(40, 30)) bmp.Save(png);
+            child.imageForm1.FileOpen(png);
+            child.tab.SelectedTab = child.tabImage;
+            Run(main, "PDFImage", null, Cancel, Cancel, Choose(path));
+            Assert.Equal(40, ImageWidth(PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0]));
+        }
+
+        [Fact]
+        public void PrintOnTheImageTabWritesAPdfOfThePageSizeWithThePictureAtItsLeftAndTop()
+        {
+            var main = Main();
+            string png = Temp("print.png"), path = Temp("print.pdf");
+            using (var bmp = new Bitmap(60, 30)) bmp.Save(png);
+            child.imageForm1.FileOpen(png);
+            child.tab.SelectedTab = child.tabImage;
+            Run(main, "Print_Image", null, Choose(path), f =>
+            {
+                var w = (PageSizeWizard)f;
+                w.A5.Checked = w.KeepBoth.Checked = true;
+                w.ImageLeft.Text = "1";
+                w.ImageTop.Text = "2";
+                w.ImageWidth.Text = w.ImageHeight.Text = "3";
+                w.ImageAngle.Text = "0";
+                Ok(f);
+            });
+            PdfPage page = PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0];
+            Assert.Equal(new[] { 420.0, 595 }, new[] { Math.Round(page.Width.Point), Math.Round(page.Height.Point) });
+            var ops = ContentReader.ReadContent(page).OfType<COperator>().ToList();
+            // the image's matrix: 3 x 1.5 inches, 1 inch from the left, 2 inches from the top
+            Assert.Equal("216 0 0 108 72 343", string.Join(" ", ops[ops.FindIndex(o => o.OpCode.Name == "Do") - 1].Operands.Select(o => o.ToString())));
+        }
+
+        [Fact]
+        public void PdfFromAnImageFileWithPasswordsHoldsThePicture()
+        {
+            var main = Main();
+            string png = Temp("file.png"), path = Temp("file.pdf");
+            using (var bmp = new Bitmap(50, 20)) bmp.Save(png);
+            Run(main, "PDFImages", null, Choose(png), Password("reader"), Password("writer"), Cancel, Choose(path));
+            Assert.Equal(50, ImageWidth(PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).Pages[0]));
+        }
+
+        [Fact]
+        public void SpliceJoinsTheBeginningAndEndingPdfsInOrder()
+        {
+            var main = Main();
+            string first = MakePdf("first.pdf", 300), last = MakePdf("last.pdf", 400, 500), path = Temp("spliced.pdf");
+            Run(main, "ToolPDFSplice", null, Choose(first), Choose(last), Choose(path));
+            PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
+            Assert.Equal(new[] { 300.0, 400, 500 }, pdf.Pages.Cast<PdfPage>().Select(p => Math.Round(p.Width.Point)));
+        }
+
+        [Fact]
+        public void SplitWritesEachPageToAFileOfItsOwn()
+        {
+            var main = Main();
+            string src = MakePdf("whole.pdf", 300, 400), path = Temp("part.pdf");
+            Run(main, "ToolPDFSplit", null, Choose(src), Choose(path));
+            for (int i = 1; i <= 2; i++)
+            {
+                PdfDocument part = PdfReader.Open(Path.Combine(Dir, "part_" + i + ".pdf"), PdfDocumentOpenMode.Import);
+                Assert.Equal(1, part.PageCount);
+                Assert.Equal(200 + 100 * i, Math.Round(part.Pages[0].Width.Point));
+            }
+        }
+    }
+}

@@ -1,0 +1,258 @@
+using System;
+using System.Collections;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using ActiproSoftware.SyntaxEditor;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    // TextForm hosted in a shown form, driven through the public methods frmMain and frmChild1 call.
+    public class TextFormTests : IDisposable
+    {
+        static readonly string NL = Environment.NewLine;
+        readonly Form host = new Form();
+        readonly TextForm text = new TextForm();
+        readonly string dir = Path.Combine(Path.GetTempPath(), "ralvetro-text-" + Guid.NewGuid().ToString("N"));
+
+        public TextFormTests()
+        {
+            Directory.CreateDirectory(dir);
+            text.Dock = DockStyle.Fill;
+            host.Controls.Add(text);
+            host.Show();
+        }
+
+        public void Dispose()
+        {
+            host.Dispose();
+            Directory.Delete(dir, true);
+        }
+
+        string Write(string name, string content)
+        {
+            string path = Path.Combine(dir, name);
+            File.WriteAllText(path, content);
+            return path;
+        }
+
+        static string Language(string name) { return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Languages", name); }
+
+        SyntaxEditor Editor { get { return (SyntaxEditor)typeof(TextForm).GetField("editor", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(text); } }
+
+        // Runs act on the next modal dialog, from the dialog's own message loop.
+        static void OnDialog(Action<Form> act)
+        {
+            Timer timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
+                if (dialog == null || !dialog.Visible) return;
+                timer.Stop();
+                act(dialog);
+            };
+            timer.Start();
+        }
+
+        static void Cancel(Form dialog) { ((Button)dialog.CancelButton).PerformClick(); }
+
+        static Action<Form> SaveAs(string path) { return dialog => { dialog.ActiveControl.Text = path; ((Button)dialog.AcceptButton).PerformClick(); }; }
+
+        string Rtf() { return text.GetRTF(0, text.GetText().Length, Editor.Font); }
+
+        [Fact]
+        public void OpensEditsAndSavesAFile()
+        {
+            string a = Write("a.cs", "int a;\r\nint b;\r\n");
+            text.FileOpen(a);
+            Assert.EndsWith("a.cs    lines: 3    words: 4    characters: 14", text.GetFileInfo());
+            text.InsertText("// x\r\n");
+            text.FileSaveNoDialog(text.GetFilename());
+            Assert.Equal("// x" + NL + "int a;" + NL + "int b;" + NL, File.ReadAllText(a));
+
+            string b = Path.Combine(dir, "b.txt");
+            OnDialog(SaveAs(b));
+            text.FileSaveAs(text.GetFilename());
+            Assert.Equal(b, text.GetFilename());
+            Assert.Equal(File.ReadAllText(a), File.ReadAllText(b));
+        }
+
+        [Fact]
+        public void SavingANewDocumentRecordsItsNameAndACancelKeepsItUnsaved()
+        {
+            text.SetText("new text");
+            OnDialog(Cancel);
+            text.FileSave("");
+            Assert.True(text.GetDirty());
+            Assert.Equal("", text.GetFilename());
+
+            string c = Path.Combine(dir, "c.txt");
+            OnDialog(SaveAs(c));
+            text.FileSave("");
+            Assert.False(text.GetDirty());
+            Assert.Equal(c, text.GetFilename());
+            Assert.Equal("new text", File.ReadAllText(c));
+        }
+
+        [Fact]
+        public void UnsavedChangesAreReportedForTheClosePrompt()
+        {
+            text.FileOpen(Write("d.txt", "saved"));
+            Assert.False(text.GetDirty());
+            text.InsertText("edited ");
+            Assert.True(text.GetDirty());
+            OnDialog(Cancel);
+            text.FileSaveAs("");
+            Assert.True(text.GetDirty());
+            text.FileSaveNoDialog(text.GetFilename());
+            Assert.False(text.GetDirty());
+        }
+
+        [Fact]
+        public void EditCommandsWorkOnTheSelection()
+        {
+            text.SetText("alpha beta");
+            text.EditSelectAll();
+            text.EditCopy();
+            text.EditClear();
+            Assert.Equal("", text.GetText());
+            text.EditPaste();
+            text.EditPaste();
+            Assert.Equal("alpha betaalpha beta", text.GetText());
+            text.EditSelectAll();
+            text.EditCut();
+            Assert.Equal("", text.GetText());
+            text.EditUndo();
+            text.EditUndo();
+            Assert.Equal("alpha beta", text.GetText());
+        }
+
+        [Fact]
+        public void FindsReplacesAndGoesToALine()
+        {
+            text.SetText("one two\r\ntwo three\r\nfour");
+            text.EditFindNext();
+            RichTextBox box = (RichTextBox)Editor.Controls[0];
+            foreach (char c in "tw")
+                typeof(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(box, new object[] { new KeyPressEventArgs(c) });
+            text.EditFindNext();
+            text.EditFindPrevious();
+            text.InsertText("2");
+            Assert.Equal("one 2o" + NL + "two three" + NL + "four", text.GetText());
+
+            text.EditFind();
+            FindReplaceForm find = Application.OpenForms.OfType<FindReplaceForm>().Single();
+            TextBox[] boxes = find.Controls.OfType<TextBox>().ToArray();
+            boxes[0].Text = "TWO";
+            boxes[1].Text = "2";
+            find.Controls.OfType<Button>().Single(b => b.Text == "Replace &All").PerformClick();
+            find.Close();
+            Assert.Equal("one 2o" + NL + "2 three" + NL + "four", text.GetText());
+
+            OnDialog(dialog => { dialog.Controls.OfType<NumericUpDown>().Single().Value = 3; ((Button)dialog.AcceptButton).PerformClick(); });
+            text.EditGoto();
+            text.InsertText(">");
+            Assert.EndsWith(NL + ">four", text.GetText());
+        }
+
+        [Fact]
+        public void BookmarksAreToggledVisitedAndCleared()
+        {
+            text.SetText("a\r\nb\r\nc\r\nd");
+            Editor.Caret.Offset = 2;
+            text.BookmarksToggle();
+            Editor.Caret.Offset = 6;
+            text.BookmarksToggle();
+            Editor.Caret.Offset = 4;
+            text.BookmarksNext();
+            text.InsertText("1");
+            text.BookmarksPrevious();
+            text.InsertText("2");
+            text.BookmarksToggle();
+            text.BookmarksNext();
+            text.InsertText("3");
+            text.BookmarksClear();
+            Editor.Caret.Offset = 0;
+            text.BookmarksNext();
+            text.InsertText("4");
+            Assert.Equal("4a" + NL + "2b" + NL + "c" + NL + "31d", text.GetText());
+        }
+
+        [Fact]
+        public void HighlightsByLanguageAndByTheLanguageEditorsWords()
+        {
+            text.OpenLanguageFile(Language("CS.xml"));
+            text.SetText("int x; // note");
+            Assert.Contains(@"\red0\green0\blue255;\red0\green128\blue0;", Rtf());
+            Assert.Contains(@"{\cf1 int} x; {\cf2 // note}", Rtf());
+
+            // What frmMain.13.cs writes to TXT.xml from the language dialog: group 1 red and bold.
+            string t = File.ReadAllText(Language("TXTTemplate.xml"));
+            for (int i = 13; i >= 1; i--)
+                t = t.Replace("--w" + i, i == 1 ? "editor Ralvetro" : "").Replace("--f" + i, "Red").Replace("--b" + i, "0")
+                    .Replace("--l" + i, "True").Replace("--i" + i, "False").Replace("--u" + i, "False");
+            text.OpenLanguageFile(Write("TXT.xml", t));
+            text.SetText("The EDITOR of ralvetro.");
+            Assert.Contains(@"The {\cf1\b EDITOR} of {\cf1\b ralvetro}.", Rtf());
+
+            text.NaturalLanguage();
+            text.SetText("{A}Heading\r\nbody");
+            Assert.Contains(@"{\cf1\b \{A\}Heading}\par", Rtf());
+        }
+
+        [Fact]
+        public void CaseCorrectionFollowsTheLanguagesWords()
+        {
+            text.OpenLanguageFile(Language("SQL.xml"));
+            text.SetText("select name from t where x = 'from'");
+            text.CaseCorrect(true);
+            Assert.Equal("SELECT name FROM t WHERE x = 'from'", text.GetText());
+        }
+
+        [Fact]
+        public void InsertsTextSnippetsAndPictures()
+        {
+            text.InsertText("{A}");
+            text.AppendText("Heading\r\n");
+            text.InsertFile(Write("snippet.txt", "snippet body\r\n"));
+            text.LoadFiles(new ArrayList { @"C:\pictures\pic.jpg" });
+            Assert.Equal("{A}Heading" + NL + "snippet body" + NL + "{A}pic." + NL + @"<AIT>C:\pictures\pic.jpg</AIT>" + NL + NL, text.GetText());
+        }
+
+        [Fact]
+        public void ExportsAWebPageAndRichText()
+        {
+            text.FileOpen(Write("page.cs", "int x;"));
+            text.OpenLanguageFile(Language("CS.xml"));
+            OnDialog(dialog => ((Button)dialog.AcceptButton).PerformClick());
+            text.FileSaveasWebPage("aspx");
+            Assert.Contains("<span style=\"color: Blue; \">int</span> x;", File.ReadAllText(Path.Combine(dir, "page.cs.aspx")));
+            Assert.Equal("int x;", text.GetText());
+
+            string rtf = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "export.rtf");
+            try { text.FileSaveasRichTextFile(); }
+            catch (System.ComponentModel.Win32Exception) { } // no desktop opener for .rtf here
+            Assert.Contains(@"{\cf1 int} x;", File.ReadAllText(rtf));
+            File.Delete(rtf);
+        }
+
+        [Fact]
+        public void PrintPreviewShowsTheDocument()
+        {
+            PrintPreviewDialog preview = null;
+            Timer timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
+                if (dialog is PrintPreviewDialog) preview = (PrintPreviewDialog)dialog;
+                if (dialog != null) dialog.Close();
+            };
+            timer.Start();
+            text.FilePrintPreview();
+            timer.Stop();
+            Assert.Same(Editor.PrintSettings.PrintDocument, preview.Document);
+        }
+    }
+}
