@@ -1,6 +1,5 @@
 // Stand-in for MindFusion.FlowChartX: the FlowChart control holding, painting, editing, printing and saving the diagram.
 using System;
-using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Drawing2D;
 using System.Drawing.Printing;
@@ -194,7 +193,7 @@ namespace MindFusion.FlowChartX
 
 		public Group CreateGroup(Node main)
 		{
-			var g = new Group { fc = this, MainObject = main };
+			var g = new Group { MainObject = main };
 			main.SubordinateGroup = g;
 			Groups.Add(g);
 			return g;

@@ -44,13 +44,14 @@ namespace MindFusion.FlowChartX
 			else if (downObj != null) ActiveObject = downObj;
 			if (e.Button != MouseButtons.Left) return;
 			var node = downObj as Node;
-			if (node != null && node.Selected && !node.Locked)
+			bool link = Behavior == EBehavior.CreateArrow || (Behavior == EBehavior.FlowChart || Behavior == EBehavior.TableRelations) && node != null && !node.Selected;
+			if (node != null && link) drag = Drag.Arrow;
+			else if (node != null && !node.Locked)
 			{
 				RectangleF r = node.BoundingRect;
 				float h = Handle();
 				drag = Math.Abs(downPt.X - r.Right) < h && Math.Abs(downPt.Y - r.Bottom) < h ? Drag.Resize : Drag.Move;
 			}
-			else if (node != null) drag = Behavior == EBehavior.Modify ? Drag.Move : Drag.Arrow;
 			else if (downObj == null)
 				drag = Behavior == EBehavior.Modify || Behavior == EBehavior.CreateArrow ? Drag.Rubber : Drag.Create;
 			if (drag == Drag.Rubber || drag == Drag.Create) Selection.Clear();
@@ -133,7 +134,33 @@ namespace MindFusion.FlowChartX
 		protected override void OnMouseDoubleClick(MouseEventArgs e)
 		{
 			base.OnMouseDoubleClick(e);
-			if (HitTest(ToDoc(e.Location)) is Table) { downObj = HitTest(ToDoc(e.Location)); TableEvent(true, e.Button); }
+			ChartObject o = HitTest(ToDoc(e.Location));
+			if (o is Table) { downObj = o; TableEvent(true, e.Button); }
+			else if (o is Box && AllowInplaceEdit && e.Button == MouseButtons.Left) EditText((Box)o);
+		}
+
+		// In-place editing of a box's text: Enter or leaving the editor keeps the text, Escape drops it, Shift+Enter starts a new line.
+		void EditText(Box b)
+		{
+			RectangleF r = b.BoundingRect;
+			PointF[] p = { r.Location, new PointF(r.Right, r.Bottom) };
+			View(zoom, AutoScrollPosition, 96).TransformPoints(p);
+			var t = new TextBox { Multiline = true, Text = b.Text, Font = InplaceEditFont ?? Font, Bounds = Rectangle.FromLTRB((int)p[0].X, (int)p[0].Y, (int)p[1].X, (int)p[1].Y) };
+			Action<bool> end = keep =>
+			{
+				if (t.Parent == null) return;
+				if (keep) { b.Text = t.Text; Modified(); }
+				Controls.Remove(t);
+				Focus();
+			};
+			t.KeyDown += (s, k) =>
+			{
+				if (k.KeyCode == Keys.Escape || k.KeyCode == Keys.Enter && !k.Shift) { k.SuppressKeyPress = true; end(k.KeyCode == Keys.Enter); }
+			};
+			t.Leave += (s, k) => end(true);
+			Controls.Add(t);
+			t.SelectAll();
+			t.Focus();
 		}
 
 		void TableEvent(bool dbl, MouseButtons button)

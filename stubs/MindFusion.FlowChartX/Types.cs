@@ -29,7 +29,7 @@ namespace MindFusion.FlowChartX
 	public enum EShadowsStyle { ssOneLevel }
 	public enum ETableLinkStyle { tlsRows }
 	public enum ETableStyle { tsRectangle }
-	public enum EMultiSelStyle { msNone, msSelectionRect, msSelectionDash }
+	public enum EMultiSelStyle { }
 
 	public abstract class Brush
 	{

@@ -1,4 +1,7 @@
-// Stand-in for MindFusion.FlowChartX: saving and loading the diagram as plain XML (format in the stubs README).
+// Stand-in for MindFusion.FlowChartX: saving and loading the diagram as plain XML.
+// <FlowChart DocExtents="x,y,w,h" MeasureUnit="Pixel" BackColor="AARRGGBB"> holds, in z-order, <Box>, <Table> (<Column Style Width/>, <Row><Cell>text</Cell></Row>)
+// and <Arrow Origin Destination> (indexes of earlier elements), then <Group Main="i" Attached="i j"/>. Other attributes are optional;
+// colours are ARGB hex, numbers invariant, enums by name, pictures base64 PNG, brushes "S color" or "G color1 color2 angle".
 using System;
 using System.Drawing;
 using System.Drawing.Drawing2D;
@@ -63,7 +66,7 @@ namespace MindFusion.FlowChartX
 			a("Shadow", Ns(o.ShadowOffsetX, o.ShadowOffsetY)); a("PenWidth", N(o.PenWidth)); a("PenDash", o.PenDashStyle);
 			a("Font", o.Font.Name + "," + N(o.Font.Size) + "," + (int)o.Font.Style + "," + (int)o.Font.Unit);
 			if (o.Brush != null) a("Brush", Br(o.Brush));
-			if (o.Pen != null) a("Pen", Col(o.Pen.Color) + " " + N(o.Pen.Width) + " " + o.Pen.DashStyle + (o.Pen.Brush != null ? " " + Br(o.Pen.Brush) : ""));
+			if (o.pen != null) a("Pen", Col(o.pen.Color) + " " + N(o.pen.Width) + " " + o.pen.DashStyle + (o.pen.Brush != null ? " " + Br(o.pen.Brush) : ""));
 			if (o.AnchorPattern != null)
 				a("Anchors", string.Join(";", o.AnchorPattern.Points.Select(p => Ns(p.X, p.Y) + "," + p.AllowIncoming + "," + p.AllowOutgoing + "," + p.MarkStyle + "," + Col(p.Color))));
 			if (o.IgnoreLayout) a("IgnoreLayout", "true");
@@ -150,8 +153,8 @@ namespace MindFusion.FlowChartX
 		{
 			XElement root = XElement.Load(fileName);
 			ClearAll();
-			float[] d = Fs(S(root, "DocExtents", "0,0,210,297"));
-			measureUnit = E(root, "MeasureUnit", GraphicsUnit.Millimeter);
+			float[] d = Fs(S(root, "DocExtents", Ns(docExtents.X, docExtents.Y, docExtents.Width, docExtents.Height)));
+			measureUnit = E(root, "MeasureUnit", measureUnit);
 			DocExtents = new RectangleF(d[0], d[1], d[2], d[3]);
 			BackColor = C(root, "BackColor", BackColor);
 			if (root.Attribute("Picture") != null) { BackgroundImage = Img(S(root, "Picture", "")); BkgrImagePos = E(root, "PicturePos", EImagePos.DIP_CenterCenter); }

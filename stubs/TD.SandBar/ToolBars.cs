@@ -118,7 +118,7 @@ namespace TD.SandBar
 	{
 		private Form ownerForm;
 
-		public MenuBar() : base(new MenuStrip())
+		public MenuBar() : base(new MenuStrip { LayoutStyle = ToolStripLayoutStyle.Flow })
 		{
 		}
 

@@ -27,26 +27,30 @@ Module Ui
         Return dir & "\" & name
     End Function
 
-    ' Runs answer on the next modal form that shows: a dialog, a file dialog or a message box.
-    Sub OnDialog(ByVal answer As Action(Of Form))
+    ' Runs answer on the newest modal form (a dialog, a file dialog or a message box) until it returns True.
+    Sub OnDialog(ByVal answer As Func(Of Form, Boolean))
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               For Each f As Form In New ArrayList(Application.OpenForms)
-                                   If f.Modal Then
-                                       t.Dispose()
-                                       answer(f)
-                                       Return
-                                   End If
-                               Next
+                               Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(o) o.Modal)
+                               If f IsNot Nothing AndAlso answer(f) Then t.Dispose()
                            End Sub
         t.Start()
     End Sub
 
+    ' Types the file name into the next file dialog and presses Save or Open; a message box on the way gets OK.
     Sub OnFileDialog(ByVal file As String)
-        OnDialog(Sub(f)
-                     Find(Of ComboBox)(f, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        ' Mono's file dialog opens on the desktop folder and stops on a message when it is missing.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        OnDialog(Function(f)
+                     Dim name As ComboBox = Find(Of ComboBox)(f, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                     If name Is Nothing Then
+                         Click(f, "OK")
+                         Return False
+                     End If
+                     name.Text = file
                      Click(f, If(Find(Of Button)(f, Function(b) b.Text = "Save") Is Nothing, "Open", "Save"))
-                 End Sub)
+                     Return True
+                 End Function)
     End Sub
 
     Sub Click(ByVal c As Control, ByVal text As String)

@@ -16,6 +16,9 @@ namespace Ralvetro.Tests
     {
         static readonly string Dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ralvetro-flash")).FullName;
 
+        // Mono's file dialog starts in the Desktop folder and stops on a message box where there is none
+        static FlashTests() { Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)); }
+
         // frmMain started as Main starts it, with its first child on the given tab
         static frmMain Main(Func<frmChild1, TabPage> tab)
         {

@@ -1,14 +1,11 @@
-using System;
 using System.ComponentModel;
 using System.Drawing;
 using TD.SandBar;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// The drop-down of a ColorMenu: each ColorMenuItem is shown as a swatch of its colour, named
-	/// by its tooltip.
-	/// </summary>
+	// The drop-down of a ColorMenu: each ColorMenuItem is shown as a swatch of its colour, named by
+	// its tooltip.
 	public class ColorMenuPopup : PopupMenu
 	{
 		public ColorMenuPopup(ColorMenu menu, IPopupMenuHost host) : base(menu, host)

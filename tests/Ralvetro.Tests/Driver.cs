@@ -1,0 +1,80 @@
+using System;
+using System.ComponentModel;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+
+namespace Ralvetro.Tests
+{
+    // Drives the program as a user does: starts frmMain as Main does and answers the modal dialogs a
+    // command opens.
+    static class Driver
+    {
+        // frmMain shown, the licence dialog (no FullLicense.txt here) answered with the given answer
+        public static frmMain Start(string file = "", Action<Form> licence = null)
+        {
+            var main = new frmMain(file);
+            Run(main.Show, licence ?? Ok);
+            return main;
+        }
+
+        public static frmChild1 Child(frmMain main)
+        {
+            return (frmChild1)main.ActiveMdiChild;
+        }
+
+        // Runs frmMain's handler or method by name
+        public static int Run(frmMain main, string method, params Action<Form>[] answers)
+        {
+            MethodInfo m = typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance);
+            object[] args = m.GetParameters().Length == 2 ? new object[] { null, EventArgs.Empty } : new object[0];
+            return Run(() => m.Invoke(main, args), answers);
+        }
+
+        // Runs the job, answering the modal dialogs it opens in turn (those beyond the answers are
+        // cancelled); returns how many it opened
+        public static int Run(Action job, params Action<Form>[] answers)
+        {
+            int n = 0;
+            Form seen = null;
+            var timer = new Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
+                if (f == null || f == seen) return;
+                seen = f;
+                f.VisibleChanged += delegate { seen = null; };
+                if (n < answers.Length) answers[n](f); else f.DialogResult = DialogResult.Cancel;
+                n++;
+            };
+            timer.Start();
+            try { job(); }
+            catch (TargetInvocationException e) when (e.InnerException is Win32Exception) { } // no desktop opener here
+            finally { timer.Stop(); }
+            return n;
+        }
+
+        public static void Ok(Form f) { f.DialogResult = DialogResult.OK; }
+
+        // Types the path into a file dialog and presses Open or Save
+        public static Action<Form> Choose(string path)
+        {
+            return f =>
+            {
+                f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+                Find(f, "Open", "Save").PerformClick();
+            };
+        }
+
+        // The first button under c with one of the texts
+        public static Button Find(Control c, params string[] texts)
+        {
+            foreach (Control k in c.Controls)
+            {
+                Button b = k as Button;
+                if (b != null && texts.Contains(b.Text) || (b = Find(k, texts)) != null) return b;
+            }
+            return null;
+        }
+    }
+}
