@@ -3,6 +3,8 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# Mono's file dialogs open on ~/Desktop and stop on a message box where it is missing.
+mkdir -p ~/Desktop
 dotnet build Ralvetro.slnx -nologo -v q || exit 1
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &

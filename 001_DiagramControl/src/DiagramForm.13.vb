@@ -578,7 +578,7 @@ Partial Public Class DiagramForm
 						sCurrentFile = sfd.FileName
 						' Keeps everything before the last backslash: C:\Work\plan.emd gives
 						' C:\Work. The dialog returns a full path, so a backslash is present.
-						sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\"))
+						sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(IO.Path.DirectorySeparatorChar))
 					End If
 				End If
 
@@ -595,7 +595,7 @@ Partial Public Class DiagramForm
 					sCurrentFile = sfd.FileName
 					' Keeping ofd in step makes later exports and print preview use the new name.
 					ofd.FileName = sfd.FileName
-					sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\"))
+					sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(IO.Path.DirectorySeparatorChar))
 				End If
 
 			Case "JPG"

@@ -31,7 +31,7 @@ Partial Public Class DiagramForm
         Me.sCurrentFile = sFileName
         ' The path keeps everything before the last backslash. A name with no backslash makes
         ' LastIndexOf return -1, and Substring then throws.
-        Me.sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\"))
+        Me.sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(IO.Path.DirectorySeparatorChar))
         Me.fcx.Select()
     End Sub
 

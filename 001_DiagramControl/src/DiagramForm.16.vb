@@ -761,7 +761,7 @@ Partial Public Class DiagramForm
 					bx = fcx.Selection.Objects.Item(iCount)
 					' For example, C:\movies\intro.swf leaves intro.swf after the folder part is
 					' removed.
-					sFileName = ofd.FileName.Substring(0, (ofd.FileName.LastIndexOf("\") + 1))
+					sFileName = ofd.FileName.Substring(0, (ofd.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1))
 					sFileName = ofd.FileName.Replace(sFileName, "")
 					MsgBox(sFileName + " added at " + bx.BoundingRect.X.ToString + "," + bx.BoundingRect.Y.ToString + " and dimensions " + bx.BoundingRect.Width.ToString + "x" + bx.BoundingRect.Height.ToString + ".")
 					CType(bx, ChartObject).Tag = sFileName

@@ -58,7 +58,7 @@ Partial Public Class DiagramForm
             Dim sName
             ' Strips the folder so the tag keeps only the file name, e.g. "C:\pics\cat.gif"
             ' becomes "cat.gif".
-            sName = sDoc.Substring(0, sDoc.LastIndexOf("\") + 1)
+            sName = sDoc.Substring(0, sDoc.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
             sName = sDoc.Replace(sName, "")
             obBox.Tag = sName
             obBox.Style = EBoxStyle.bsRect

@@ -201,7 +201,7 @@ Partial Public Class DiagramForm
                                     Dim sDocName As String
                                     ' Keeps only the file name without its folder, e.g.
                                     ' "C:\docs\a.txt" becomes "a.txt".
-                                    sDocName = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\") + 1)
+                                    sDocName = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                                     sDocName = ofd.FileName.Replace(sDocName, "")
                                     .Tag = sDocName
                                 End If

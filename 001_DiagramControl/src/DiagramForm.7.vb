@@ -485,7 +485,7 @@ Partial Public Class DiagramForm
                     ' The directory is everything before the last backslash. For example,
                     ' "C:\Work\a.emd" gives "C:\Work". A name with no backslash makes LastIndexOf
                     ' return -1, and Substring then throws.
-                    sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\"))
+                    sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 End If
             End If
 
@@ -505,7 +505,7 @@ Partial Public Class DiagramForm
             fcx.SaveToFile(sfd.FileName, True)
             sCurrentFile = sfd.FileName
             ofd.FileName = sfd.FileName
-            sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\"))
+            sCurrentPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf(IO.Path.DirectorySeparatorChar))
         End If
 
     End Sub

@@ -87,7 +87,7 @@ Partial Public Class DiagramForm
 
             ' The directory part is stripped, so the page refers to the picture by name only.
             ' C:\out\chart.jpg becomes chart.jpg, and the picture must stay in the page's folder.
-            Dim sBackgroundName As Object = sFileName.Replace(sFileName.Substring(0, sFileName.LastIndexOf("\") + 1), "").Replace("aspx", "jpg")
+            Dim sBackgroundName As Object = sFileName.Replace(sFileName.Substring(0, sFileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1), "").Replace("aspx", "jpg")
             sHTML = ""
             sHTML = sHTML & "<html>" & vbCrLf
 

@@ -56,7 +56,7 @@ Partial Public Class DiagramForm
             mybitmap.Save(sImageFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
             ' Strips everything up to the last backslash, so "C:\site\page.jpg" becomes "page.jpg"
             ' and the page refers to the picture relative to itself.
-            Dim sBackground As String = sImageFileName.Replace(sImageFileName.Substring(0, sImageFileName.LastIndexOf("\") + 1), "").Replace("aspx", "jpg")
+            Dim sBackground As String = sImageFileName.Replace(sImageFileName.Substring(0, sImageFileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1), "").Replace("aspx", "jpg")
             'Create HTML File
             sVal3 = Me.XMLFilemaker.Text
             ' The page starts with the text of XMLFilemaker. Any "'*** Custom Columns" and "'***

@@ -41,7 +41,7 @@ Public Class WallpaperForm
         Dim key As RegistryKey
 
         '  Open the "Desktop" key in the "Control Panel" of the current user.
-        key = Registry.CurrentUser.OpenSubKey("Control Panel\Desktop", True)
+        key = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
 
 
         'Set the value of the Wallpaper

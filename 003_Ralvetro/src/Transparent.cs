@@ -231,7 +231,7 @@ namespace Ralvetro
 				Icon ico = null;
 				System.IO.FileStream fs = System.IO.File.Create(sIcoName);
 				Bitmap b = (Bitmap)_gifImage;
-				ico = Icon.FromHandle(b.GetHicon());
+				ico = Icon.FromHandle(new Bitmap(b).GetHicon());
 				ico.Save(fs);
 				fs.Close();
 				_gifImage.Dispose();

@@ -1,4 +1,4 @@
-// Stand-in for ActiproSoftware.SyntaxEditor: languages (styles, lexical states, pattern groups) read from the plain XML format of README.md.
+// Stand-in for ActiproSoftware.SyntaxEditor: languages (styles, lexical states, pattern groups), read from its own plain XML format (see LoadFromXml).
 using System;
 using System.Collections.Generic;
 using System.Drawing;

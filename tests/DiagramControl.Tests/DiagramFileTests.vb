@@ -1,3 +1,4 @@
+Imports System.IO
 Imports DiagramControl
 Imports MindFusion.FlowChartX
 
@@ -19,5 +20,90 @@ Public Class DiagramFileTests
         Assert.Same(boxes(1), a.Destination)
         Assert.Equal({"Choice 1", "Choice 2"}, boxes.Select(Function(b) b.Text))
         Assert.Equal(Chart(d).Objects.OfType(Of Box)().Last().BoundingRect, boxes(1).BoundingRect)
+    End Sub
+
+    <Fact>
+    Public Sub TextOutlineImportMakesTablesWithOneRowPerLine()
+        Dim file As String = TempFile("outline.txt")
+        IO.File.WriteAllText(file, "Customer" & vbLf & vbTab & "Name" & vbLf & vbTab & "Address" & vbLf & "Order" & vbLf & vbTab & "Date" & vbLf)
+        Dim d As DiagramForm = NewDiagram()
+        OnFileDialog(file)
+        d.Command("OpenText")
+        Dim t = Chart(d).Tables
+        Assert.Equal({"Customer", "Order"}, t.Select(Function(x) x.Caption))
+        Assert.Equal({2, 1}, t.Select(Function(x) x.RowsCount))
+        Assert.Equal("Address", t(0)(1, 1).Text.Trim())
+    End Sub
+
+    <Fact>
+    Public Sub XmlImportMakesABoxPerNodeLinkedToItsParent()
+        Dim file As String = TempFile("doc.xml")
+        IO.File.WriteAllText(file, "<root><item>text</item></root>")
+        Dim d As DiagramForm = NewDiagram()
+        OnFileDialog(file)
+        d.Command("OpenXML")
+        Dim boxes = Chart(d).Objects.OfType(Of Box)().ToList()
+        Assert.Equal({"root", "item", "text"}, boxes.Select(Function(b) b.Text))
+        Assert.Equal({boxes(0), boxes(1)}, Chart(d).Objects.OfType(Of Arrow)().Select(Function(a) a.Origin))
+    End Sub
+
+    <Fact>
+    Public Sub ImageExportsWriteTheDiagramPicture()
+        Dim d As DiagramForm = NewDiagram()
+        d.Command("ShapeStepRectangle")
+        For Each format As String In {"JPG", "GIF", "BMP"}
+            Dim file As String = TempFile("d." & format)
+            OnFileDialog(file)
+            d.Command(format)
+            Using img As Image = Image.FromFile(file)
+                Assert.True(img.Width > 0)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub WebPageExportWritesOneElementPerTaggedBox()
+        Dim d As DiagramForm = NewDiagram()
+        d.Command("ShapeStepRectangle")
+        Chart(d).Selection.AddObject(Chart(d).Objects(0))
+        d.AddShape(0, "TextBox", 0, 0, -1)
+        Chart(d).Selection.Clear()
+        Chart(d).Selection.AddObject(Chart(d).Objects(1))
+        d.AddShape(0, "Button", 0, 0, -1)
+        Dim file As String = TempFile("page.htm")
+        OnFileDialog(file)
+        Try
+            d.FileSaveasWebPage()
+        Catch ex As ComponentModel.Win32Exception
+            ' The page is written before it is shown; this machine has no browser to show it.
+        End Try
+        Dim html As String = IO.File.ReadAllText(file)
+        Assert.Equal(1, html.Split({"<input type=""text"""}, StringSplitOptions.None).Length - 1)
+        Assert.Contains("ID=""Step 1""", html)
+    End Sub
+
+    <Fact>
+    Public Sub AspxExportWritesServerControlsForTaggedBoxes()
+        Dim d As DiagramForm = NewDiagram()
+        d.Command("ShapeStepRectangle")
+        Chart(d).Selection.AddObject(Chart(d).Objects(1))
+        d.AddShape(0, "Label", 0, 0, -1)
+        Dim file As String = TempFile("page.aspx")
+        OnFileDialog(file)
+        d.FileSaveasASPNET()
+        Assert.Contains(">Step 2</asp:Label>", IO.File.ReadAllText(file))
+        Assert.True(IO.File.Exists(file.Replace(".aspx", ".jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub DirectXExportWritesAMeshPerBox()
+        Dim d As DiagramForm = NewDiagram()
+        d.Command("ShapeStepRectangle")
+        Dim file As String = TempFile("Model.x")
+        OnFileDialog(file)
+        d.Command("Model")
+        Dim x As String = IO.File.ReadAllText(file)
+        Assert.StartsWith("xof ", x)
+        Assert.Equal(2, x.Split({"Mesh CubeMesh"}, StringSplitOptions.None).Length - 1)
     End Sub
 End Class

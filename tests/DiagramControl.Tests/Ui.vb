@@ -1,7 +1,11 @@
 ' Test helpers: a DiagramForm shown as frmChild1 shows it, its charts, and answers to the modal dialogs that its jobs open.
 Imports System.IO
+Imports System.Reflection
 Imports DiagramControl
 Imports MindFusion.FlowChartX
+
+' Windows Forms and the drawing library run on one thread here.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Module Ui
     Function NewDiagram() As DiagramForm
@@ -20,11 +24,21 @@ Module Ui
         Return d.Controls.Find(name, True)(0)
     End Function
 
+    ' A mouse press, move, release or double click on a chart at pixel (x, y), as the user makes it.
+    Sub Mouse(ByVal c As Control, ByVal what As String, ByVal x As Integer, ByVal y As Integer, Optional ByVal b As MouseButtons = MouseButtons.Left)
+        c.GetType().GetMethod("OnMouse" & what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(b, 1, x, y, 0)})
+    End Sub
+
+    Sub Drag(ByVal c As Control, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+        Mouse(c, "Down", x1, y1)
+        Mouse(c, "Move", x2, y2)
+        Mouse(c, "Up", x2, y2)
+    End Sub
+
     Function TempFile(ByVal name As String) As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
-        ' The control takes the folder as everything before the last backslash.
-        Return dir & "\" & name
+        Return Path.Combine(dir, name)
     End Function
 
     ' Runs answer on the newest modal form (a dialog, a file dialog or a message box) until it returns True.

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
@@ -8,6 +7,7 @@ using System.Linq;
 using System.Reflection;
 using System.Text;
 using System.Windows.Forms;
+using Lyquidity.UtilityLibrary.Controls;
 using Xunit;
 
 namespace Ralvetro.Tests
@@ -20,50 +20,18 @@ namespace Ralvetro.Tests
         static FlashTests() { Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)); }
 
         // frmMain started as Main starts it, with its first child on the given tab
-        static frmMain Main(Func<frmChild1, TabPage> tab)
+        static frmMain Start(Func<frmChild1, TabPage> tab)
         {
-            var main = new frmMain("");
-            Run(main.Show, f => f.DialogResult = DialogResult.OK);
-            var child = (frmChild1)main.ActiveMdiChild;
-            child.tab.SelectedTab = tab(child);
+            frmMain main = Driver.Start();
+            Driver.Child(main).tab.SelectedTab = tab(Driver.Child(main));
             return main;
-        }
-
-        // Runs frmMain's method, answering the modal dialogs it opens in turn (the rest are cancelled)
-        static void Run(frmMain main, string method, params Action<Form>[] answers)
-        {
-            Run(() => typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, new object[] { null, EventArgs.Empty }), answers);
-        }
-
-        static void Run(Action job, params Action<Form>[] answers)
-        {
-            int n = 0;
-            Form seen = null;
-            var timer = new System.Windows.Forms.Timer { Interval = 50 };
-            timer.Tick += (s, e) =>
-            {
-                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
-                if (f == null || f == seen) return;
-                seen = f;
-                f.VisibleChanged += delegate { seen = null; };
-                if (n < answers.Length) answers[n](f); else f.DialogResult = DialogResult.Cancel;
-                n++;
-            };
-            timer.Start();
-            try { job(); }
-            catch (TargetInvocationException e) when (e.InnerException is Win32Exception) { } // no Flash player here to open the movie
-            finally { timer.Stop(); }
         }
 
         // Saves in Dir under a Windows-style path, as the page wrapper takes the name after the last backslash
         static Action<Form> Save(string name)
         {
             File.Delete(Path.Combine(Dir, name));
-            return f =>
-            {
-                f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = Dir + "\\" + name;
-                f.Controls.OfType<Button>().First(b => b.Text == "Save").PerformClick();
-            };
+            return Driver.Choose(Dir + "\\" + name);
         }
 
         static Action<Form> Text(string text)
@@ -139,14 +107,16 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
-        public void FlashMovieHasTheTitleFadingOutUnderAGreenRectangleAtTheImageSize()
+        public void FlashFromSelectionHasTheTitleFadingOutUnderAGreenRectangleAtTheImageSize()
         {
-            var main = Main(c => c.tabImage);
-            var child = (frmChild1)main.ActiveMdiChild;
-            Run(main, "SWfSlideshow_Activate", Save("title.swf"));
+            frmMain main = Start(c => c.tabImage);
+            string png = Path.Combine(Dir, "picture.png");
+            using (var bmp = new Bitmap(320, 200)) bmp.Save(png);
+            Driver.Child(main).imageForm1.FileOpen(png);
+            Driver.Run(main, "DesignToAnimation_Activate", Save("title.swf"));
             var swf = new Swf(Path.Combine(Dir, "title.swf"));
-            Assert.Equal(child.imageForm1.GetWidth() * 20, swf.Width);
-            Assert.Equal(child.imageForm1.GetHeight() * 20, swf.Height);
+            Assert.Equal(320 * 20, swf.Width);
+            Assert.Equal(200 * 20, swf.Height);
             Assert.Equal(30, swf.Rate);
             Assert.Equal(100, swf.Frames);
             Assert.Contains("Ralvetro WiseDesign", Encoding.UTF8.GetString(swf.Of(37).Single()));
@@ -158,8 +128,8 @@ namespace Ralvetro.Tests
         [Fact]
         public void FlashAnimationFromImagesLoopsTheSoundAndFadesAllButTheFirstImage()
         {
-            var main = Main(c => c.tabText);
-            Run(main, "SWFTemplate_Activate", Save("images.swf"), Text("12"), Sound(), f => f.DialogResult = DialogResult.Cancel,
+            frmMain main = Start(c => c.tabText);
+            Driver.Run(main, "SWFTemplate_Activate", Save("images.swf"), Text("12"), Sound(), f => f.DialogResult = DialogResult.Cancel,
                 Picture(Color.Red, "6", "1"), Picture(Color.Blue, "6", "1"), f => f.DialogResult = DialogResult.Cancel, Text("20"));
             var swf = new Swf(Path.Combine(Dir, "images.swf"));
             Assert.Equal(640 * 20, swf.Width);
@@ -176,6 +146,26 @@ namespace Ralvetro.Tests
             Assert.Equal(12, swf.Placed(0x09).Count(d => d == 2));
             Assert.DoesNotContain(1, swf.Placed(0x09));
             Assert.Contains("src=\"images.swf\"", File.ReadAllText(Path.Combine(Dir, "images.htm")));
+        }
+
+        static IEnumerable<T> All<T>(Control c) where T : Control
+        {
+            return c.Controls.OfType<T>().Concat(c.Controls.Cast<Control>().SelectMany(k => All<T>(k)));
+        }
+
+        [Fact]
+        public void RulersBesideTheImageStepTogetherToTheNextUnitOnAClickOnEither()
+        {
+            frmMain main = Start(c => c.tabImage);
+            frmChild1 child = Driver.Child(main);
+            var rulers = All<RulerControl>(child.tabImage).OrderBy(r => r.Orientation).ToArray();
+            Assert.Equal(new[] { enumOrientation.Horizontal, enumOrientation.Vertical }, rulers.Select(r => r.Orientation).ToArray());
+            Assert.All(rulers, r => Assert.True(r.Visible && r.ScaleMode == enumScaleMode.Inches));
+            MethodInfo mouseUp = typeof(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic | BindingFlags.Instance);
+            mouseUp.Invoke(rulers[1], new object[] { new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0) });
+            Assert.All(rulers, r => Assert.Equal(enumScaleMode.Millimeters, r.ScaleMode));
+            mouseUp.Invoke(rulers[0], new object[] { new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0) });
+            Assert.All(rulers, r => Assert.Equal(enumScaleMode.Centimeters, r.ScaleMode));
         }
     }
 }

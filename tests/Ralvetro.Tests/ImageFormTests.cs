@@ -339,7 +339,7 @@ namespace Ralvetro.Tests
         public void SavesTheScreenshotWithADateStamp()
         {
             var c = new Canvas(Picture("png"));
-            Environment.SetEnvironmentVariable("UserProfile", Dir);
+            Environment.SetEnvironmentVariable("UserProfile", Dir + "/");
             c.EditScreenCopy();
             c.EditPaste();
             c.FileSaveDateStamp();

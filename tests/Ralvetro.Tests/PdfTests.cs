@@ -1,5 +1,4 @@
 using System;
-using System.ComponentModel;
 using System.Drawing;
 using System.Globalization;
 using System.IO;
@@ -25,76 +24,31 @@ namespace Ralvetro.Tests
         static string Temp(string name)
         {
             string path = Path.Combine(Dir, name);
-            System.IO.File.Delete(path);
+            File.Delete(path);
             return path;
         }
 
-        // frmMain started as Main starts it (going on unregistered), its child on the Writing tab with Text
+        // frmMain started as Main starts it, its child on the Writing tab with Text
         static frmMain Main()
         {
-            var main = new frmMain("");
-            Run(main.Show, f => f.DialogResult = DialogResult.OK);
-            child = (frmChild1)main.ActiveMdiChild;
+            frmMain main = Driver.Start();
+            child = Driver.Child(main);
             child.tab.SelectedTab = child.tabText;
             child.textForm1.SetText(Text);
             return main;
         }
 
-        // Runs frmMain's method, answering the modal dialogs it opens in turn (those beyond the answers
-        // are cancelled); returns how many it opened
-        static int Run(frmMain main, string method, object[] args, params Action<Form>[] answers)
+        // Runs frmMain's text-to-PDF method on Outline, answering its dialogs
+        static int ToPdf(frmMain main, string method, params Action<Form>[] answers)
         {
-            return Run(() => typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, args), answers);
+            return Driver.Run(() => typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, new object[] { Outline }), answers);
         }
 
-        static int Run(Action job, params Action<Form>[] answers)
-        {
-            int n = 0;
-            Form seen = null;
-            var timer = new System.Windows.Forms.Timer { Interval = 50 };
-            timer.Tick += (s, e) =>
-            {
-                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
-                if (f == null || f == seen) return;
-                seen = f;
-                f.VisibleChanged += delegate { seen = null; };
-                if (n < answers.Length) answers[n](f); else f.DialogResult = DialogResult.Cancel;
-                n++;
-            };
-            timer.Start();
-            try { job(); }
-            catch (TargetInvocationException e) when (e.InnerException is Win32Exception) { } // no PDF viewer here to open the result
-            finally { timer.Stop(); }
-            return n;
-        }
-
-        static void Ok(Form f) { f.DialogResult = DialogResult.OK; }
         static void Cancel(Form f) { f.DialogResult = DialogResult.Cancel; }
 
         static Action<Form> Password(string text)
         {
-            return f => { ((GetText)f).txt.Text = text; f.DialogResult = DialogResult.OK; };
-        }
-
-        // Types the path into a file dialog and presses Open or Save
-        static Action<Form> Choose(string path)
-        {
-            return f =>
-            {
-                f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
-                Find(f, "Open", "Save").PerformClick();
-            };
-        }
-
-        // The first button under c with one of the texts
-        static Button Find(Control c, params string[] texts)
-        {
-            foreach (Control k in c.Controls)
-            {
-                Button b = k as Button;
-                if (b != null && texts.Contains(b.Text) || (b = Find(k, texts)) != null) return b;
-            }
-            return null;
+            return f => { ((GetText)f).txt.Text = text; Driver.Ok(f); };
         }
 
         static int Texts(PdfPage page)
@@ -126,9 +80,9 @@ namespace Ralvetro.Tests
             Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
             try
             {
-                Assert.Equal(2, Run(main, "PDF4NETSingleColumn", new object[] { Outline },
-                    f => { var w = (PDFWizard)f; w.lm.Text = w.rm.Text = w.tm.Text = w.bm.Text = "1.5"; Find(f, "Finish").PerformClick(); },
-                    Choose(path)));
+                Assert.Equal(2, ToPdf(main, "PDF4NETSingleColumn",
+                    f => { var w = (PDFWizard)f; w.lm.Text = w.rm.Text = w.tm.Text = w.bm.Text = "1.5"; Driver.Find(f, "Finish").PerformClick(); },
+                    Driver.Choose(path)));
             }
             finally { Thread.CurrentThread.CurrentCulture = culture; }
             PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
@@ -143,9 +97,9 @@ namespace Ralvetro.Tests
         {
             var main = Main();
             string path = Temp("single-secure.pdf");
-            Run(main, "PDF4NETSingleColumn", new object[] { Outline },
-                f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Find(f, "Finish").PerformClick(); },
-                Choose(path));
+            ToPdf(main, "PDF4NETSingleColumn",
+                f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Driver.Find(f, "Finish").PerformClick(); },
+                Driver.Choose(path));
             Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
             Assert.Equal(2, PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).PageCount);
             Assert.Equal(2, PdfReader.Open(path, "writer", PdfDocumentOpenMode.Import).PageCount);
@@ -156,8 +110,8 @@ namespace Ralvetro.Tests
         {
             var main = Main();
             string path = Temp("two.pdf");
-            Assert.Equal(6, Run(main, "PDF4NET", new object[] { Outline },
-                Password("reader"), Password("writer"), Cancel, Ok, Ok, Choose(path)));
+            Assert.Equal(6, ToPdf(main, "PDF4NET",
+                Password("reader"), Password("writer"), Cancel, Driver.Ok, Driver.Ok, Driver.Choose(path)));
             Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
             PdfDocument pdf = PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import);
             Assert.Equal(3, pdf.PageCount);
@@ -168,12 +122,12 @@ namespace Ralvetro.Tests
         public void PdfFromTheViewTakesTheImageTabAndSkipsATabWithoutOne()
         {
             var main = Main();
-            Assert.Equal(0, Run(main, "PDFImage", null));
+            Assert.Equal(0, Driver.Run(main, "PDFFromImage_Activate"));
             string png = Temp("view.png"), path = Temp("view.pdf");
             using (var bmp = new Bitmap(40, 30)) bmp.Save(png);
             child.imageForm1.FileOpen(png);
             child.tab.SelectedTab = child.tabImage;
-            Run(main, "PDFImage", null, Cancel, Cancel, Choose(path));
+            Driver.Run(main, "PDFFromImage_Activate", Cancel, Cancel, Driver.Choose(path));
             Assert.Equal(40, ImageWidth(PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0]));
         }
 
@@ -185,7 +139,7 @@ namespace Ralvetro.Tests
             using (var bmp = new Bitmap(60, 30)) bmp.Save(png);
             child.imageForm1.FileOpen(png);
             child.tab.SelectedTab = child.tabImage;
-            Run(main, "Print_Image", null, Choose(path), f =>
+            Driver.Run(main, "File_Print_Activate", Driver.Choose(path), f =>
             {
                 var w = (PageSizeWizard)f;
                 w.A5.Checked = w.KeepBoth.Checked = true;
@@ -193,7 +147,7 @@ namespace Ralvetro.Tests
                 w.ImageTop.Text = "2";
                 w.ImageWidth.Text = w.ImageHeight.Text = "3";
                 w.ImageAngle.Text = "0";
-                Ok(f);
+                Driver.Ok(f);
             });
             PdfPage page = PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0];
             Assert.Equal(new[] { 420.0, 595 }, new[] { Math.Round(page.Width.Point), Math.Round(page.Height.Point) });
@@ -208,7 +162,7 @@ namespace Ralvetro.Tests
             var main = Main();
             string png = Temp("file.png"), path = Temp("file.pdf");
             using (var bmp = new Bitmap(50, 20)) bmp.Save(png);
-            Run(main, "PDFImages", null, Choose(png), Password("reader"), Password("writer"), Cancel, Choose(path));
+            Driver.Run(main, "meneImageCollection_Activate", Driver.Choose(png), Password("reader"), Password("writer"), Cancel, Driver.Choose(path));
             Assert.Equal(50, ImageWidth(PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).Pages[0]));
         }
 
@@ -217,7 +171,7 @@ namespace Ralvetro.Tests
         {
             var main = Main();
             string first = MakePdf("first.pdf", 300), last = MakePdf("last.pdf", 400, 500), path = Temp("spliced.pdf");
-            Run(main, "ToolPDFSplice", null, Choose(first), Choose(last), Choose(path));
+            Driver.Run(main, "AppendFiles_Activate", Driver.Choose(first), Driver.Choose(last), Driver.Choose(path));
             PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
             Assert.Equal(new[] { 300.0, 400, 500 }, pdf.Pages.Cast<PdfPage>().Select(p => Math.Round(p.Width.Point)));
         }
@@ -227,7 +181,9 @@ namespace Ralvetro.Tests
         {
             var main = Main();
             string src = MakePdf("whole.pdf", 300, 400), path = Temp("part.pdf");
-            Run(main, "ToolPDFSplit", null, Choose(src), Choose(path));
+            Temp("part_1.pdf");
+            Temp("part_2.pdf");
+            Driver.Run(main, "menuSplit_Activate", Driver.Choose(src), Driver.Choose(path));
             for (int i = 1; i <= 2; i++)
             {
                 PdfDocument part = PdfReader.Open(Path.Combine(Dir, "part_" + i + ".pdf"), PdfDocumentOpenMode.Import);

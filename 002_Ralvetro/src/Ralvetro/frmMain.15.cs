@@ -792,8 +792,8 @@ namespace Ralvetro
                             for (int i = 0; i < suggestions.Count; ++i)
                             {
                                 System.Console.WriteLine(suggestions[i]);
-                                ActiveChild1.textForm1.ShowContextPopup(suggestions);
                             }
+                            ActiveChild1.textForm1.ShowContextPopup(suggestions);
                         }
                         catch 
                         {

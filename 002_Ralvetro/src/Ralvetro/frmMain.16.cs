@@ -525,13 +525,7 @@ namespace Ralvetro
 
 		private void DesignToAnimation_Activate(object sender, System.EventArgs e)
 		{
-			SaveFileDialog dlgSave = new SaveFileDialog();
-			dlgSave.Filter = "Flash Movie Files (*.swf)|*.swf";
-			dlgSave.DefaultExt = ".swf";
-			if (dlgSave.ShowDialog() == DialogResult.OK)
-			{
-				ExecuteScript(GetStartDirectory() + "Scripts\\DesignToAnimation.wsf", dlgSave.FileName);
-			}
+			SWfSlideshow_Activate(sender, e);
 		}
 	}
 }

@@ -1,0 +1,154 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class FileMenuTests
+    {
+        internal static string Temp(string name)
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "ralvetro-menu");
+            Directory.CreateDirectory(dir);
+            string file = Path.Combine(dir, name);
+            if (name.EndsWith(".txt")) File.WriteAllText(file, "alpha beta\ngamma delta\n");
+            if (name.EndsWith(".png")) using (var b = new Bitmap(40, 30)) { b.SetPixel(1, 1, Color.Red); b.Save(file); }
+            if (name.EndsWith(".emd")) File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Diagrams", "Brainstorm.emd"), file, true);
+            return file;
+        }
+
+        [Fact]
+        public void FileNewAddsAChildOnTheBlankCanvas()
+        {
+            using (frmMain main = Driver.Start())
+            {
+                Driver.Run(main, "mnuFileNew_Activate");
+                Assert.Equal(2, main.MdiChildren.Length);
+                Assert.Equal("New Document", main.ActiveMdiChild.Text);
+                Assert.Equal(SystemInformation.PrimaryMonitorMaximizedWindowSize, Driver.Child(main).imageForm1.GetImage().Size);
+            }
+        }
+
+        [Theory]
+        [InlineData("open.txt", "tabText")]
+        [InlineData("open.png", "tabImage")]
+        [InlineData("open.emd", "tabDiagram")]
+        public void FileOpenWithNoChildOpensEachKindInItsTab(string name, string tab)
+        {
+            string file = Temp(name);
+            using (frmMain main = Driver.Start())
+            {
+                main.ActiveMdiChild.Dispose();
+                Driver.Run(main, "menuButtonItem2_Activate", Driver.Choose(file));
+                frmChild1 child = Driver.Child(main);
+                Assert.Same(typeof(frmChild1).GetField(tab).GetValue(child), child.tab.SelectedTab);
+                if (tab == "tabText") Assert.Equal("alpha beta\ngamma delta\n", child.textForm1.GetText().Replace("\r", ""));
+                if (tab == "tabImage") Assert.Equal(Color.Red.ToArgb(), ((Bitmap)child.imageForm1.GetImage()).GetPixel(1, 1).ToArgb());
+                if (tab == "tabDiagram") Assert.True(child.diagramForm1.GetObjectCount() > 0);
+            }
+        }
+
+        [Fact]
+        public void SaveChecksTheLicenceThenWritesTheNamedText()
+        {
+            string file = Temp("save.txt");
+            using (frmMain main = Driver.Start(file))
+            {
+                Driver.Child(main).textForm1.SetText("saved text");
+                Assert.Equal(1, Driver.Run(main, "File_Save_Activate", Driver.Ok));
+                Assert.Equal("saved text", File.ReadAllText(file));
+            }
+        }
+
+        [Fact]
+        public void SaveAsWritesTheTextUnderTheChosenName()
+        {
+            string file = Temp("saveas.txt"), copy = Path.ChangeExtension(file, ".copy.txt");
+            File.Delete(copy);
+            using (frmMain main = Driver.Start(file))
+            {
+                Driver.Run(main, "File_Save_As_Activate", Driver.Choose(copy));
+                Assert.Equal("alpha beta\ngamma delta\n", File.ReadAllText(copy).Replace("\r", ""));
+                Assert.Equal(copy, Driver.Child(main).textForm1.GetFilename());
+            }
+        }
+
+        [Fact]
+        public void CloseOffersToSaveTheChangedText()
+        {
+            string file = Temp("close.txt"), saved = Path.ChangeExtension(file, ".saved.txt");
+            File.Delete(saved);
+            using (frmMain main = Driver.Start(file))
+            {
+                Driver.Child(main).textForm1.SetText("unsaved");
+                Driver.Run(main, "File_Close_Activate", Driver.Choose(saved));
+                Assert.Null(main.ActiveMdiChild);
+                Assert.Equal("unsaved", File.ReadAllText(saved));
+            }
+        }
+
+        [Fact]
+        public void RevertReloadsTheImageFromItsFile()
+        {
+            using (frmMain main = Driver.Start(Temp("revert.png")))
+            {
+                ImageForm image = Driver.Child(main).imageForm1;
+                Driver.Run(main, "Image_Adjustments_Invert_Activate");
+                Assert.NotEqual(Color.Red.ToArgb(), ((Bitmap)image.GetImage()).GetPixel(1, 1).ToArgb());
+                Driver.Run(main, "File_Revert_Activate");
+                Assert.Equal(Color.Red.ToArgb(), ((Bitmap)image.GetImage()).GetPixel(1, 1).ToArgb());
+            }
+        }
+
+        [Fact]
+        public void RenameMovesTheImageFile()
+        {
+            string file = Temp("rename.png"), renamed = Path.Combine(Path.GetDirectoryName(file), "renamed.png");
+            File.Delete(renamed);
+            using (frmMain main = Driver.Start(file))
+            {
+                Driver.Run(main, "File_Rename_Activate", f => { f.Controls.OfType<TextBox>().First().Text = "renamed"; Driver.Ok(f); });
+                Assert.True(File.Exists(renamed));
+                Assert.False(File.Exists(file));
+                Assert.Equal(renamed, Driver.Child(main).imageForm1.GetFilename());
+            }
+        }
+    
+        [Fact]
+        public void PrintPreviewAndPageSetupOnTheTextAndDiagramTabsReachMonosPrintDialogs()
+        {
+            using (frmMain main = Driver.Start(Temp("print.txt")))
+            {
+                var seen = new List<string>();
+                Action<Form> note = f => { seen.Add(f is PrintPreviewDialog ? "Preview of " + ((PrintPreviewDialog)f).Document.GetType().Name : f.Text); f.DialogResult = DialogResult.Cancel; };
+                Driver.Run(main, "File_Page_Setup_Activate", note);
+                Driver.Run(main, "File_Print_Preview_Activate", note, note);
+                Driver.Run(main, "File_Print_Activate", note);
+                Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
+                Driver.Run(main, "File_Print_Preview_Activate", note, note);
+                // Mono says "No printers are installed." in an Error box where a printer is needed
+                Assert.Equal(new[] { "Error", "Error", "Preview of PrintDocument", "Print", "Error", "Preview of PrintDocument" }, seen);
+            }
+        }
+
+        [Theory]
+        [InlineData("File_Page_Setup_Activate")]
+        [InlineData("File_Print_Preview_Activate")]
+        [InlineData("File_Print_Activate")]
+        public void PrintingTheImageWritesAPdfOfTheChosenPageSize(string command)
+        {
+            string pdf = Temp("print.pdf");
+            File.Delete(pdf);
+            using (frmMain main = Driver.Start(Temp("print.png")))
+            {
+                Driver.Run(main, command, Driver.Choose(pdf), f => { ((PageSizeWizard)f).Legal.Checked = true; Driver.Ok(f); });
+                using (var doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import))
+                    Assert.Equal(new[] { 612.0, 1008.0 }, new[] { doc.Pages[0].Width.Point, doc.Pages[0].Height.Point });
+            }
+        }
+    }
+}
