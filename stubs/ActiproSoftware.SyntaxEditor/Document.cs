@@ -37,6 +37,8 @@ namespace ActiproSoftware.SyntaxEditor
 			Box.AcceptsTab = true;
 			Box.DetectUrls = false;
 			Box.TextChanged += delegate { if (!busy) Changed(); };
+			Box.VisibleChanged += delegate { if (Box.Visible) Reparse(); };
+			Box.SizeChanged += delegate { timer.Stop(); timer.Start(); };
 			timer.Interval = 500;
 			timer.Tick += delegate { if (AutoCaseCorrectEnabled) CaseCorrectText(1, Lines.Count); Reparse(); };
 			UndoRedo.Document = this;
@@ -123,12 +125,13 @@ namespace ActiproSoftware.SyntaxEditor
 		public void SaveLanguageToXml(string path, int encryptionKey) { language.Xml.Save(path); }
 
 		// Lexes the text with the language's default state (child states' scopes, then its pattern groups, then
-		// plain words) and colours the box through RTF.
+		// plain words) and colours the box through RTF once it shows, and again after a resize (Mono misplaces runs otherwise).
 		public void Reparse()
 		{
 			timer.Stop();
 			Tokens.Clear();
 			Lex(Box.Text);
+			if (!Box.Visible) return;
 			busy = true;
 			int start = Box.SelectionStart, length = Box.SelectionLength;
 			Box.Rtf = ToRtf(Box.Font, 0, Box.TextLength);

@@ -417,47 +417,36 @@ namespace ActiproSoftware.SyntaxEditor
 		public override string ToString() { return Text; }
 	}
 
-	// A list box at the caret; Enter or a double click puts the chosen item in place of the selection, Escape closes it.
+	// A pop-up menu at the caret; the chosen item takes the place of the selection.
 	public class IntelliPromptMemberList : List<IntelliPromptMemberListItem>
 	{
 		SyntaxEditor editor;
-		ListBox list;
 		public ImageList ImageList;
+		public IntelliPromptMemberListItem SelectedItem;
 
 		internal IntelliPromptMemberList(SyntaxEditor editor) { this.editor = editor; }
-
-		public IntelliPromptMemberListItem SelectedItem { get { return list == null ? null : (IntelliPromptMemberListItem)list.SelectedItem; } }
 
 		public void Show()
 		{
 			RichTextBox box = editor.Document.Box;
-			list = new ListBox();
-			list.Items.AddRange(ToArray());
+			ContextMenuStrip menu = new ContextMenuStrip();
+			foreach (IntelliPromptMemberListItem item in this)
+			{
+				ToolStripItem menuItem = menu.Items.Add(item.Text);
+				menuItem.Tag = item;
+				menuItem.ToolTipText = item.Description;
+			}
+			menu.ItemClicked += delegate(object s, ToolStripItemClickedEventArgs e) { Commit((IntelliPromptMemberListItem)e.ClickedItem.Tag); };
+			SelectedItem = this[0];
 			Point p = box.GetPositionFromCharIndex(box.SelectionStart);
-			list.SetBounds(box.Left + p.X, box.Top + p.Y + editor.Font.Height, 200, Math.Min(Count, 8) * list.ItemHeight + 4);
-			list.SelectedIndex = 0;
-			list.DoubleClick += delegate { Commit(); };
-			list.KeyDown += delegate(object s, KeyEventArgs e) { if (e.KeyCode == Keys.Enter) Commit(); else if (e.KeyCode == Keys.Escape) Close(); };
-			list.LostFocus += delegate { Close(); };
-			editor.Controls.Add(list);
-			list.BringToFront();
-			list.Focus();
+			menu.Show(box, p.X, p.Y + editor.Font.Height);
+			menu.Items[0].Select();
 		}
 
-		internal void Commit()
+		internal void Commit(IntelliPromptMemberListItem item)
 		{
-			IntelliPromptMemberListItem item = SelectedItem;
-			Close();
-			if (item != null) editor.SelectedView.InsertText(item.PreText + item.PostText);
-		}
-
-		void Close()
-		{
-			ListBox l = list;
-			list = null;
-			if (l == null) return;
-			editor.Controls.Remove(l);
-			editor.Select();
+			SelectedItem = item;
+			editor.SelectedView.InsertText(item.PreText + item.PostText);
 		}
 
 		public void AddReflectionForTypeMembers(Type type, IntelliPromptTypeMemberFlags flags)

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Microsoft.Win32
 Imports DiagramControl
 Imports MindFusion.FlowChartX
 
@@ -105,5 +106,14 @@ Public Class DiagramFileTests
         Dim x As String = IO.File.ReadAllText(file)
         Assert.StartsWith("xof ", x)
         Assert.Equal(2, x.Split({"Mesh CubeMesh"}, StringSplitOptions.None).Length - 1)
+    End Sub
+
+    <Fact>
+    Public Sub StartupAssociatesDiagramFilesWithTheProgram()
+        NewDiagram()
+        Dim ext As RegistryKey = Registry.ClassesRoot.OpenSubKey(".emd")
+        Assert.Equal("Ralvetro/EvoModeler", ext.GetValue("Content Type"))
+        Dim open As RegistryKey = Registry.ClassesRoot.OpenSubKey(ext.GetValue("") & "\shell\open\command")
+        Assert.Equal(Application.ExecutablePath & " %1", open.GetValue(""))
     End Sub
 End Class

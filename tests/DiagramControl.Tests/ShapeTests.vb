@@ -5,7 +5,7 @@ Public Class ShapeTests
     <Fact>
     Public Sub PaletteClickPastesTheShapeIntoTheDiagram()
         Dim d As DiagramForm = NewDiagram()
-        d.LoadToolbar(IO.Path.GetFullPath("Toolbars\Templates.emd"))
+        d.LoadToolbar(DataFile("Toolbars/Templates.emd"))
         Mouse(Chart(d, "fcxbar"), "Down", 40, 90)
         Mouse(Chart(d, "fcxbar"), "Up", 40, 90)
         Dim b As Box = Chart(d).Objects.OfType(Of Box)().Single()
@@ -70,13 +70,13 @@ Public Class ShapeTests
     <Fact>
     Public Sub InsertedTemplatesBringTheirShapesAndConnections()
         Dim d As DiagramForm = NewDiagram()
-        d.InsertDiagram(IO.Path.GetFullPath("Diagrams\Brainstorm.emd"))
+        d.InsertDiagram(DataFile("Diagrams/Brainstorm.emd"))
         Dim topic As Box = Chart(d).Objects.OfType(Of Box)().First()
         Assert.Equal(5, Chart(d).Objects.OfType(Of Box)().Count())
         Assert.All(Chart(d).Objects.OfType(Of Arrow)(), Sub(a) Assert.Same(topic, a.Origin))
-        For Each file As String In IO.Directory.GetFiles("Diagrams", "*.emd")
+        For Each file As String In IO.Directory.GetFiles(DataFile("Diagrams"), "*.emd")
             Dim n As Integer = Chart(d).Objects.Count
-            d.InsertDiagram(IO.Path.GetFullPath(file))
+            d.InsertDiagram(file)
             Assert.True(Chart(d).Objects.Count > n, file)
         Next
     End Sub

@@ -35,6 +35,11 @@ Module Ui
         Mouse(c, "Up", x2, y2)
     End Sub
 
+    ' A data file that ships beside the program, as Toolbars\Templates.emd.
+    Function DataFile(ByVal name As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name)
+    End Function
+
     Function TempFile(ByVal name As String) As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)

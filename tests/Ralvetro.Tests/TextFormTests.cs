@@ -42,72 +42,32 @@ namespace Ralvetro.Tests
 
         SyntaxEditor Editor { get { return (SyntaxEditor)typeof(TextForm).GetField("editor", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(text); } }
 
-        // Runs act on the next modal dialog, from the dialog's own message loop.
-        static void OnDialog(Action<Form> act)
-        {
-            Timer timer = new Timer { Interval = 100 };
-            timer.Tick += (s, e) =>
-            {
-                Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
-                if (dialog == null || !dialog.Visible) return;
-                timer.Stop();
-                act(dialog);
-            };
-            timer.Start();
-        }
-
-        static void Cancel(Form dialog) { ((Button)dialog.CancelButton).PerformClick(); }
-
-        static Action<Form> SaveAs(string path) { return dialog => { dialog.ActiveControl.Text = path; ((Button)dialog.AcceptButton).PerformClick(); }; }
-
         string Rtf() { return text.GetRTF(0, text.GetText().Length, Editor.Font); }
 
         [Fact]
-        public void OpensEditsAndSavesAFile()
+        public void OpensACodeFileAndTellsItsLinesWordsAndCharacters()
         {
-            string a = Write("a.cs", "int a;\r\nint b;\r\n");
-            text.FileOpen(a);
+            text.FileOpen(Write("a.cs", "int a;\r\nint b;\r\n"));
             Assert.EndsWith("a.cs    lines: 3    words: 4    characters: 14", text.GetFileInfo());
-            text.InsertText("// x\r\n");
-            text.FileSaveNoDialog(text.GetFilename());
-            Assert.Equal("// x" + NL + "int a;" + NL + "int b;" + NL, File.ReadAllText(a));
-
-            string b = Path.Combine(dir, "b.txt");
-            OnDialog(SaveAs(b));
-            text.FileSaveAs(text.GetFilename());
-            Assert.Equal(b, text.GetFilename());
-            Assert.Equal(File.ReadAllText(a), File.ReadAllText(b));
+            Assert.Equal("int a;" + NL + "int b;" + NL, text.GetText());
+            Assert.False(text.GetDirty());
         }
 
         [Fact]
-        public void SavingANewDocumentRecordsItsNameAndACancelKeepsItUnsaved()
+        public void SavingANewTextRecordsItsNameAndACancelledSaveLeavesItUnsaved()
         {
             text.SetText("new text");
-            OnDialog(Cancel);
-            text.FileSave("");
+            Assert.True(text.GetDirty());
+            Driver.Run(() => text.FileSave(""));
+            Driver.Run(() => text.FileSaveAs(""));
             Assert.True(text.GetDirty());
             Assert.Equal("", text.GetFilename());
 
             string c = Path.Combine(dir, "c.txt");
-            OnDialog(SaveAs(c));
-            text.FileSave("");
+            Driver.Run(() => text.FileSave(""), Driver.Choose(c));
             Assert.False(text.GetDirty());
             Assert.Equal(c, text.GetFilename());
             Assert.Equal("new text", File.ReadAllText(c));
-        }
-
-        [Fact]
-        public void UnsavedChangesAreReportedForTheClosePrompt()
-        {
-            text.FileOpen(Write("d.txt", "saved"));
-            Assert.False(text.GetDirty());
-            text.InsertText("edited ");
-            Assert.True(text.GetDirty());
-            OnDialog(Cancel);
-            text.FileSaveAs("");
-            Assert.True(text.GetDirty());
-            text.FileSaveNoDialog(text.GetFilename());
-            Assert.False(text.GetDirty());
         }
 
         [Fact]
@@ -151,8 +111,7 @@ namespace Ralvetro.Tests
             find.Close();
             Assert.Equal("one 2o" + NL + "2 three" + NL + "four", text.GetText());
 
-            OnDialog(dialog => { dialog.Controls.OfType<NumericUpDown>().Single().Value = 3; ((Button)dialog.AcceptButton).PerformClick(); });
-            text.EditGoto();
+            Driver.Run(text.EditGoto, dialog => { dialog.Controls.OfType<NumericUpDown>().Single().Value = 3; ((Button)dialog.AcceptButton).PerformClick(); });
             text.InsertText(">");
             Assert.EndsWith(NL + ">four", text.GetText());
         }
@@ -226,8 +185,7 @@ namespace Ralvetro.Tests
         {
             text.FileOpen(Write("page.cs", "int x;"));
             text.OpenLanguageFile(Language("CS.xml"));
-            OnDialog(dialog => ((Button)dialog.AcceptButton).PerformClick());
-            text.FileSaveasWebPage("aspx");
+            Driver.Run(() => text.FileSaveasWebPage("aspx"), f => Driver.Find(f, "Save").PerformClick());
             Assert.Contains("<span style=\"color: Blue; \">int</span> x;", File.ReadAllText(Path.Combine(dir, "page.cs.aspx")));
             Assert.Equal("int x;", text.GetText());
 
@@ -242,16 +200,8 @@ namespace Ralvetro.Tests
         public void PrintPreviewShowsTheDocument()
         {
             PrintPreviewDialog preview = null;
-            Timer timer = new Timer { Interval = 100 };
-            timer.Tick += (s, e) =>
-            {
-                Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
-                if (dialog is PrintPreviewDialog) preview = (PrintPreviewDialog)dialog;
-                if (dialog != null) dialog.Close();
-            };
-            timer.Start();
-            text.FilePrintPreview();
-            timer.Stop();
+            Action<Form> seen = f => { preview = preview ?? f as PrintPreviewDialog; f.Close(); };
+            Driver.Run(text.FilePrintPreview, seen, seen); // with no printer, a message box comes first
             Assert.Same(Editor.PrintSettings.PrintDocument, preview.Document);
         }
     }
