@@ -44,7 +44,8 @@ namespace Ralvetro.Tests
                 if (f == null || f == seen) return;
                 seen = f;
                 f.VisibleChanged += delegate { seen = null; };
-                if (n < answers.Length) answers[n](f); else f.DialogResult = DialogResult.Cancel;
+                // Answered after the tick, so a message box the answer opens doesn't stop the timer
+                f.BeginInvoke(n < answers.Length ? answers[n] : f2 => f2.DialogResult = DialogResult.Cancel, f);
                 n++;
             };
             timer.Start();
@@ -62,6 +63,9 @@ namespace Ralvetro.Tests
             return f =>
             {
                 f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+                // Mono's dialog makes thumbnails of the folder's images on a thread that Invokes the
+                // dialog; closing it in the middle deadlocks, so let that finish first
+                for (DateTime t = DateTime.Now.AddMilliseconds(500); DateTime.Now < t; ) Application.DoEvents();
                 Find(f, "Open", "Save").PerformClick();
             };
         }

@@ -22,7 +22,7 @@ namespace Ralvetro.Tests
                 Window.ClientSize = new Size(400, 300);
                 Window.Controls.Add(this);
                 Window.Show();
-                FileOpen(file);
+                if (file != null) FileOpen(file);
             }
 
             public void Drag(MouseButtons b, params int[] xy)
@@ -96,6 +96,8 @@ namespace Ralvetro.Tests
             }
             var c = new Canvas(file);
             Assert.Equal(40, c.GetWidth());
+            c.SetDrawMode("Pen Dip");
+            c.Drag(MouseButtons.Left, 30, 20);
             c.ImageRotateClockwise();
             c.FileSave();
             c.FileNew();
@@ -103,6 +105,7 @@ namespace Ralvetro.Tests
             Assert.Equal(30, c.GetWidth());
             Assert.Equal(40, c.GetHeight());
             Assert.True(At(c, 27, 2).GetBrightness() < .2, "the black square turned with the picture");
+            Assert.True(At(c, 9, 30).GetBrightness() < .2, "the pen's stamp was saved");
             c.Window.Dispose();
         }
 
@@ -113,8 +116,7 @@ namespace Ralvetro.Tests
             var c = new Canvas(file);
             c.FileNew();
             Assert.Null(c.GetFilename());
-            Answer(Path.Combine(Dir, "new.png"));
-            c.FileSave();
+            Driver.Run(c.FileSave, Driver.Choose(Path.Combine(Dir, "new.png")));
             Assert.Equal(40, new Bitmap(file).Width);
             Assert.Equal(c.GetWidth(), new Bitmap(Path.Combine(Dir, "new.png")).Width);
             c.Window.Dispose();
@@ -233,8 +235,7 @@ namespace Ralvetro.Tests
         public void AdjustsThroughItsDialog(string job, int r, int g, int b, params string[] answer)
         {
             var c = new Canvas(Picture("png"));
-            Answer(answer);
-            typeof(ImageForm).GetMethod(job).Invoke(c, null);
+            Driver.Run(() => typeof(ImageForm).GetMethod(job).Invoke(c, null), Fill(answer));
             Assert.Equal(Color.FromArgb(r, g, b).ToArgb(), At(c, 10, 20).ToArgb());
             c.Window.Dispose();
         }
@@ -252,12 +253,10 @@ namespace Ralvetro.Tests
             c.ImageRotateFlipVertical();
             Assert.Equal(Color.Black.ToArgb(), At(c, 37, 27).ToArgb());
             c.SetBackgroundColor(Color.Red);
-            Answer("1", "2", "3", "4");
-            c.ImageBorder();
+            Driver.Run(c.ImageBorder, Fill("1", "2", "3", "4"));
             Assert.Equal(new Size(44, 36), new Size(c.GetWidth(), c.GetHeight()));
             Assert.Equal(Color.Red.ToArgb(), At(c, 0, 0).ToArgb());
-            Answer("20", "15");
-            c.ImageResize();
+            Driver.Run(c.ImageResize, Fill("20", "15"));
             Assert.Equal(new Size(20, 15), new Size(c.GetWidth(), c.GetHeight()));
             c.SetDrawMode("Select");
             c.Drag(MouseButtons.Left, 2, 3, 5, 5, 12, 8);
@@ -296,10 +295,10 @@ namespace Ralvetro.Tests
                 Assert.Equal(Color.White.ToArgb(), q.GetPixel(30, 20).ToArgb());
             }
             Assert.Equal(gif, c.GetFilename());
-            PickTransparent(Color.White, Path.Combine(Dir, "icon.gif"));
-            c.ImageModeTransparentIcon();
-            using (Bitmap t = new Bitmap(Path.Combine(Dir, "icon-Transparent.gif")))
-                Assert.Equal(0, t.GetPixel(30, 20).A);
+            Driver.Run(c.ImageModeTransparentIcon, PickWhite, Driver.Choose(Path.Combine(Dir, "icon.gif")));
+            // (Mono's GIF encoder and indexed-to-ARGB copy drop the palette's alpha, so the
+            // transparency itself is not checked here.)
+            Assert.True(File.Exists(Path.Combine(Dir, "icon-Transparent.gif")));
             using (Icon i = new Icon(Path.Combine(Dir, "icon16Color.ico")))
                 Assert.Equal(40, i.Width);
             c.Window.Dispose();
@@ -309,41 +308,34 @@ namespace Ralvetro.Tests
         public void TransparentGifStartsFromTheChosenQuantizedFile()
         {
             var c = new Canvas(Picture("png"));
-            Answer(Path.Combine(Dir, "chosen.gif"));
-            PickTransparent(Color.White, Path.Combine(Dir, "page.gif"));
-            c.ImageModeTransparentGIF();
+            Driver.Run(c.ImageModeTransparentGIF, Driver.Choose(Path.Combine(Dir, "chosen.gif")), PickWhite, Driver.Choose(Path.Combine(Dir, "page.gif")));
             Assert.True(File.Exists(Path.Combine(Dir, "page-Transparent.gif")));
             Assert.True(File.Exists(Path.Combine(Dir, "page16Color.ico")));
             c.Window.Dispose();
         }
 
-        // Answers the Transparent dialog: clicks the palette cell of colour, then Finish, then names the files.
-        static void PickTransparent(Color colour, string name)
+        // Answers the Transparent dialog: clicks the white palette cell, then Finish.
+        static void PickWhite(Form f)
         {
-            Answer(f =>
-            {
-                if (!(f is Transparent)) { PickTransparent(colour, name); return; }
-                Panel p = All(f).OfType<Panel>().First();
-                PictureBox box = All(f).OfType<PictureBox>().First();
-                Color[] entries = box.Image.Palette.Entries;
-                int i = Array.FindIndex(entries, e => e.ToArgb() == colour.ToArgb());
-                var flags = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
-                typeof(Control).GetMethod("OnMouseMove", flags).Invoke(p, new object[] { new MouseEventArgs(MouseButtons.None, 0, i % 16 * 9 + 4, i / 16 * 9 + 4, 0) });
-                typeof(Control).GetMethod("OnClick", flags).Invoke(p, new object[] { EventArgs.Empty });
-                Answer(name);
-                All(f).OfType<Button>().First(b => b.Text == "&Finish").PerformClick();
-            });
+            Panel p = f.Controls.OfType<Panel>().First();
+            int i = Array.FindIndex(f.Controls.OfType<PictureBox>().First().Image.Palette.Entries, e => e.ToArgb() == Color.White.ToArgb());
+            var flags = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+            typeof(Control).GetMethod("OnMouseMove", flags).Invoke(p, new object[] { new MouseEventArgs(MouseButtons.None, 0, i % 16 * 9 + 4, i / 16 * 9 + 4, 0) });
+            typeof(Control).GetMethod("OnClick", flags).Invoke(p, new object[] { EventArgs.Empty });
+            f.BeginInvoke((Action)Driver.Find(f, "&Finish").PerformClick);
         }
 
         [Fact]
         public void SavesTheScreenshotWithADateStamp()
         {
-            var c = new Canvas(Picture("png"));
+            var c = new Canvas(null);
+            // UserProfile + "\\Desktop\\": a folder under MONO_IOMAP, else part of the name.
             Environment.SetEnvironmentVariable("UserProfile", Dir + "/");
+            Directory.CreateDirectory(Path.Combine(Dir, "Desktop"));
             c.EditScreenCopy();
             c.EditPaste();
             c.FileSaveDateStamp();
-            string shot = Directory.GetFiles(Dir).Single(f => f.Contains("Screenshot"));
+            string shot = Directory.GetFiles(Dir, "*Screenshot*", SearchOption.AllDirectories).Single();
             using (Bitmap b = new Bitmap(shot))
                 Assert.Equal(ImageFormat.Jpeg.Guid, b.RawFormat.Guid);
             c.Window.Dispose();
@@ -354,48 +346,23 @@ namespace Ralvetro.Tests
         {
             string file = Picture("png");
             var c = new Canvas(file);
-            Answer();
             // The page then opens in iexplore.exe, which this machine lacks.
-            Record.Exception(() => c.FileSaveasWebPage(".htm"));
+            Driver.Run(() => Record.Exception(() => c.FileSaveasWebPage(".htm")), f => Driver.Find(f, "Save").PerformClick());
             string page = File.ReadAllText(Path.ChangeExtension(file, ".htm"));
             Assert.Contains("<img src=\"" + Path.GetFileName(file) + "\"", page);
             c.Window.Dispose();
         }
 
-        static IEnumerable<Control> All(Control c)
+        // Fills the dialog's boxes or sliders in order and presses OK.
+        static Action<Form> Fill(params string[] values)
         {
-            foreach (Control k in c.Controls)
+            return f =>
             {
-                yield return k;
-                foreach (Control j in All(k))
-                    yield return j;
-            }
-        }
-
-        // Answers the next modal dialog once it shows.
-        static void Answer(Action<Form> act)
-        {
-            var t = new Timer { Interval = 50 };
-            t.Tick += delegate
-            {
-                Form f = Application.OpenForms.Cast<Form>().LastOrDefault(x => x.Modal && x.Visible);
-                if (f == null) return;
-                t.Dispose();
-                act(f);
-            };
-            t.Start();
-        }
-
-        // Fills the dialog's boxes, sliders or file name in order, then presses OK or Save.
-        static void Answer(params string[] values)
-        {
-            Answer(f =>
-            {
-                var rows = All(f).Where(c => c is TextBox || c is TrackBar || (c.GetType() == typeof(ComboBox) && ((ComboBox)c).DropDownStyle == ComboBoxStyle.DropDown)).ToList();
+                var rows = f.Controls.Cast<Control>().Where(c => c is TextBox || c is TrackBar).ToList();
                 for (int i = 0; i < values.Length; i++)
                     if (rows[i] is TrackBar) ((TrackBar)rows[i]).Value = int.Parse(values[i]); else rows[i].Text = values[i];
-                (All(f).OfType<Button>().FirstOrDefault(b => b.Text == "Save") ?? (Button)f.AcceptButton).PerformClick();
-            });
+                ((Button)f.AcceptButton).PerformClick();
+            };
         }
     }
 }

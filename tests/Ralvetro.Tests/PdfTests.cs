@@ -74,121 +74,137 @@ namespace Ralvetro.Tests
         [Fact]
         public void SingleColumnPdfHasAPageAndBookmarkPerHeadingWithMarginsReadInAnyCulture()
         {
-            var main = Main();
-            string path = Temp("single.pdf");
-            CultureInfo culture = Thread.CurrentThread.CurrentCulture;
-            Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
-            try
+            using (frmMain main = Main())
             {
-                Assert.Equal(2, ToPdf(main, "PDF4NETSingleColumn",
-                    f => { var w = (PDFWizard)f; w.lm.Text = w.rm.Text = w.tm.Text = w.bm.Text = "1.5"; Driver.Find(f, "Finish").PerformClick(); },
-                    Driver.Choose(path)));
+                string path = Temp("single.pdf");
+                CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+                try
+                {
+                    Assert.Equal(2, ToPdf(main, "PDF4NETSingleColumn",
+                        f => { var w = (PDFWizard)f; w.lm.Text = w.rm.Text = w.tm.Text = w.bm.Text = "1.5"; Driver.Find(f, "Finish").PerformClick(); },
+                        Driver.Choose(path)));
+                }
+                finally { Thread.CurrentThread.CurrentCulture = culture; }
+                PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
+                Assert.Equal(2, pdf.PageCount);
+                Assert.Equal("Chapter One", pdf.Outlines[0].Title);
+                Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
+                Assert.Equal(3, Texts(pdf.Pages[0])); // heading, body line, page number
             }
-            finally { Thread.CurrentThread.CurrentCulture = culture; }
-            PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
-            Assert.Equal(2, pdf.PageCount);
-            Assert.Equal("Chapter One", pdf.Outlines[0].Title);
-            Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
-            Assert.Equal(3, Texts(pdf.Pages[0])); // heading, body line, page number
         }
 
         [Fact]
         public void SingleColumnPdfWithBothPasswordsOpensOnlyWithThem()
         {
-            var main = Main();
-            string path = Temp("single-secure.pdf");
-            ToPdf(main, "PDF4NETSingleColumn",
-                f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Driver.Find(f, "Finish").PerformClick(); },
-                Driver.Choose(path));
-            Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
-            Assert.Equal(2, PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).PageCount);
-            Assert.Equal(2, PdfReader.Open(path, "writer", PdfDocumentOpenMode.Import).PageCount);
+            using (frmMain main = Main())
+            {
+                string path = Temp("single-secure.pdf");
+                ToPdf(main, "PDF4NETSingleColumn",
+                    f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Driver.Find(f, "Finish").PerformClick(); },
+                    Driver.Choose(path));
+                Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
+                Assert.Equal(2, PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).PageCount);
+                Assert.Equal(2, PdfReader.Open(path, "writer", PdfDocumentOpenMode.Import).PageCount);
+            }
         }
 
         [Fact]
         public void TwoColumnPdfWithPasswordsHasAPagePerHeadingAndOpensOnlyWithThem()
         {
-            var main = Main();
-            string path = Temp("two.pdf");
-            Assert.Equal(6, ToPdf(main, "PDF4NET",
-                Password("reader"), Password("writer"), Cancel, Driver.Ok, Driver.Ok, Driver.Choose(path)));
-            Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
-            PdfDocument pdf = PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import);
-            Assert.Equal(3, pdf.PageCount);
-            Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
+            using (frmMain main = Main())
+            {
+                string path = Temp("two.pdf");
+                Assert.Equal(6, ToPdf(main, "PDF4NET",
+                    Password("reader"), Password("writer"), Cancel, Driver.Ok, Driver.Ok, Driver.Choose(path)));
+                Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
+                PdfDocument pdf = PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import);
+                Assert.Equal(3, pdf.PageCount);
+                Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
+            }
         }
 
         [Fact]
         public void PdfFromTheViewTakesTheImageTabAndSkipsATabWithoutOne()
         {
-            var main = Main();
-            Assert.Equal(0, Driver.Run(main, "PDFFromImage_Activate"));
-            string png = Temp("view.png"), path = Temp("view.pdf");
-            using (var bmp = new Bitmap(40, 30)) bmp.Save(png);
-            child.imageForm1.FileOpen(png);
-            child.tab.SelectedTab = child.tabImage;
-            Driver.Run(main, "PDFFromImage_Activate", Cancel, Cancel, Driver.Choose(path));
-            Assert.Equal(40, ImageWidth(PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0]));
+            using (frmMain main = Main())
+            {
+                Assert.Equal(0, Driver.Run(main, "PDFFromImage_Activate"));
+                string png = Temp("view.png"), path = Temp("view.pdf");
+                using (var bmp = new Bitmap(40, 30)) bmp.Save(png);
+                child.imageForm1.FileOpen(png);
+                child.tab.SelectedTab = child.tabImage;
+                Driver.Run(main, "PDFFromImage_Activate", Cancel, Cancel, Driver.Choose(path));
+                Assert.Equal(40, ImageWidth(PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0]));
+            }
         }
 
         [Fact]
         public void PrintOnTheImageTabWritesAPdfOfThePageSizeWithThePictureAtItsLeftAndTop()
         {
-            var main = Main();
-            string png = Temp("print.png"), path = Temp("print.pdf");
-            using (var bmp = new Bitmap(60, 30)) bmp.Save(png);
-            child.imageForm1.FileOpen(png);
-            child.tab.SelectedTab = child.tabImage;
-            Driver.Run(main, "File_Print_Activate", Driver.Choose(path), f =>
+            using (frmMain main = Main())
             {
-                var w = (PageSizeWizard)f;
-                w.A5.Checked = w.KeepBoth.Checked = true;
-                w.ImageLeft.Text = "1";
-                w.ImageTop.Text = "2";
-                w.ImageWidth.Text = w.ImageHeight.Text = "3";
-                w.ImageAngle.Text = "0";
-                Driver.Ok(f);
-            });
-            PdfPage page = PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0];
-            Assert.Equal(new[] { 420.0, 595 }, new[] { Math.Round(page.Width.Point), Math.Round(page.Height.Point) });
-            var ops = ContentReader.ReadContent(page).OfType<COperator>().ToList();
-            // the image's matrix: 3 x 1.5 inches, 1 inch from the left, 2 inches from the top
-            Assert.Equal("216 0 0 108 72 343", string.Join(" ", ops[ops.FindIndex(o => o.OpCode.Name == "Do") - 1].Operands.Select(o => o.ToString())));
+                string png = Temp("print.png"), path = Temp("print.pdf");
+                using (var bmp = new Bitmap(60, 30)) bmp.Save(png);
+                child.imageForm1.FileOpen(png);
+                child.tab.SelectedTab = child.tabImage;
+                Driver.Run(main, "File_Print_Activate", Driver.Choose(path), f =>
+                {
+                    var w = (PageSizeWizard)f;
+                    w.A5.Checked = w.KeepBoth.Checked = true;
+                    w.ImageLeft.Text = "1";
+                    w.ImageTop.Text = "2";
+                    w.ImageWidth.Text = w.ImageHeight.Text = "3";
+                    w.ImageAngle.Text = "0";
+                    Driver.Ok(f);
+                });
+                PdfPage page = PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0];
+                Assert.Equal(new[] { 420.0, 595 }, new[] { Math.Round(page.Width.Point), Math.Round(page.Height.Point) });
+                var ops = ContentReader.ReadContent(page).OfType<COperator>().ToList();
+                // the image's matrix: 3 x 1.5 inches, 1 inch from the left, 2 inches from the top
+                Assert.Equal("216 0 0 108 72 343", string.Join(" ", ops[ops.FindIndex(o => o.OpCode.Name == "Do") - 1].Operands.Select(o => o.ToString())));
+            }
         }
 
         [Fact]
         public void PdfFromAnImageFileWithPasswordsHoldsThePicture()
         {
-            var main = Main();
-            string png = Temp("file.png"), path = Temp("file.pdf");
-            using (var bmp = new Bitmap(50, 20)) bmp.Save(png);
-            Driver.Run(main, "meneImageCollection_Activate", Driver.Choose(png), Password("reader"), Password("writer"), Cancel, Driver.Choose(path));
-            Assert.Equal(50, ImageWidth(PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).Pages[0]));
+            using (frmMain main = Main())
+            {
+                string png = Temp("file.png"), path = Temp("file.pdf");
+                using (var bmp = new Bitmap(50, 20)) bmp.Save(png);
+                Driver.Run(main, "meneImageCollection_Activate", Driver.Choose(png), Password("reader"), Password("writer"), Cancel, Driver.Choose(path));
+                Assert.Equal(50, ImageWidth(PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).Pages[0]));
+            }
         }
 
         [Fact]
         public void SpliceJoinsTheBeginningAndEndingPdfsInOrder()
         {
-            var main = Main();
-            string first = MakePdf("first.pdf", 300), last = MakePdf("last.pdf", 400, 500), path = Temp("spliced.pdf");
-            Driver.Run(main, "AppendFiles_Activate", Driver.Choose(first), Driver.Choose(last), Driver.Choose(path));
-            PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
-            Assert.Equal(new[] { 300.0, 400, 500 }, pdf.Pages.Cast<PdfPage>().Select(p => Math.Round(p.Width.Point)));
+            using (frmMain main = Main())
+            {
+                string first = MakePdf("first.pdf", 300), last = MakePdf("last.pdf", 400, 500), path = Temp("spliced.pdf");
+                Driver.Run(main, "AppendFiles_Activate", Driver.Choose(first), Driver.Choose(last), Driver.Choose(path));
+                PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
+                Assert.Equal(new[] { 300.0, 400, 500 }, pdf.Pages.Cast<PdfPage>().Select(p => Math.Round(p.Width.Point)));
+            }
         }
 
         [Fact]
         public void SplitWritesEachPageToAFileOfItsOwn()
         {
-            var main = Main();
-            string src = MakePdf("whole.pdf", 300, 400), path = Temp("part.pdf");
-            Temp("part_1.pdf");
-            Temp("part_2.pdf");
-            Driver.Run(main, "menuSplit_Activate", Driver.Choose(src), Driver.Choose(path));
-            for (int i = 1; i <= 2; i++)
+            using (frmMain main = Main())
             {
-                PdfDocument part = PdfReader.Open(Path.Combine(Dir, "part_" + i + ".pdf"), PdfDocumentOpenMode.Import);
-                Assert.Equal(1, part.PageCount);
-                Assert.Equal(200 + 100 * i, Math.Round(part.Pages[0].Width.Point));
+                string src = MakePdf("whole.pdf", 300, 400), path = Temp("part.pdf");
+                Temp("part_1.pdf");
+                Temp("part_2.pdf");
+                Driver.Run(main, "menuSplit_Activate", Driver.Choose(src), Driver.Choose(path));
+                for (int i = 1; i <= 2; i++)
+                {
+                    PdfDocument part = PdfReader.Open(Path.Combine(Dir, "part_" + i + ".pdf"), PdfDocumentOpenMode.Import);
+                    Assert.Equal(1, part.PageCount);
+                    Assert.Equal(200 + 100 * i, Math.Round(part.Pages[0].Width.Point));
+                }
             }
         }
     }

@@ -996,6 +996,7 @@ namespace Ralvetro
 				{
 				}
 			}
+			if (img == null) return;
 			if (dlgSave.ShowDialog()==DialogResult.OK)
 			{
 				PDFDocument doc=new PDFDocument();
@@ -1081,19 +1082,19 @@ namespace Ralvetro
 						// measured in the inch unit set above. Each Keep box is tested on its own.
 						// If more than one is checked, the image is drawn once per checked box. If
 						// none is checked, the page is saved with no image on it.
-						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.Both,100);
+						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.Both,100);
 					}
 					if(pageSizeMode.KeepWidth.Checked == true)
 					{
-						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.Width,100);	
+						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.Width,100);	
 					}
 					if(pageSizeMode.KeepHeight.Checked == true)
 					{
-						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.Height,100);	
+						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.Height,100);	
 					}
 					if(pageSizeMode.KeepNone.Checked == true)
 					{
-						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.None,100);										
+						page0.Canvas.DrawImage(img, ConvertStringFloat(pageSizeMode.ImageLeft.Text),ConvertStringFloat(pageSizeMode.ImageTop.Text),ConvertStringFloat(pageSizeMode.ImageWidth.Text),ConvertStringFloat(pageSizeMode.ImageHeight.Text),ConvertStringFloat(pageSizeMode.ImageAngle.Text),KeepAspectRatio.None,100);										
 					}
 					// The document is saved first, then remembered as the current file, then
 					// opened with whatever program the shell associates with the chosen file.
