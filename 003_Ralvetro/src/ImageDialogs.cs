@@ -5,8 +5,8 @@ using System.Windows.Forms;
 namespace Ralvetro
 {
 	/// <summary>
-	/// The image editor's input dialogs: one labelled row a value (a text box or, for the slider
-	/// dialogs, a track bar), then OK and Cancel. The values live in the rows' controls.
+	/// The image editor's input dialogs: one labelled row a value, a text box or, for a label
+	/// starting with "~", a track bar; then OK and Cancel. The values live in the rows' controls.
 	/// </summary>
 	public class ValueDialog : Form
 	{
@@ -101,16 +101,16 @@ namespace Ralvetro
 			Controls.Add(preview);
 			ClientSize = new Size(468, Math.Max(ClientSize.Height, 176));
 			foreach(Control c in rows)
-				((TrackBar) c).ValueChanged += delegate { Show(); };
+				((TrackBar) c).ValueChanged += delegate { Preview(); };
 		}
 
 		protected override void OnLoad(EventArgs e)
 		{
 			base.OnLoad(e);
-			Show();
+			Preview();
 		}
 
-		new void Show()
+		void Preview()
 		{
 			Bitmap b = (Bitmap) bThumb.Clone();
 			Adjust(b);
@@ -196,6 +196,7 @@ namespace Ralvetro
 			bilinear.Text = "Bilinear";
 			bilinear.SetBounds(8, 72, 120, 20);
 			Controls.Add(bilinear);
+			bilinear.BringToFront();
 		}
 
 		public int nWidth { get { return I(0); } set { Set(0, value); } }

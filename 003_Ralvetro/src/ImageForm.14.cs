@@ -124,7 +124,7 @@ namespace Ralvetro
 		public void EditPaste()
 		{
 			IDataObject data = Clipboard.GetDataObject();
-			if (data != null && data.GetDataPresent(DataFormats.Bitmap))
+			if (data.GetDataPresent(DataFormats.Bitmap))
 			{
 				m_Undo = (Bitmap)m_Bitmap.Clone();
 				m_Bitmap = new Bitmap((Image)data.GetData(DataFormats.Bitmap, true));

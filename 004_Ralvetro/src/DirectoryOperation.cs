@@ -3,10 +3,8 @@ using System.Windows.Forms;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// Asks for a folder. Result is 0 when one was chosen (then SelectedDirectory holds it), 1
-	/// otherwise.
-	/// </summary>
+	// Asks for a folder. Result is 0 when one was chosen (then SelectedDirectory holds it), 1
+	// otherwise.
 	public class DirectoryOperation
 	{
 		private FolderBrowserDialog dialog = new FolderBrowserDialog();

@@ -4,9 +4,7 @@ using ActiproSoftware.SyntaxEditor;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// An indicator that removes itself from its document once the given time has passed.
-	/// </summary>
+	// An indicator that removes itself from its document once the given time has passed.
 	public class DisappearingIndicator : Indicator
 	{
 		private Timer timer = new Timer();

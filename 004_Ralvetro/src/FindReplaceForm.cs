@@ -5,10 +5,8 @@ using ActiproSoftware.SyntaxEditor;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// Modeless find and replace dialog on a TextForm's editor. The options object is the
-	/// TextForm's own, so the last search is offered again the next time.
-	/// </summary>
+	// Modeless find and replace dialog on a TextForm's editor. The options object is the
+	// TextForm's own, so the last search is offered again the next time.
 	public class FindReplaceForm : System.Windows.Forms.Form
 	{
 		private TextForm owner;

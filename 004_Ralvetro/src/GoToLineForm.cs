@@ -5,10 +5,8 @@ using ActiproSoftware.SyntaxEditor;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// Asks for a line number, 1 to the document's line count, and moves the editor's caret to
-	/// the start of that line.
-	/// </summary>
+	// Asks for a line number, 1 to the document's line count, and moves the editor's caret to
+	// the start of that line.
 	public class GoToLineForm : System.Windows.Forms.Form
 	{
 		private SyntaxEditor editor;

@@ -1,14 +1,9 @@
 using System;
 using System.Diagnostics;
 
-// ImageForm imports ShellLibrary; the class itself is in Ralvetro, where all its callers see it.
-namespace ShellLibrary { }
-
 namespace Ralvetro
 {
-	/// <summary>
-	/// Runs a shell verb ("explore", "find", "open") on a path through the desktop's opener.
-	/// </summary>
+	// Runs a shell verb ("explore", "find", "open") on a path through the desktop's opener.
 	public class ShellExecute
 	{
 		public string Verb = "open";

@@ -5,10 +5,8 @@ using ActiproSoftware.SyntaxEditor;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// Shows a one-line editor, like a text box, highlighted with the C# language definition
-	/// found in languagePath.
-	/// </summary>
+	// Shows a one-line editor, like a text box, highlighted with the C# language definition
+	// found in languagePath.
 	public class SingleLineModeForm : System.Windows.Forms.Form
 	{
 		private SyntaxEditor editor = new SyntaxEditor();

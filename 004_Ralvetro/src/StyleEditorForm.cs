@@ -5,10 +5,8 @@ using ActiproSoftware.SyntaxEditor;
 
 namespace Ralvetro
 {
-	/// <summary>
-	/// Lists the highlighting styles of the editor's language and edits the chosen one; the
-	/// document is recoloured when the dialog closes.
-	/// </summary>
+	// Lists the highlighting styles of the editor's language and edits the chosen one; the
+	// document is recoloured when the dialog closes.
 	public class StyleEditorForm : System.Windows.Forms.Form
 	{
 		private SyntaxEditor editor;

@@ -81,6 +81,7 @@ namespace ActiproSoftware.SyntaxEditor
 			last = Box.Text;
 			Modified = true;
 			if (TextChanged != null) TextChanged(this, EventArgs.Empty);
+			Repaint();
 			timer.Stop();
 			timer.Start();
 		}
@@ -110,6 +111,8 @@ namespace ActiproSoftware.SyntaxEditor
 			File.WriteAllText(path, GetText(style));
 			Modified = false;
 		}
+
+		internal void Repaint() { if (Box.Parent != null) Box.Parent.Invalidate(); }
 
 		public string GetText(LineEndStyle style) { return Box.Text.Replace("\n", Environment.NewLine); }
 
@@ -362,7 +365,12 @@ namespace ActiproSoftware.SyntaxEditor
 
 		public Indicator(string name) { Name = name; }
 
-		internal void Attach(Document document) { Document = document; document.IndicatorList.Add(this); }
+		internal void Attach(Document document)
+		{
+			Document = document;
+			document.IndicatorList.Add(this);
+			document.Repaint();
+		}
 	}
 
 	public class BookmarkIndicator : Indicator
@@ -404,7 +412,11 @@ namespace ActiproSoftware.SyntaxEditor
 
 		public bool Contains(string name) { return document.IndicatorList.Exists(i => Matches(i, name)); }
 
-		public void Clear(string name) { document.IndicatorList.RemoveAll(i => Matches(i, name)); }
+		public void Clear(string name)
+		{
+			document.IndicatorList.RemoveAll(i => Matches(i, name));
+			document.Repaint();
+		}
 
 		public void Clear() { Clear(null); }
 

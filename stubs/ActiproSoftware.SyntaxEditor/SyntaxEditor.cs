@@ -58,6 +58,7 @@ namespace ActiproSoftware.SyntaxEditor
 				box.DragDrop += delegate(object s, DragEventArgs e) { OnDragDrop(e); };
 				box.KeyDown += SelectedView.FindReplace.IncrementalSearch.KeyDown;
 				box.KeyPress += SelectedView.FindReplace.IncrementalSearch.KeyPress;
+				box.VScroll += delegate { Invalidate(); };
 				value.TextChanged += delegate { if (DocumentTextChanged != null) DocumentTextChanged(this, new DocumentModificationEventArgs()); };
 				value.LanguageLoading += delegate(object s, SyntaxLanguageEventArgs e) { if (DocumentSyntaxLanguageLoading != null) DocumentSyntaxLanguageLoading(this, e); };
 				Controls.Add(box);
@@ -75,6 +76,19 @@ namespace ActiproSoftware.SyntaxEditor
 		public bool HasVerticalSplit { get { return VerticalSplitPosition > 0; } }
 
 		public new void Select() { document.Box.Focus(); }
+
+		// Marks the bookmarked lines in the padding left of the text.
+		protected override void OnPaint(PaintEventArgs e)
+		{
+			base.OnPaint(e);
+			RichTextBox box = document.Box;
+			foreach (Indicator i in document.IndicatorList)
+				if (i is BookmarkIndicator)
+				{
+					Point p = box.GetPositionFromCharIndex(document.LineStart(i.Line));
+					if (p.Y >= 0 && p.Y < box.Height) e.Graphics.FillRectangle(Brushes.RoyalBlue, 1, box.Top + p.Y + 2, Math.Max(box.Left - 2, 2), Font.Height - 4);
+				}
+		}
 
 		public void RefreshOutlining() { }
 

@@ -50,6 +50,7 @@ namespace Ralvetro.Tests
             text.FileOpen(Write("a.cs", "int a;\r\nint b;\r\n"));
             Assert.EndsWith("a.cs    lines: 3    words: 4    characters: 14", text.GetFileInfo());
             Assert.Equal("int a;" + NL + "int b;" + NL, text.GetText());
+            Assert.Equal(dir, text.GetCurrentPath());
             Assert.False(text.GetDirty());
         }
 

@@ -908,7 +908,7 @@ namespace Ralvetro
 					}
 					if(tab.SelectedTab == tabText)
 					{
-						textForm1.FileSaveasWebPage(".htm");
+						textForm1.FileSaveasWebPage("htm");
 						break;
 					}
 					break;

@@ -1,0 +1,116 @@
+using System;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class ImageMenuTests
+    {
+        static Bitmap Picture(frmMain main) { return (Bitmap)Driver.Child(main).imageForm1.GetImage(); }
+
+        static string Png(string name)
+        {
+            string file = FileMenuTests.Temp(name);
+            using (var b = new Bitmap(40, 30))
+            {
+                using (Graphics g = Graphics.FromImage(b)) g.Clear(Color.White);
+                b.SetPixel(1, 1, Color.Red);
+                b.Save(file);
+            }
+            return file;
+        }
+
+        static void Mouse(Control c, string what, int x, int y)
+        {
+            typeof(Control).GetMethod("On" + what, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
+        }
+
+        [Fact]
+        public void TheDipPenPaintsAStroke()
+        {
+            using (frmMain main = Driver.Start(Png("tool.png")))
+            {
+                Driver.Run(main, "menuDipPen_Activate");
+                ImageForm image = Driver.Child(main).imageForm1;
+                Mouse(image, "MouseDown", 5, 15);
+                for (int x = 6; x <= 35; x++) Mouse(image, "MouseMove", x, 15);
+                Mouse(image, "MouseUp", 35, 15);
+                Assert.NotEqual(Color.White.ToArgb(), Picture(main).GetPixel(20, 15).ToArgb());
+                Assert.Equal(Color.White.ToArgb(), Picture(main).GetPixel(20, 5).ToArgb());
+            }
+        }
+
+        [Fact]
+        public void BlurSpreadsThePixel()
+        {
+            using (frmMain main = Driver.Start(Png("blur.png")))
+            {
+                Driver.Run(main, "Filter_Blur_Activate");
+                Assert.NotEqual(Color.White.ToArgb(), Picture(main).GetPixel(2, 2).ToArgb());
+                Assert.NotEqual(Color.Red.ToArgb(), Picture(main).GetPixel(1, 1).ToArgb());
+            }
+        }
+
+        [Fact]
+        public void AdjustmentsModesAndRotations()
+        {
+            using (frmMain main = Driver.Start(Png("adjust.png")))
+            {
+                Driver.Run(main, "Image_Adjustments_Contrast_Activate", f => { f.Controls.OfType<TrackBar>().First().Value += 50; Driver.Ok(f); });
+                Assert.NotEqual(Color.Red.ToArgb(), Picture(main).GetPixel(1, 1).ToArgb());
+                Driver.Run(main, "Image_Mode_Grayscale_Activate");
+                Color c = Picture(main).GetPixel(1, 1);
+                Assert.True(c.R == c.G && c.G == c.B && c.R < 255);
+                Driver.Run(main, "menuRotate90Clockwise_Activate");
+                Assert.Equal(new Size(30, 40), Picture(main).Size);
+                Driver.Run(main, "menuRotateSpecifiedAmount_Activate", f => { ((GetText)f).txt.Text = "90"; Driver.Ok(f); });
+                Assert.Equal(new Size(40, 30), Picture(main).Size);
+                Assert.Equal(c, Picture(main).GetPixel(38, 28));
+                Driver.Run(main, "Image_Rotate_Flip_Horizontal_Activate");
+                Assert.Equal(c, Picture(main).GetPixel(1, 28));
+            }
+        }
+
+        // Mono's clipboard carries no bitmaps, so the capture pasted into the new picture can't be
+        // checked here: what is checked is the new window and the date-stamped file on the Desktop
+        [Fact]
+        public void ScreenCaptureOpensANewWindowAndSavesADateStampedPicture()
+        {
+            string profile = Path.GetDirectoryName(FileMenuTests.Temp("profile"));
+            Directory.CreateDirectory(Path.Combine(profile, "Desktop"));
+            foreach (string f in Directory.GetFiles(Path.Combine(profile, "Desktop"))) File.Delete(f);
+            Environment.SetEnvironmentVariable("UserProfile", profile);
+            try
+            {
+                using (frmMain main = Driver.Start())
+                {
+                    Driver.Run(main, "Image_Screen_Capture_Activate");
+                    Assert.Equal(2, main.MdiChildren.Length);
+                    Assert.Equal(FormWindowState.Normal, main.WindowState);
+                    Assert.Single(Directory.GetFiles(Path.Combine(profile, "Desktop"), "Screenshot *.jpg"));
+                }
+            }
+            finally { Environment.SetEnvironmentVariable("UserProfile", null); }
+        }
+
+        [Fact]
+        public void IconExportWritesTheRgbBitmapJpegAndIndexedGif()
+        {
+            string png = Png("icon.png"), bmp = FileMenuTests.Temp("icon.bmp");
+            using (frmMain main = Driver.Start(png))
+            {
+                // first the image's own transparent-GIF step: its save dialog and transparency dialog
+                Driver.Run(main, "Iconify16_Activate", Driver.Choose(png.Replace(".png", "-Quantize8.gif")), Driver.Ok, Driver.Choose(bmp), Driver.Ok);
+                using (var b = new Bitmap(bmp.Replace(".bmp", "-RGB.bmp"))) Assert.Equal(new Size(16, 16), b.Size);
+                using (var b = new Bitmap(bmp.Replace(".bmp", "-RGB.jpg"))) Assert.Equal(new Size(16, 16), b.Size);
+                using (var b = new Bitmap(bmp.Replace(".bmp", "-Indexed.gif"))) Assert.Equal(PixelFormatOf(b), System.Drawing.Imaging.PixelFormat.Format8bppIndexed);
+            }
+        }
+
+        static System.Drawing.Imaging.PixelFormat PixelFormatOf(Image i) { return i.PixelFormat; }
+    }
+}

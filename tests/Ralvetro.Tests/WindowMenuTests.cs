@@ -1,0 +1,104 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Microsoft.Win32;
+using TD.SandBar;
+using Xunit;
+
+namespace Ralvetro.Tests
+{
+    public class WindowMenuTests
+    {
+        [Fact]
+        public void TileAndCascadeArrangeTheChildWindows()
+        {
+            using (frmMain main = Driver.Start())
+            {
+                Driver.Run(main, "mnuFileNew_Activate");
+                Form a = main.MdiChildren[0], b = main.MdiChildren[1];
+                Driver.Run(main, "Window_Tile_Vertical_Activate");
+                Assert.Equal(a.Top, b.Top);
+                Assert.Equal(a.Width, Math.Abs(a.Left - b.Left));
+                Driver.Run(main, "Window_Tile_Horizontally_Activate");
+                Assert.Equal(a.Left, b.Left);
+                Assert.Equal(a.Height, Math.Abs(a.Top - b.Top));
+                Driver.Run(main, "Window_Cascade_Activate");
+                Assert.True(a.Left != b.Left && a.Top != b.Top && a.Size == b.Size);
+            }
+        }
+
+        [Fact]
+        public void ToolbarsMoveAndTheSavedLayoutIsRestored()
+        {
+            using (frmMain main = Driver.Start())
+            {
+                var manager = (SandBarManager)typeof(frmMain).GetField("sandBarManager1", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main);
+                Func<Control[]> places = () => manager.GetToolBars().Select(t => t.Parent).ToArray();
+                Control[] saved = places();
+                Driver.Run(main, "Toolbars_Save_Activate");
+                Driver.Run(main, "Move_Activate");
+                Control[] moved = places();
+                Assert.All(Enumerable.Range(0, saved.Length).Where(i => saved[i] is ToolBarContainer), i => Assert.NotSame(saved[i], moved[i]));
+                Driver.Run(main, "Toolbars_Restore_Activate");
+                Assert.Equal(saved, places());
+            }
+        }
+
+        [Fact]
+        public void AboutShowsTheRegisterDialogOkGoesOnCancelCloses()
+        {
+            using (frmMain main = Driver.Start())
+            {
+                Assert.Equal(1, Driver.Run(main, "Help_About_Activate", f => { Assert.IsType<frmRegister>(f); Driver.Ok(f); }));
+                Assert.True(main.Visible);
+                Driver.Run(main, "Help_About_Activate", f => f.DialogResult = DialogResult.Cancel);
+                Assert.False(main.Visible);
+            }
+        }
+
+        // wscript is a Windows program: a stand-in of that name on PATH records the command it is given
+        [Fact]
+        public void RunScriptSavesTheScriptAndStartsWscriptOnIt()
+        {
+            string script = FileMenuTests.Temp("run script.vbs"), dir = Path.GetDirectoryName(FileMenuTests.Temp("wscript")), log = Path.Combine(dir, "wscript.log");
+            File.WriteAllText(Path.Combine(dir, "wscript.exe"), "#!/bin/sh\necho \"$@\" > '" + log + "'\n");
+            Process.Start("chmod", "+x '" + Path.Combine(dir, "wscript.exe") + "'").WaitForExit();
+            File.Delete(log);
+            string path = Environment.GetEnvironmentVariable("PATH");
+            Environment.SetEnvironmentVariable("PATH", dir + ":" + path);
+            try
+            {
+                using (frmMain main = Driver.Start(script))
+                {
+                    Driver.Child(main).textForm1.SetText("WScript.Echo 1");
+                    Assert.Equal(1, Driver.Run(main, "menuButtonItem1_Activate", Driver.Ok));
+                    Assert.Equal("WScript.Echo 1", File.ReadAllText(script));
+                    for (int i = 0; i < 50 && !File.Exists(log); i++) System.Threading.Thread.Sleep(100);
+                    Assert.Equal(script + "\n", File.ReadAllText(log));
+                }
+            }
+            finally { Environment.SetEnvironmentVariable("PATH", path); }
+        }
+
+        [Fact]
+        public void AssociatesTheTypedExtensionWithTheProgram()
+        {
+            using (frmMain main = Driver.Start())
+            {
+                Driver.Run(main, "File_Associate_Activate", f =>
+                {
+                    f.Controls.Find("txtExtension", true)[0].Text = "rvt";
+                    Driver.Find(f, "&Associate").PerformClick();
+                    Driver.Ok(f);
+                });
+                using (RegistryKey ext = Registry.ClassesRoot.OpenSubKey(".rvt"))
+                    Assert.Equal("RVT File", ext.GetValue(""));
+                using (RegistryKey open = Registry.ClassesRoot.OpenSubKey("RVT File\\Shell\\Open\\Command"))
+                    Assert.Equal(Application.ExecutablePath + " \"%1\"", open.GetValue(""));
+            }
+        }
+    }
+}
