@@ -130,8 +130,10 @@ namespace Ralvetro.Tests
                 Driver.Run(main, "File_Print_Activate", note);
                 Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
                 Driver.Run(main, "File_Print_Preview_Activate", note, note);
-                // Mono says "No printers are installed." in an Error box where a printer is needed
-                Assert.Equal(new[] { "Error", "Error", "Preview of PrintDocument", "Print", "Error", "Preview of PrintDocument" }, seen);
+                // Mono says "No printers are installed." in an Error box for page setup (and once a run
+                // for the first preview)
+                Assert.Equal("Error", seen[0]);
+                Assert.Equal(new[] { "Preview of PrintDocument", "Print", "Preview of PrintDocument" }, seen.Where(s => s != "Error"));
             }
         }
 

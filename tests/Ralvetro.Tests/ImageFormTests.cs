@@ -116,7 +116,7 @@ namespace Ralvetro.Tests
             var c = new Canvas(file);
             c.FileNew();
             Assert.Null(c.GetFilename());
-            Driver.Run(c.FileSave, Driver.Choose(Path.Combine(Dir, "new.png")));
+            Driver.Run(c.FileSave, Choose("new.png"));
             Assert.Equal(40, new Bitmap(file).Width);
             Assert.Equal(c.GetWidth(), new Bitmap(Path.Combine(Dir, "new.png")).Width);
             c.Window.Dispose();
@@ -295,7 +295,7 @@ namespace Ralvetro.Tests
                 Assert.Equal(Color.White.ToArgb(), q.GetPixel(30, 20).ToArgb());
             }
             Assert.Equal(gif, c.GetFilename());
-            Driver.Run(c.ImageModeTransparentIcon, PickWhite, Driver.Choose(Path.Combine(Dir, "icon.gif")));
+            Driver.Run(c.ImageModeTransparentIcon, PickWhite, Choose("icon.gif"));
             // (Mono's GIF encoder and indexed-to-ARGB copy drop the palette's alpha, so the
             // transparency itself is not checked here.)
             Assert.True(File.Exists(Path.Combine(Dir, "icon-Transparent.gif")));
@@ -308,7 +308,7 @@ namespace Ralvetro.Tests
         public void TransparentGifStartsFromTheChosenQuantizedFile()
         {
             var c = new Canvas(Picture("png"));
-            Driver.Run(c.ImageModeTransparentGIF, Driver.Choose(Path.Combine(Dir, "chosen.gif")), PickWhite, Driver.Choose(Path.Combine(Dir, "page.gif")));
+            Driver.Run(c.ImageModeTransparentGIF, Choose("chosen.gif"), PickWhite, Choose("page.gif"));
             Assert.True(File.Exists(Path.Combine(Dir, "page-Transparent.gif")));
             Assert.True(File.Exists(Path.Combine(Dir, "page16Color.ico")));
             c.Window.Dispose();
@@ -347,10 +347,22 @@ namespace Ralvetro.Tests
             string file = Picture("png");
             var c = new Canvas(file);
             // The page then opens in iexplore.exe, which this machine lacks.
-            Driver.Run(() => Record.Exception(() => c.FileSaveasWebPage(".htm")), f => Driver.Find(f, "Save").PerformClick());
+            Driver.Run(() => Record.Exception(() => c.FileSaveasWebPage(".htm")), Choose(null));
             string page = File.ReadAllText(Path.ChangeExtension(file, ".htm"));
             Assert.Contains("<img src=\"" + Path.GetFileName(file) + "\"", page);
             c.Window.Dispose();
+        }
+
+        // Names the file in Dir (null keeps the name offered) and saves. Mono's file dialog locks up
+        // when closed while it still makes thumbnails of the folder's pictures, so it waits a little.
+        static Action<Form> Choose(string name)
+        {
+            return f =>
+            {
+                var t = new Timer { Interval = 500 };
+                t.Tick += delegate { t.Dispose(); if (name != null) Driver.Choose(Path.Combine(Dir, name))(f); else Driver.Find(f, "Save").PerformClick(); };
+                t.Start();
+            };
         }
 
         // Fills the dialog's boxes or sliders in order and presses OK.

@@ -21,16 +21,16 @@ namespace Ralvetro.Tests
         [Fact]
         public void FileNewOpensADocumentFromItsMenuItemAndFromCtrlN()
         {
-            using (var main = new frmMain(""))
+            using (var main = Driver.Start())
             {
                 var file = (ToolStripMenuItem)Find<MenuStrip>(main).Items.Cast<ToolStripItem>().First(i => i.Text == "&File");
                 file.DropDownItems.Cast<ToolStripItem>().First(i => i.Text == "&New").PerformClick();
-                Assert.Single(main.MdiChildren);
+                Assert.Equal(2, main.MdiChildren.Length);
 
                 // Ctrl+N is File > New's key and Technique > Erase Noise's too: the File menu's comes first.
                 typeof(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic | BindingFlags.Instance)
                     .Invoke(main, new object[] { new KeyEventArgs(Keys.Control | Keys.N) });
-                Assert.Equal(2, main.MdiChildren.Length);
+                Assert.Equal(3, main.MdiChildren.Length);
             }
         }
     }

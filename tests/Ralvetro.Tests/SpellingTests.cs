@@ -10,14 +10,11 @@ namespace Ralvetro.Tests
     {
         static frmChild1 child;
 
-        // frmMain started as Main starts it (going on unregistered at the licence dialog), with
-        // sText in its child's Writing tab
+        // frmMain started as Main starts it, with sText in its child's Writing tab
         static frmMain Start(string sText)
         {
-            var main = new frmMain("");
-            OnDialog<frmRegister>(d => d.DialogResult = DialogResult.OK);
-            main.Show();
-            child = (frmChild1)main.ActiveMdiChild;
+            var main = Driver.Start();
+            child = Driver.Child(main);
             child.tab.SelectedTab = child.tabText;
             child.textForm1.SetText(sText);
             return main;

@@ -153,6 +153,23 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
+        public void WordFinderCountsTheLinesOfAChosenFileForEachNoun()
+        {
+            string file = FileMenuTests.Temp("nouns.txt");
+            File.WriteAllText(file, "a kettle\nxyz qq\nthe kettle\n");
+            using (frmMain main = Driver.Start())
+            {
+                string results = null;
+                Driver.Run(main, "menuWordFinder_Activate", f =>
+                {
+                    Driver.Run(() => Driver.Find(f, "&Nouns").PerformClick(), Driver.Choose(file));
+                    results = ((WordFinder)f).ResultsBox.Text;
+                });
+                Assert.Equal("kettle\t(2)\n", results.Replace("\r", ""));
+            }
+        }
+
+        [Fact]
         public void NounConcordanceCountsTheTextsNouns()
         {
             using (frmMain main = Driver.Start(FileMenuTests.Temp("concordance.txt")))
