@@ -26,6 +26,7 @@ namespace Ralvetro
 		private System.Windows.Forms.TextBox textURL;
 		private System.Windows.Forms.TextBox label;
 		private Socket mySocket;
+		private Socket listenSocket;
 		private int listenThreadCount=0;
 		private bool shutdown=false;
 		private Thread th;
@@ -304,7 +305,7 @@ namespace Ralvetro
 			WriteLog("Server is down.\r\n");
 			try
 			{
-			System.Threading.Thread.CurrentThread.Abort();
+			listenSocket.Close();
 			}
 			catch
 			{
@@ -334,7 +335,7 @@ namespace Ralvetro
 
                 System.Net.IPAddress localaddr = System.Net.IPAddress.Parse(ListAddress[0].ToString());
                 System.Net.IPEndPoint localEndPoint = new System.Net.IPEndPoint(localaddr, int.Parse(PortNumber.ToString()));
-                System.Net.Sockets.Socket socket = new System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Stream, System.Net.Sockets.ProtocolType.Tcp);
+                System.Net.Sockets.Socket socket = listenSocket = new System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Stream, System.Net.Sockets.ProtocolType.Tcp);
                 socket.Bind(localEndPoint);
                 socket.Listen(20);
                 shutdown = false;

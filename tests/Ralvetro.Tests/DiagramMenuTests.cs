@@ -44,5 +44,20 @@ namespace Ralvetro.Tests
                 Assert.Equal(Color.FromArgb(255, 255, 0), wheel.Comp1.BackColor);
             }
         }
+
+        [Fact]
+        public void LayerMenuBringsTheSelectedShapeToFrontAndSendsItToBack()
+        {
+            using (frmMain main = Driver.Start(FileMenuTests.Temp("layers.emd")))
+            {
+                FlowChart chart = Chart(main);
+                Box box = chart.Objects.OfType<Box>().First();
+                chart.Selection.AddObject(box);
+                Driver.Run(main, "menuBringToFront_Activate");
+                Assert.Equal(chart.Objects.Count - 1, box.ZIndex);
+                Driver.Run(main, "menuSendToBack_Activate");
+                Assert.Equal(0, box.ZIndex);
+            }
+        }
     }
 }

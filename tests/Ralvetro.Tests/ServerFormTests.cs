@@ -35,7 +35,7 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
-        public void ServesFilesAndFallsBackToTheDefaultPage()
+        public void ServesFilesFallsBackToTheDefaultPageAndStops()
         {
             string root = Path.Combine(Path.GetTempPath(), "ralvetro-web-" + FreePort());
             Directory.CreateDirectory(root);
@@ -50,6 +50,8 @@ namespace Ralvetro.Tests
             Assert.Equal("<p>hello</p>", System.Text.Encoding.ASCII.GetString(Get(url + "page.htm", out type)));
             Assert.Equal("text/html", type);
             Assert.Equal("<p>default</p>", System.Text.Encoding.ASCII.GetString(Get(url + "missing.htm", out type)));
+            server.StopServer();
+            Assert.Throws<SocketException>(() => new TcpClient("127.0.0.1", port));
         }
     }
 }

@@ -162,9 +162,9 @@ namespace Ralvetro.Tests
                 string results = null;
                 Driver.Run(main, "menuWordFinder_Activate", f =>
                 {
-                    Driver.Run(() => Driver.Find(f, "&Nouns").PerformClick(), Driver.Choose(file));
+                    Driver.Find(f, "&Nouns").PerformClick();
                     results = ((WordFinder)f).ResultsBox.Text;
-                });
+                }, Driver.Choose(file));
                 Assert.Equal("kettle\t(2)\n", results.Replace("\r", ""));
             }
         }
