@@ -67,6 +67,11 @@ Module Ui
                          Return False
                      End If
                      name.Text = file
+                     ' The dialog lists its folder on a thread that Invokes it; closing it in the middle deadlocks.
+                     Dim until As DateTime = DateTime.Now.AddSeconds(1)
+                     While DateTime.Now < until
+                         Application.DoEvents()
+                     End While
                      Click(f, If(Find(Of Button)(f, Function(b) b.Text = "Save") Is Nothing, "Open", "Save"))
                      Return True
                  End Function)

@@ -65,7 +65,7 @@ namespace Ralvetro.Tests
                 f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
                 // Mono's dialog makes thumbnails of the folder's images on a thread that Invokes the
                 // dialog; closing it in the middle deadlocks, so let that finish first
-                for (DateTime t = DateTime.Now.AddMilliseconds(500); DateTime.Now < t; ) Application.DoEvents();
+                for (DateTime t = DateTime.Now.AddSeconds(1); DateTime.Now < t; ) Application.DoEvents();
                 Find(f, "Open", "Save").PerformClick();
             };
         }

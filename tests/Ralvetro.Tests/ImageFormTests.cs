@@ -314,6 +314,19 @@ namespace Ralvetro.Tests
             c.Window.Dispose();
         }
 
+        // frmChild1's "Model Rectangle": the picture as a DirectX model, its corners fanned round the centre.
+        [Fact]
+        public void SavesThePictureAsARectangleModel()
+        {
+            var c = new Canvas(Picture("png"));
+            // The model then opens in the .x viewer, which this machine lacks.
+            Driver.Run(() => Record.Exception(c.ModelRectangle), Choose("model.x"));
+            string x = File.ReadAllText(Path.Combine(Dir, "model.x")).Replace("\r", "");
+            Assert.StartsWith("xof 0302txt 0032\nFrame Model {\nMesh M1 {\n5;\n1;29;0;,\n40;29;0;,\n40;0;0;,\n1;0;0;,\n20.5;14.5;0;;\n4;\n3;0,1,4;,\n", x);
+            Assert.EndsWith("3;3,0,4;;\nMeshTextureCoords {\n5;\n0.025;0.0333;,\n1;0.0333;,\n1;1;,\n0.025;1;,\n0.5125;0.5167;;\n}\n}\n}\n", x);
+            c.Window.Dispose();
+        }
+
         // Answers the Transparent dialog: clicks the white palette cell, then Finish.
         static void PickWhite(Form f)
         {
