@@ -41,11 +41,12 @@ namespace Ralvetro.Tests
             public Bitmap Pixels { get { return GetBitmapRectangle(0, 0, GetWidth(), GetHeight()); } }
         }
 
-        static readonly string Dir = Path.Combine(Path.GetTempPath(), "ralvetro-image-" + Guid.NewGuid().ToString("N"));
+        // Each test writes in a folder of its own: Mono's file dialogs make thumbnails of a folder's pictures.
+        readonly string Dir = Path.Combine(Path.GetTempPath(), "ralvetro-image-" + Guid.NewGuid().ToString("N"));
         static readonly Color Blue = Color.FromArgb(60, 120, 180);
 
         // A 40 x 30 picture: the left half blue-grey, the right half white, a black square at the top left.
-        static string Picture(string ext)
+        string Picture(string ext)
         {
             Directory.CreateDirectory(Dir);
             string path = Path.Combine(Dir, Guid.NewGuid().ToString("N") + "." + ext);
@@ -368,7 +369,7 @@ namespace Ralvetro.Tests
 
         // Names the file in Dir (null keeps the name offered) and saves. Mono's file dialog locks up
         // when closed while it still makes thumbnails of the folder's pictures, so it waits a little.
-        static Action<Form> Choose(string name)
+        Action<Form> Choose(string name)
         {
             return f =>
             {
