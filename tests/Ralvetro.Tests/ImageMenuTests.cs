@@ -107,7 +107,7 @@ namespace Ralvetro.Tests
                 Driver.Run(main, "Iconify16_Activate", Driver.Choose(png.Replace(".png", "-Quantize8.gif")), Driver.Ok, Driver.Choose(bmp), Driver.Ok);
                 using (var b = new Bitmap(bmp.Replace(".bmp", "-RGB.bmp"))) Assert.Equal(new Size(16, 16), b.Size);
                 using (var b = new Bitmap(bmp.Replace(".bmp", "-RGB.jpg"))) Assert.Equal(new Size(16, 16), b.Size);
-                using (var b = new Bitmap(bmp.Replace(".bmp", "-Indexed.gif"))) Assert.Equal(PixelFormatOf(b), System.Drawing.Imaging.PixelFormat.Format8bppIndexed);
+                using (var b = new Bitmap(bmp.Replace(".bmp", "-Indexed.gif"))) Assert.Equal(System.Drawing.Imaging.PixelFormat.Format8bppIndexed, PixelFormatOf(b));
             }
         }
 
