@@ -130,10 +130,10 @@ namespace Ralvetro.Tests
                 Driver.Run(main, "File_Print_Activate", note);
                 Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
                 Driver.Run(main, "File_Print_Preview_Activate", note, note);
-                // Mono says "No printers are installed." in an Error box for page setup (and once a run
-                // for the first preview)
-                Assert.Equal("Error", seen[0]);
-                Assert.Equal(new[] { "Preview of PrintDocument", "Print", "Preview of PrintDocument" }, seen.Where(s => s != "Error"));
+                // Without a printer Mono says "No printers are installed." in an Error box for page setup
+                // (and once a run for the first preview)
+                Assert.Contains(seen[0], new[] { "Error", "Page Setup" });
+                Assert.Equal(new[] { "Preview of PrintDocument", "Print", "Preview of PrintDocument" }, seen.Where(s => s != "Error" && s != "Page Setup"));
             }
         }
 
