@@ -13,6 +13,15 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:97
   sleep 2
 fi
+# Printing goes to the PDF printer of printer-driver-cups-pdf (jobs land in ~/PDF); cupsd is started
+# here, as nothing else starts it on this machine.
+if command -v cupsd >/dev/null && ! lpstat -r 2>/dev/null | grep -q "is running"; then
+  cupsd
+  for i in $(seq 50); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
+fi
+if command -v cupsd >/dev/null && ! lpstat -p PDF >/dev/null 2>&1; then
+  lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null && lpadmin -d PDF
+fi
 runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48
 passed=0 failed=0
 for dll in tests/*/bin/*.Tests.dll; do

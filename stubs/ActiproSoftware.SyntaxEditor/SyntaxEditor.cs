@@ -105,7 +105,10 @@ namespace ActiproSoftware.SyntaxEditor
 		{
 			PrintPreviewDialog dialog = new PrintPreviewDialog();
 			dialog.Document = PrintSettings.PrintDocument;
+			// Mono's preview leaves its own controller on the document, so a print after it went nowhere
+			PrintController controller = PrintSettings.PrintDocument.PrintController;
 			dialog.ShowDialog(this);
+			PrintSettings.PrintDocument.PrintController = controller;
 		}
 
 		// Lays the document's lines out in the margins, wrapping long ones, as many pages as they need.
@@ -114,6 +117,12 @@ namespace ActiproSoftware.SyntaxEditor
 			string[] lines = document.Text.Split('\n');
 			Rectangle m = e.MarginBounds;
 			float y = m.Top;
+			// Mono's printer Graphics places text in points; this maps the page's hundredths of an inch onto them
+			if (!PrintSettings.PrintDocument.PrintController.IsPreview)
+			{
+				e.Graphics.PageUnit = GraphicsUnit.Point;
+				e.Graphics.Transform = new System.Drawing.Drawing2D.Matrix(0.72f, 0, 0, 0.72f, 0, 0); // the Graphics carries over from page to page
+			}
 			while (printLine < lines.Length)
 			{
 				float h = Math.Max(Font.GetHeight(e.Graphics), e.Graphics.MeasureString(lines[printLine], Font, m.Width).Height);

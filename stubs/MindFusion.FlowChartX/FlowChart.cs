@@ -374,21 +374,46 @@ namespace MindFusion.FlowChartX
 			Invalidate();
 		}
 
-		// Printing: one page at PrintOptions.Scale percent, with the header line above.
+		// Printing at PrintOptions.Scale percent, on as many pages as the diagram covers, each with the header line above.
 		PrintDocument PrintDoc()
 		{
 			var pd = new PrintDocument();
+			int page = 0;
 			pd.DocumentName = PrintOptions.DocumentName;
+			pd.BeginPrint += delegate { page = 0; };
 			pd.PrintPage += (s, e) =>
 			{
 				Graphics g = e.Graphics;
 				Rectangle m = e.MarginBounds;
+				float k = UnitPx(100) * PrintOptions.Scale / 100;
+				int columns = Math.Max(1, (int)Math.Ceiling(docExtents.Width * k / m.Width - 0.001));
+				int rows = Math.Max(1, (int)Math.Ceiling(docExtents.Height * k / m.Height - 0.001));
+				// Mono's printer Graphics places text in points, so the page is laid out in them there
+				bool printer = !pd.PrintController.IsPreview;
+				float dpi = printer ? 72 : g.DpiX;
+				if (printer)
+				{
+					g.PageUnit = GraphicsUnit.Point;
+					g.ResetClip();
+					g.Transform = new Matrix(0.72f, 0, 0, 0.72f, 0, 0); // the Graphics carries over from page to page
+				}
 				if (!string.IsNullOrEmpty(PrintOptions.HeaderFormat))
 					g.DrawString(PrintOptions.HeaderFormat.Replace("%D", PrintOptions.DocumentName), Font, Brushes.Black, m.X, e.PageBounds.Top + (m.Top - e.PageBounds.Top) / 2);
-				g.SetClip(m);
-				Setup(g, PrintOptions.Scale, new PointF(m.X * g.DpiX / 100, m.Y * g.DpiY / 100), g.DpiX);
+				if (!printer) g.SetClip(m);
+				Setup(g, PrintOptions.Scale, new PointF((m.X - page % columns * m.Width) * dpi / 100, (m.Y - page / columns * m.Height) * dpi / 100), dpi);
+				if (printer)
+				{
+					g.PageUnit = GraphicsUnit.Point;
+					g.Transform = g.Transform; // set again in the new unit; Mono would place the first shape by the old one
+					// the margins, in the diagram's units
+					Matrix back = g.Transform;
+					back.Invert();
+					var corners = new[] { new PointF(m.Left * 0.72f, m.Top * 0.72f), new PointF(m.Right * 0.72f, m.Bottom * 0.72f) };
+					back.TransformPoints(corners);
+					g.SetClip(RectangleF.FromLTRB(corners[0].X, corners[0].Y, corners[1].X, corners[1].Y));
+				}
 				Render(g, false);
-				e.HasMorePages = false;
+				e.HasMorePages = ++page < columns * rows;
 			};
 			return pd;
 		}

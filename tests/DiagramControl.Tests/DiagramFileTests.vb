@@ -49,6 +49,27 @@ Public Class DiagramFileTests
     End Sub
 
     <Fact>
+    Public Sub PrintPreviewLaysTheDiagramOutOnAsManyPagesAsItsScaleNeeds()
+        Dim d As DiagramForm = NewDiagram()
+        Dim pages As New List(Of Integer)
+        For Each scale As String In {"PrintScale10", "PrintScale200"}
+            d.Command(scale)
+            OnDialog(Function(f)
+                         Dim pd As Printing.PrintDocument = CType(f, PrintPreviewDialog).Document
+                         Dim pagesOf As New Printing.PreviewPrintController
+                         pd.PrintController = pagesOf
+                         pd.Print()
+                         pages.Add(pagesOf.GetPreviewPageInfo().Length)
+                         f.Close()
+                         Return True
+                     End Function)
+            d.Command("PrintPreview")
+        Next
+        ' 800 by 780 pixels at 200% is 3 pages wide and 2 high within the margins of A4 or Letter
+        Assert.Equal({1, 6}, pages)
+    End Sub
+
+    <Fact>
     Public Sub ImageExportsWriteTheDiagramPicture()
         Dim d As DiagramForm = NewDiagram()
         d.Command("ShapeStepRectangle")

@@ -45,7 +45,7 @@ namespace Ralvetro.Tests
                 seen = f;
                 f.VisibleChanged += delegate { seen = null; };
                 // Answered after the tick, so a message box the answer opens doesn't stop the timer
-                f.BeginInvoke(n < answers.Length ? answers[n] : f2 => f2.DialogResult = DialogResult.Cancel, f);
+                f.BeginInvoke(n < answers.Length ? answers[n] : f2 => { if (IsFileDialog(f2)) Settle(); f2.DialogResult = DialogResult.Cancel; }, f);
                 n++;
             };
             timer.Start();
@@ -63,11 +63,21 @@ namespace Ralvetro.Tests
             return f =>
             {
                 f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
-                // Mono's dialog makes thumbnails of the folder's images on a thread that Invokes the
-                // dialog; closing it in the middle deadlocks, so let that finish first
-                for (DateTime t = DateTime.Now.AddSeconds(1); DateTime.Now < t; ) Application.DoEvents();
+                Settle();
                 Find(f, "Open", "Save").PerformClick();
             };
+        }
+
+        // Mono's file dialog makes thumbnails of the folder's images on a thread that Invokes the
+        // dialog; closing it in the middle deadlocks, so let that finish first
+        static void Settle()
+        {
+            for (DateTime t = DateTime.Now.AddSeconds(1); DateTime.Now < t; ) Application.DoEvents();
+        }
+
+        static bool IsFileDialog(Control c)
+        {
+            return c.GetType().Name == "MWFFileView" || c.Controls.Cast<Control>().Any(IsFileDialog);
         }
 
         // The first button under c with one of the texts

@@ -119,22 +119,44 @@ namespace Ralvetro.Tests
         }
     
         [Fact]
-        public void PrintPreviewAndPageSetupOnTheTextAndDiagramTabsReachMonosPrintDialogs()
+        public void PrintOnTheTextAndDiagramTabsGoesToThePrinterAfterPageSetupAndPreview()
         {
             using (frmMain main = Driver.Start(Temp("print.txt")))
             {
                 var seen = new List<string>();
-                Action<Form> note = f => { seen.Add(f is PrintPreviewDialog ? "Preview of " + ((PrintPreviewDialog)f).Document.GetType().Name : f.Text); f.DialogResult = DialogResult.Cancel; };
+                Action<Form> note = f => { seen.Add(f is PrintPreviewDialog ? "Preview" : f.Text); f.DialogResult = DialogResult.Cancel; };
                 Driver.Run(main, "File_Page_Setup_Activate", note);
-                Driver.Run(main, "File_Print_Preview_Activate", note, note);
-                Driver.Run(main, "File_Print_Activate", note);
+                Driver.Run(main, "File_Print_Preview_Activate", note);
+                Assert.Contains("alpha beta", Printed(() => Driver.Run(main, "File_Print_Activate", f => { seen.Add(f.Text); Driver.Ok(f); })));
                 Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
-                Driver.Run(main, "File_Print_Preview_Activate", note, note);
-                // Without a printer Mono says "No printers are installed." in an Error box for page setup
-                // (and once a run for the first preview)
-                Assert.Contains(seen[0], new[] { "Error", "Page Setup" });
-                Assert.Equal(new[] { "Preview of PrintDocument", "Print", "Preview of PrintDocument" }, seen.Where(s => s != "Error" && s != "Page Setup"));
+                Driver.Run(main, "File_Print_Preview_Activate", note);
+                Assert.Equal(new[] { "Page Setup", "Preview", "Print", "Preview" }, seen);
             }
+            using (frmMain main = Driver.Start(Temp("print.emd")))
+            {
+                Driver.Child(main).diagramForm1.Command("PrintScale100");
+                string printed = Printed(() => Driver.Run(main, "File_Print_Activate"));
+                Assert.Contains("Topic", printed);
+                Assert.Equal(2, printed.Count(c => c == '\f')); // 800 pixels wide: two pages side by side
+            }
+        }
+
+        // The text of the job that the PDF printer (installed by .ci/run) writes into ~/PDF
+        static string Printed(Action print)
+        {
+            string dir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF");
+            Func<string, string> stamp = f => f + File.GetLastWriteTimeUtc(f).Ticks;
+            var before = Directory.Exists(dir) ? Directory.GetFiles(dir).Select(stamp).ToList() : new List<string>();
+            print();
+            for (DateTime t = DateTime.Now.AddSeconds(30); DateTime.Now < t; System.Threading.Thread.Sleep(250))
+                foreach (string pdf in Directory.Exists(dir) ? Directory.GetFiles(dir).Where(f => !before.Contains(stamp(f))) : new string[0])
+                    using (var read = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("pdftotext", "\"" + pdf + "\" -") { UseShellExecute = false, RedirectStandardOutput = true }))
+                    {
+                        string text = read.StandardOutput.ReadToEnd();
+                        read.WaitForExit();
+                        if (read.ExitCode == 0) return text;
+                    }
+            return "";
         }
 
         [Theory]

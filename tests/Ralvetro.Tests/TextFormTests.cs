@@ -196,14 +196,5 @@ namespace Ralvetro.Tests
             Assert.Contains(@"{\cf1 int} x;", File.ReadAllText(rtf));
             File.Delete(rtf);
         }
-
-        [Fact]
-        public void PrintPreviewShowsTheDocument()
-        {
-            PrintPreviewDialog preview = null;
-            Action<Form> seen = f => { preview = preview ?? f as PrintPreviewDialog; f.Close(); };
-            Driver.Run(text.FilePrintPreview, seen, seen); // with no printer, a message box comes first
-            Assert.Same(Editor.PrintSettings.PrintDocument, preview.Document);
-        }
     }
 }
