@@ -19,7 +19,7 @@ if command -v cupsd >/dev/null && ! lpstat -r 2>/dev/null | grep -q "is running"
   cupsd
   for i in $(seq 50); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
 fi
-if command -v cupsd >/dev/null && ! lpstat -p PDF >/dev/null 2>&1; then
+if command -v cupsd >/dev/null; then
   lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null && lpadmin -d PDF
 fi
 runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48
