@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports DiagramControl
 Imports MindFusion.FlowChartX
 
@@ -15,6 +16,48 @@ Public Class TableTests
         OnDialog(Function(f) Answer(f, "Id", "int"))
         Mouse(Chart(d), "DoubleClick", r.X + 5, r.Bottom - 2)
         Assert.Equal({"Id", "int"}, {t(0, t.RowsCount - 1).Text, t(1, t.RowsCount - 1).Text})
+    End Sub
+
+    <Fact>
+    Public Sub RightClickMenusRenameTheTableAndDeleteARow()
+        Dim d As DiagramForm = NewDiagram()
+        d.AddTable()
+        Dim t As Table = Chart(d).Tables(0)
+        OnDialog(Function(f) Answer(f, "Name", "varchar"))
+        Mouse(Chart(d), "DoubleClick", 20, 18)
+        Dim rows As Integer = t.RowsCount
+
+        OnDialog(Function(f)
+                     f.Controls.OfType(Of TextBox)().Single().Text = "Customer"
+                     Click(f, "OK")
+                     Return True
+                 End Function)
+        RightClick(d, 20, 18, "cmTable", 1) ' Rename table
+        Assert.Equal("Customer", t.Caption)
+
+        Dim r As RectangleF = t.BoundingRect
+        RightClick(d, r.X + 5, r.Y + t.CaptionHeight + (rows - 0.5) * t.RowHeight, "cmRow", 4) ' Delete the last row
+        Assert.Equal(rows - 1, t.RowsCount)
+    End Sub
+
+    ' A right click on the chart, then the menu that it opens is walked with the arrow keys to the
+    ' item'th item and Enter (Mono's menu loop runs no timers; an Invoke reaches it)
+    Private Sub RightClick(ByVal d As DiagramForm, ByVal x As Integer, ByVal y As Integer, ByVal menu As String, ByVal item As Integer)
+        Const inside As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim m As Menu = d.GetType().GetProperty(menu, inside).GetValue(d)
+        Dim choose As Action = Sub()
+                                   Dim tracker As Object = GetType(Menu).GetProperty("Tracker", inside).GetValue(m)
+                                   For Each k As Keys In Enumerable.Repeat(Keys.Down, item).Concat({Keys.Return})
+                                       tracker.ProcessKeys(Message.Create(IntPtr.Zero, &H100, k, IntPtr.Zero), k)
+                                   Next
+                               End Sub
+        Dim t As New Threading.Thread(Sub()
+                                          Threading.Thread.Sleep(300)
+                                          d.BeginInvoke(choose)
+                                      End Sub)
+        t.Start()
+        Mouse(Chart(d), "Down", x, y, MouseButtons.Right)
+        Mouse(Chart(d), "Up", x, y, MouseButtons.Right)
     End Sub
 
     Private Function Answer(ByVal f As Form, ByVal name As String, ByVal type As String) As Boolean
