@@ -399,19 +399,18 @@ namespace MindFusion.FlowChartX
 				}
 				if (!string.IsNullOrEmpty(PrintOptions.HeaderFormat))
 					g.DrawString(PrintOptions.HeaderFormat.Replace("%D", PrintOptions.DocumentName), Font, Brushes.Black, m.X, e.PageBounds.Top + (m.Top - e.PageBounds.Top) / 2);
-				if (!printer) g.SetClip(m);
 				Setup(g, PrintOptions.Scale, new PointF((m.X - page % columns * m.Width) * dpi / 100, (m.Y - page / columns * m.Height) * dpi / 100), dpi);
 				if (printer)
 				{
 					g.PageUnit = GraphicsUnit.Point;
 					g.Transform = g.Transform; // set again in the new unit; Mono would place the first shape by the old one
-					// the margins, in the diagram's units
-					Matrix back = g.Transform;
-					back.Invert();
-					var corners = new[] { new PointF(m.Left * 0.72f, m.Top * 0.72f), new PointF(m.Right * 0.72f, m.Bottom * 0.72f) };
-					back.TransformPoints(corners);
-					g.SetClip(RectangleF.FromLTRB(corners[0].X, corners[0].Y, corners[1].X, corners[1].Y));
 				}
+				// clipped to the margins, taken into the diagram's units
+				Matrix back = g.Transform;
+				back.Invert();
+				var corners = new[] { new PointF(m.Left * dpi / 100, m.Top * dpi / 100), new PointF(m.Right * dpi / 100, m.Bottom * dpi / 100) };
+				back.TransformPoints(corners);
+				g.SetClip(RectangleF.FromLTRB(corners[0].X, corners[0].Y, corners[1].X, corners[1].Y));
 				Render(g, false);
 				e.HasMorePages = ++page < columns * rows;
 			};
