@@ -30,44 +30,39 @@ Public Class DialogTests
 
     <Fact>
     Public Sub LayoutWizardArrangesATree()
-        Dim d As DiagramForm = NewDiagram()
-        d.Command("ShapeChoiceDiamond")
-        Dim boxes = Chart(d).Objects.OfType(Of Box)().ToList()
-        Chart(d).Selection.Clear()
-        Chart(d).Selection.AddObject(boxes(0))
-        OnDialog(Function(f)
-                     For i As Integer = 1 To 8
-                         Click(f, "Next >")
-                     Next
-                     Click(f, "Finish")
-                     Return True
-                 End Function)
-        d.SetShapeLayout()
+        Dim boxes = LaidOut(1, "Hierarchical Tree", 8)
         Assert.True(boxes(1).BoundingRect.Top > boxes(0).BoundingRect.Bottom)
     End Sub
 
     <Fact>
     Public Sub LayoutWizardSpreadsLinkedBoxesToTheSpringDistance()
-        Dim d As DiagramForm = NewDiagram()
-        d.Command("ShapeChoiceDiamond")
-        Dim boxes = Chart(d).Objects.OfType(Of Box)().ToList()
-        Chart(d).Selection.Clear()
-        boxes.ForEach(Sub(b) Chart(d).Selection.AddObject(b))
-        OnDialog(Function(f)
-                     Find(Of RadioButton)(f, Function(r) r.Text = "Force-Directed Graph").Checked = True
-                     For i As Integer = 1 To 3
-                         Click(f, "Next >")
-                     Next
-                     Click(f, "Finish")
-                     Return True
-                 End Function)
-        d.SetShapeLayout()
+        Dim boxes = LaidOut(2, "Force-Directed Graph", 3)
         ' the wizard's preset Optimal Element Distance, 256, or a larger box's side
         Dim spring As Single = boxes.Max(Function(b) Math.Max(256, Math.Max(b.BoundingRect.Width, b.BoundingRect.Height)))
         Dim a As RectangleF = boxes(0).BoundingRect, b2 As RectangleF = boxes(1).BoundingRect
         Dim apart As Double = Math.Sqrt((a.X + a.Width / 2 - b2.X - b2.Width / 2) ^ 2 + (a.Y + a.Height / 2 - b2.Y - b2.Height / 2) ^ 2)
         Assert.InRange(apart, spring * 0.8, spring * 1.2)
     End Sub
+
+    ' The two linked boxes of the choice template, laid out by the layout wizard with the first
+    ' selected ones selected: the first page's choice, then Next through its pages and Finish.
+    Private Function LaidOut(ByVal selected As Integer, ByVal choice As String, ByVal pages As Integer) As List(Of Box)
+        Dim d As DiagramForm = NewDiagram()
+        d.Command("ShapeChoiceDiamond")
+        Dim boxes = Chart(d).Objects.OfType(Of Box)().ToList()
+        Chart(d).Selection.Clear()
+        boxes.Take(selected).ToList().ForEach(Sub(b) Chart(d).Selection.AddObject(b))
+        OnDialog(Function(f)
+                     Find(Of RadioButton)(f, Function(r) r.Text = choice).Checked = True
+                     For i As Integer = 1 To pages
+                         Click(f, "Next >")
+                     Next
+                     Click(f, "Finish")
+                     Return True
+                 End Function)
+        d.SetShapeLayout()
+        Return boxes
+    End Function
 
     <Fact>
     Public Sub NumericDialogSetsTheShadow()
