@@ -394,6 +394,7 @@ Partial Public Class DiagramForm
                         ' table goes to (24, 27) at size 50 by 60.
                         t = fcx.CreateTable(15 + iTableCount * 3, 15 + iTableCount * 4, 50, 60)
                         t.Caption = "Table" & iTableCount.ToString()
+                        t.AddRow()
                         ' The first column is marked as the key column and gets the "integer" and
                         ' "ID" texts below.
                         t.Columns(0).ColumnStyle = EColumnStyle.ecsPrimaryKey

@@ -105,8 +105,10 @@ namespace ActiproSoftware.SyntaxEditor
 		{
 			PrintPreviewDialog dialog = new PrintPreviewDialog();
 			dialog.Document = PrintSettings.PrintDocument;
-			// Mono's preview leaves its own controller on the document, so a print after it went nowhere
+			// Mono's preview would print through the status-dialog controller that the Print dialog left on the
+			// document, and leaves its own there after, which a print then went through: it is set aside meanwhile
 			PrintController controller = PrintSettings.PrintDocument.PrintController;
+			PrintSettings.PrintDocument.PrintController = null;
 			dialog.ShowDialog(this);
 			PrintSettings.PrintDocument.PrintController = controller;
 		}

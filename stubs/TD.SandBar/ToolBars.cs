@@ -64,7 +64,9 @@ namespace TD.SandBar
 		{
 			Shown = value;
 			base.SetVisibleCore(value);
-			if (Parent != null)
+			if (Parent is Form)
+				Parent.Visible = value;
+			else if (Parent != null)
 				Parent.PerformLayout();
 		}
 

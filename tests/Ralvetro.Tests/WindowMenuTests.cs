@@ -48,6 +48,22 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
+        public void FloatingToolbarsShowAndHideWithTheTab()
+        {
+            using (frmMain main = Driver.Start(FileMenuTests.Temp("float.txt")))
+            {
+                Func<string, bool> shown = bar => ((TD.SandBar.ToolBar)typeof(frmMain).GetField(bar, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main)).Parent.Visible;
+                Driver.Run(main, "Toolbars_Float_Activate");
+                Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabImage;
+                Assert.False(shown("toolOutline"));
+                Assert.True(shown("toolBrushes"));
+                Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabText;
+                Assert.True(shown("toolOutline"));
+                Assert.False(shown("toolBrushes"));
+            }
+        }
+
+        [Fact]
         public void AboutShowsTheRegisterDialogOkGoesOnCancelCloses()
         {
             using (frmMain main = Driver.Start())
