@@ -139,9 +139,9 @@ namespace Ralvetro
 		private void panel1_MouseMove(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
 			// Integer division maps the pointer to a 16 by 16 cell. For example, on a 144-pixel
-			// panel each cell is 9 pixels, so Y=40 gives row 4.
-			int ycoord = (int)(e.Y/(panel1.Width/16.0f));
-			int xcoord = (int)(e.X/(panel1.Height/16.0f));
+			// high panel each cell is 9 pixels high, so Y=40 gives row 4.
+			int ycoord = (int)(e.Y/(panel1.Height/16.0f));
+			int xcoord = (int)(e.X/(panel1.Width/16.0f));
 			CurrentEntry= 16* ycoord + xcoord;
 			// The index is clamped when the palette has fewer than 256 entries, so clicking an
 			// empty cell picks the last real entry.

@@ -1,6 +1,9 @@
 using System.Drawing;
+using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Windows.Forms;
+using System.Xml.Linq;
 using MindFusion.FlowChartX;
 using Xunit;
 
@@ -8,9 +11,53 @@ namespace Ralvetro.Tests
 {
     public class DiagramMenuTests
     {
-        static FlowChart Chart(frmMain main)
+        // The diagram ("fcx") or the shape palette beside it ("fcxbar")
+        static FlowChart Chart(frmMain main, string name = "fcx")
         {
-            return (FlowChart)typeof(DiagramControl.DiagramForm).GetProperty("fcx", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(Driver.Child(main).diagramForm1);
+            return (FlowChart)typeof(DiagramControl.DiagramForm).GetProperty(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(Driver.Child(main).diagramForm1);
+        }
+
+        static void Mouse(Control c, string what, int x, int y)
+        {
+            typeof(Control).GetMethod("On" + what, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
+        }
+
+        [Fact]
+        public void ThePalettesTableAddsANumberedTableWithItsKeyRowThatSaveWrites()
+        {
+            string file = FileMenuTests.Temp("palette.emd");
+            using (frmMain main = Driver.Start(file))
+            {
+                for (int i = 0; i < 2; i++)
+                {
+                    Mouse(Chart(main, "fcxbar"), "MouseDown", 40, 205);
+                    Mouse(Chart(main, "fcxbar"), "MouseUp", 40, 205);
+                }
+                Table[] tables = Chart(main).Objects.OfType<Table>().ToArray();
+                Assert.Equal(new[] { "Table1", "Table2" }, tables.Select(t => t.Caption));
+                Assert.All(tables, t =>
+                {
+                    Assert.Equal(1, t.RowsCount);
+                    Assert.Equal(new[] { "integer", "ID" }, new[] { t[0, 0].Text, t[1, 0].Text });
+                    Assert.Equal(EColumnStyle.ecsPrimaryKey, t.Columns[0].ColumnStyle);
+                });
+                Driver.Run(main, "File_Save_Activate", Driver.Ok);
+                XElement saved = XDocument.Load(file).Root.Elements("Table").Single(t => (string)t.Attribute("Caption") == "Table2");
+                Assert.Equal(new[] { "integer", "ID" }, saved.Descendants("Cell").Select(c => c.Value));
+                Assert.Equal("ecsPrimaryKey", (string)saved.Element("Column").Attribute("Style"));
+            }
+        }
+
+        [Fact]
+        public void TheConnectorMenuDrawsConnectorsAndTableRelations()
+        {
+            using (frmMain main = Driver.Start(FileMenuTests.Temp("connectors.emd")))
+            {
+                Driver.Click(main, "Connector_Draw");
+                Assert.Equal(EBehavior.CreateArrow, Chart(main).Behavior);
+                Driver.Click(main, "Connector_Draw_Relations");
+                Assert.Equal(EBehavior.TableRelations, Chart(main).Behavior);
+            }
         }
 
         [Fact]

@@ -57,6 +57,13 @@ namespace Ralvetro.Tests
 
         public static void Ok(Form f) { f.DialogResult = DialogResult.OK; }
 
+        // Clicks frmMain's menu item or toolbar button of that name
+        public static void Click(frmMain main, string item)
+        {
+            object sandBarItem = typeof(frmMain).GetField(item, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main);
+            ((ToolStripItem)typeof(TD.SandBar.ToolbarItemBase).GetField("Item", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(sandBarItem)).PerformClick();
+        }
+
         // Types the path into a file dialog and presses Open or Save
         public static Action<Form> Choose(string path)
         {

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
 
@@ -61,6 +62,9 @@ namespace Ralvetro.Tests
                 Driver.Child(main).textForm1.SetText("saved text");
                 Assert.Equal(1, Driver.Run(main, "File_Save_Activate", Driver.Ok));
                 Assert.Equal("saved text", File.ReadAllText(file));
+                Driver.Child(main).textForm1.SetText("saved by the toolbar");
+                Assert.Equal(1, Driver.Run(() => Driver.Click(main, "btnFileSave"), Driver.Ok));
+                Assert.Equal("saved by the toolbar", File.ReadAllText(file));
             }
         }
 
@@ -125,12 +129,16 @@ namespace Ralvetro.Tests
             {
                 var seen = new List<string>();
                 Action<Form> note = f => { seen.Add(f is PrintPreviewDialog ? "Preview" : f.Text); f.DialogResult = DialogResult.Cancel; };
+                Action<Form> textPreview = f => { seen.Add("Preview" + Inked((PrintPreviewDialog)f)); f.DialogResult = DialogResult.Cancel; };
                 Driver.Run(main, "File_Page_Setup_Activate", note);
-                Driver.Run(main, "File_Print_Preview_Activate", note);
-                Assert.Contains("alpha beta", Printed(() => Driver.Run(main, "File_Print_Activate", f => { seen.Add(f.Text); Driver.Ok(f); })));
+                Driver.Run(main, "File_Print_Preview_Activate", textPreview);
+                Action<Form> print = f => { seen.Add(f.Text); Driver.Find(f, "OK").PerformClick(); };
+                Assert.Contains("alpha beta", Printed(() => Driver.Run(main, "File_Print_Activate", print)));
+                Driver.Run(main, "File_Print_Preview_Activate", textPreview);
+                Assert.Contains("alpha beta", Printed(() => Driver.Run(main, "File_Print_Activate", print)));
                 Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
                 Driver.Run(main, "File_Print_Preview_Activate", note);
-                Assert.Equal(new[] { "Page Setup", "Preview", "Print", "Preview" }, seen);
+                Assert.Equal(new[] { "Page Setup", "Preview inked", "Print", "Preview inked", "Print", "Preview" }, seen);
             }
             using (frmMain main = Driver.Start(Temp("print.emd")))
             {
@@ -139,6 +147,21 @@ namespace Ralvetro.Tests
                 Assert.Contains("Topic", printed);
                 Assert.Equal(2, printed.Count(c => c == '\f')); // 800 pixels wide: two pages side by side
             }
+        }
+
+        // " inked" when the preview's first page has anything drawn on it
+        static string Inked(PrintPreviewDialog preview)
+        {
+            Control control = preview.Controls.OfType<PrintPreviewControl>().Single();
+            FieldInfo pages = typeof(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic | BindingFlags.Instance);
+            for (DateTime t = DateTime.Now.AddSeconds(5); pages.GetValue(control) == null && DateTime.Now < t; ) Application.DoEvents();
+            var infos = (System.Drawing.Printing.PreviewPageInfo[])pages.GetValue(control);
+            if (infos == null || infos.Length == 0) return " blank";
+            var page = (Bitmap)infos[0].Image;
+            for (int y = 0; y < page.Height; y += 2)
+                for (int x = 0; x < page.Width; x += 2)
+                    if (page.GetPixel(x, y).GetBrightness() < 0.5) return " inked";
+            return " blank";
         }
 
         // The text of the job that the PDF printer (installed by .ci/run) writes into ~/PDF

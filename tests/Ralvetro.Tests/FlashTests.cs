@@ -27,11 +27,10 @@ namespace Ralvetro.Tests
             return main;
         }
 
-        // Saves in Dir under a Windows-style path, as the page wrapper takes the name after the last backslash
         static Action<Form> Save(string name)
         {
             File.Delete(Path.Combine(Dir, name));
-            return Driver.Choose(Dir + "\\" + name);
+            return Driver.Choose(Path.Combine(Dir, name));
         }
 
         static Action<Form> Text(string text)
@@ -129,6 +128,7 @@ namespace Ralvetro.Tests
         public void FlashAnimationFromImagesLoopsTheSoundAndFadesAllButTheFirstImage()
         {
             frmMain main = Start(c => c.tabText);
+            File.Delete(Path.Combine(Dir, "images.htm"));
             Driver.Run(main, "SWFTemplate_Activate", Save("images.swf"), Text("12"), Sound(), f => f.DialogResult = DialogResult.Cancel,
                 Picture(Color.Red, "6", "1"), Picture(Color.Blue, "6", "1"), f => f.DialogResult = DialogResult.Cancel, Text("20"));
             var swf = new Swf(Path.Combine(Dir, "images.swf"));
@@ -145,7 +145,9 @@ namespace Ralvetro.Tests
             Assert.Equal(new[] { 1, 2 }, swf.Placed(0x02));
             Assert.Equal(12, swf.Placed(0x09).Count(d => d == 2));
             Assert.DoesNotContain(1, swf.Placed(0x09));
-            Assert.Contains("src=\"images.swf\"", File.ReadAllText(Path.Combine(Dir, "images.htm")));
+            string page = File.ReadAllText(Path.Combine(Dir, "images.htm"));
+            Assert.Contains("<embed src=\"images.swf\"", page);
+            Assert.Contains("width=\"640\" height=\"480\"", page);
         }
 
         static IEnumerable<T> All<T>(Control c) where T : Control

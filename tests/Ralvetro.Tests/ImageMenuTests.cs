@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Drawing.Imaging;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -41,6 +42,45 @@ namespace Ralvetro.Tests
                 Mouse(image, "MouseUp", 35, 15);
                 Assert.NotEqual(Color.White.ToArgb(), Picture(main).GetPixel(20, 15).ToArgb());
                 Assert.Equal(Color.White.ToArgb(), Picture(main).GetPixel(20, 5).ToArgb());
+            }
+        }
+
+        [Fact]
+        public void TheToolMenusFilbertAndSquareWashBrushesPaint()
+        {
+            using (frmMain main = Driver.Start(Png("brushes.png")))
+            {
+                ImageForm image = Driver.Child(main).imageForm1;
+                int y = 5;
+                foreach (string brush in new[] { "menuFilbertBrush", "menuSquareWashBrush" })
+                {
+                    Assert.Equal(Color.White.ToArgb(), Picture(main).GetPixel(20, y).ToArgb());
+                    Driver.Click(main, brush);
+                    Mouse(image, "MouseDown", 5, y);
+                    for (int x = 6; x <= 35; x++) Mouse(image, "MouseMove", x, y);
+                    Mouse(image, "MouseUp", 35, y);
+                    Assert.NotEqual(Color.White.ToArgb(), Picture(main).GetPixel(20, y).ToArgb());
+                    y += 20;
+                }
+            }
+        }
+
+        // The palette grid of the transparent-GIF dialog is wider than high here
+        [Fact]
+        public void TheTransparentColourIsThePaletteEntryUnderThePointer()
+        {
+            using (frmMain main = Driver.Start(Png("transparent.png")))
+            {
+                ColorPalette palette = null;
+                Driver.Run(main, "Image_Mode_Transparent_GIF_Activate", Driver.Choose(FileMenuTests.Temp("transparent-Quantize8.gif")), f =>
+                {
+                    Panel grid = f.Controls.OfType<Panel>().Single();
+                    Mouse(grid, "MouseMove", grid.Width / 16 - 1, 1);
+                    typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(grid, new object[] { EventArgs.Empty });
+                    palette = (ColorPalette)f.GetType().GetField("cp", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(f);
+                    f.DialogResult = DialogResult.Cancel;
+                });
+                Assert.Equal(new byte[] { 0, 255 }, new[] { palette.Entries[0].A, palette.Entries[1].A });
             }
         }
 

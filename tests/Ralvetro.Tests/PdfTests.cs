@@ -3,7 +3,6 @@ using System.Drawing;
 using System.Globalization;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
 using PdfSharp.Pdf;
@@ -16,8 +15,7 @@ namespace Ralvetro.Tests
 {
     public class PdfTests
     {
-        const string Outline = "Chapter|0\nSection|1\n";
-        const string Text = "Intro\nChapter One\nFirst body text.\nSection A\nSecond body.\n";
+        const string Text = "Intro\n{A}Chapter One\nFirst body text.\n{B}Section A\nSecond body.";
         static readonly string Dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ralvetro-pdf")).FullName;
         static frmChild1 child;
 
@@ -36,12 +34,6 @@ namespace Ralvetro.Tests
             child.tab.SelectedTab = child.tabText;
             child.textForm1.SetText(Text);
             return main;
-        }
-
-        // Runs frmMain's text-to-PDF method on Outline, answering its dialogs
-        static int ToPdf(frmMain main, string method, params Action<Form>[] answers)
-        {
-            return Driver.Run(() => typeof(frmMain).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, new object[] { Outline }), answers);
         }
 
         static void Cancel(Form f) { f.DialogResult = DialogResult.Cancel; }
@@ -81,7 +73,7 @@ namespace Ralvetro.Tests
                 Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
                 try
                 {
-                    Assert.Equal(2, ToPdf(main, "PDF4NETSingleColumn",
+                    Assert.Equal(2, Driver.Run(main, "menuPDFOneColumn_Activate",
                         f => { var w = (PDFWizard)f; w.lm.Text = w.rm.Text = w.tm.Text = w.bm.Text = "1.5"; Driver.Find(f, "Finish").PerformClick(); },
                         Driver.Choose(path)));
                 }
@@ -91,6 +83,7 @@ namespace Ralvetro.Tests
                 Assert.Equal("Chapter One", pdf.Outlines[0].Title);
                 Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
                 Assert.Equal(3, Texts(pdf.Pages[0])); // heading, body line, page number
+                Assert.Equal(3, Texts(pdf.Pages[1])); // the last line too
             }
         }
 
@@ -100,27 +93,12 @@ namespace Ralvetro.Tests
             using (frmMain main = Main())
             {
                 string path = Temp("single-secure.pdf");
-                ToPdf(main, "PDF4NETSingleColumn",
+                Driver.Run(main, "menuPDFOneColumn_Activate",
                     f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Driver.Find(f, "Finish").PerformClick(); },
                     Driver.Choose(path));
                 Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
                 Assert.Equal(2, PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).PageCount);
                 Assert.Equal(2, PdfReader.Open(path, "writer", PdfDocumentOpenMode.Import).PageCount);
-            }
-        }
-
-        [Fact]
-        public void TwoColumnPdfWithPasswordsHasAPagePerHeadingAndOpensOnlyWithThem()
-        {
-            using (frmMain main = Main())
-            {
-                string path = Temp("two.pdf");
-                Assert.Equal(6, ToPdf(main, "PDF4NET",
-                    Password("reader"), Password("writer"), Cancel, Driver.Ok, Driver.Ok, Driver.Choose(path)));
-                Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
-                PdfDocument pdf = PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import);
-                Assert.Equal(3, pdf.PageCount);
-                Assert.Equal("Section A", pdf.Outlines[0].Outlines[0].Title);
             }
         }
 

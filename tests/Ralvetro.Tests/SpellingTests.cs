@@ -91,19 +91,31 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
-        public void ThesaurusInsertsASynonymOfTheSelectedWord()
+        public void ThesaurusLooksUpTheClickedWordAndInsertsASynonymInItsPlace()
         {
-            var main = Start("I am happy today.");
+            var main = Start("I am happy today. The library.");
+            string opened = null;
+            bool found = false;
             OnDialog<ThesaurusForm>(d =>
             {
-                d.textBox1.Select(5, 5);
-                d.lookUp.PerformClick();
+                opened = d.textBox1.SelectedText + "|" + d.word.Text;
+                Action<int, int> click = (start, length) =>
+                {
+                    d.textBox1.Select(start, length);
+                    typeof(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(d.textBox1, new object[] { new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+                    d.lookUp.PerformClick();
+                };
+                click(27, 0); // in "library."
+                found = d.terms.Items.Count > 0;
+                click(5, 6); // "happy ", as a double click selects it
                 d.terms.SelectedItem = "glad (adj synonym)";
                 d.insert.PerformClick();
                 d.ok.PerformClick();
             });
             Run(main, "DocumentThesaurus");
-            Assert.Equal("I am glad today.", child.textForm1.GetText());
+            Assert.Equal("I|I", opened);
+            Assert.True(found);
+            Assert.Equal("I am glad today. The library.", child.textForm1.GetText());
         }
 
         [Fact]

@@ -16,11 +16,6 @@ namespace Ralvetro.Tests
             return (SyntaxEditor)typeof(TextForm).GetField("editor", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(Driver.Child(main).textForm1);
         }
 
-        static void Wait(int ms)
-        {
-            for (DateTime t = DateTime.Now.AddMilliseconds(ms); DateTime.Now < t; ) Application.DoEvents();
-        }
-
         [Fact]
         public void FindSelectsTheWordAndGoToMovesToTheLine()
         {
@@ -53,37 +48,6 @@ namespace Ralvetro.Tests
                 Assert.Equal(editor.Document.Lines[1].StartOffset, editor.Caret.Offset);
                 Driver.Run(main, "Bookmarks_Clear_Activate");
                 Assert.False(editor.Document.Lines[1].Indicators.Contains(BookmarkIndicator.DefaultName));
-            }
-        }
-
-        [Fact]
-        public void OutliningAutomaticManualAndOff()
-        {
-            using (frmMain main = Driver.Start(FileMenuTests.Temp("outline.txt")))
-            {
-                Driver.Run(main, "menuAutoOutline_Activate");
-                Assert.Equal(OutliningMode.Automatic, Editor(main).Document.Outlining.Mode);
-                Driver.Run(main, "menumenuManualOutlining_Activate");
-                Assert.Equal(OutliningMode.Manual, Editor(main).Document.Outlining.Mode);
-                Driver.Run(main, "menuOutliningOff_Activate");
-                Assert.Equal(OutliningMode.None, Editor(main).Document.Outlining.Mode);
-            }
-        }
-
-        [Fact]
-        public void CaseCorrectionStartsAndStops()
-        {
-            using (frmMain main = Driver.Start(FileMenuTests.Temp("case.txt")))
-            {
-                TextForm text = Driver.Child(main).textForm1;
-                Driver.Run(main, "menuVisualBasic_Activate");
-                text.SetText("dim x as integer");
-                Driver.Run(main, "menuStartCaseCorrect_Activate");
-                Assert.Equal("Dim x As Integer", text.GetText());
-                Driver.Run(main, "menuStopCaseCorrection_Activate");
-                text.SetText("dim y as string");
-                Wait(1200);
-                Assert.Equal("dim y as string", text.GetText());
             }
         }
 

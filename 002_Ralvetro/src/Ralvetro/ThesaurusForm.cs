@@ -6,9 +6,9 @@ using Keyoti.Thesaurus.Model;
 
 namespace Ralvetro
 {
-	// Thesaurus dialog: Look Up lists the meanings and synonyms of the word selected in the text
-	// (or typed in the word box); Insert puts the chosen one in place of the selection, and OK
-	// hands the text back in textBox1.
+	// Thesaurus dialog: Look Up lists the meanings and synonyms of the word in the word box, which
+	// a click in the text fills with the selected word or the word at the caret (or the user types);
+	// Insert puts the chosen one in place of that word, and OK hands the text back in textBox1.
 	public class ThesaurusForm : System.Windows.Forms.Form
 	{
 		public System.Windows.Forms.TextBox textBox1;
@@ -26,6 +26,7 @@ namespace Ralvetro
 		{
 			InitializeComponent();
 			textBox1.Text = sText;
+			PickWord(null, null);
 		}
 
 		protected override void Dispose(bool disposing)
@@ -48,6 +49,7 @@ namespace Ralvetro
 			this.textBox1.Multiline = true;
 			this.textBox1.HideSelection = false;
 			this.textBox1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical;
+			this.textBox1.MouseUp += new System.Windows.Forms.MouseEventHandler(this.PickWord);
 			this.textBox1.Bounds = new Rectangle(8, 8, 376, 150);
 			this.word.Bounds = new Rectangle(8, 166, 280, 20);
 			this.terms.Bounds = new Rectangle(8, 194, 280, 118);
@@ -73,11 +75,26 @@ namespace Ralvetro
 			this.Text = "Thesaurus";
 		}
 
+		// Selects the selected word, or the word at the caret, without the spaces and punctuation
+		// around it, and puts it in the word box.
+		private void PickWord(object sender, System.EventArgs e)
+		{
+			string text = textBox1.Text;
+			int start = textBox1.SelectionStart, end = start + textBox1.SelectionLength;
+			if (start == end)
+			{
+				while (start > 0 && char.IsLetterOrDigit(text[start - 1])) start--;
+				while (end < text.Length && char.IsLetterOrDigit(text[end])) end++;
+			}
+			while (start < end && !char.IsLetterOrDigit(text[start])) start++;
+			while (end > start && !char.IsLetterOrDigit(text[end - 1])) end--;
+			textBox1.Select(start, end - start);
+			word.Text = textBox1.SelectedText;
+		}
+
 		private void lookUp_Click(object sender, System.EventArgs e)
 		{
-			if (textBox1.SelectionLength > 0)
-				word.Text = textBox1.SelectedText.Trim();
-			matches = thesaurus1.ThesaurusEngine.GetMatchingTerms(word.Text);
+			matches = thesaurus1.ThesaurusEngine.GetMatchingTerms(word.Text.Trim());
 			terms.Items.Clear();
 			foreach (Term t in matches)
 				terms.Items.Add(t.Value + " (" + t.WordType + " " + t.Type + ")");

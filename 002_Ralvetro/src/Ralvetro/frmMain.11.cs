@@ -386,7 +386,7 @@ namespace Ralvetro
 							outlines[c] = null;
 						}
 						bool bFoundHeader = false;
-						for (int z = 0; z < lines.Length - 1; z++) {
+						for (int z = 0; z < lines.Length; z++) {
 
 							bFoundHeader = false;
 
@@ -450,12 +450,12 @@ namespace Ralvetro
 												// bookmark was added first. In that case this
 												// heading becomes a top-level bookmark itself.
 												if (outlines[head_1] == null) {
-													objPdfDocument.Outlines.Add(lines[z].ToString().Replace("{A}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
+													objPdfDocument.Outlines.Add(sHeader.Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
 													outlines[outline_id] = objPdfDocument.Outlines[objPdfDocument.Outlines.Count - 1];
 													head_1 = outline_id;
 												}
 												else {
-													outlines[outline_id] = outlines[head_1].Outlines.Add(lines[z].Replace("{A}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
+													outlines[outline_id] = outlines[head_1].Outlines.Add(sHeader.Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
 												}
 												// last_outline tracks the latest level-1 entry,
 												// which is the parent for level 2. Its initial 0
@@ -477,7 +477,7 @@ namespace Ralvetro
 												// A level-2 heading needs an earlier level-0 or
 												// level-1 heading, because outlines[last_outline]
 												// must already be set.
-												outlines[outline_id] = outlines[last_outline].Outlines.Add(lines[z].Replace("{B}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
+												outlines[outline_id] = outlines[last_outline].Outlines.Add(sHeader.Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
 
 												// head_2 tracks the latest level-2 entry, which is
 												// the parent for level 3.

@@ -370,9 +370,9 @@ namespace Ralvetro
 			sHTML += "</object><!-- #EndFlashMovie --></div>";
 			sHTML += "</body></html>";
 			// FILENAME gets only the bare file name: "C:\Shows\trip.swf" gives "trip.swf", so the
-			// page loads the movie from its own folder. A path with no backslash makes the search
+			// page loads the movie from its own folder. A path with no separator makes the search
 			// string empty, and String.Replace rejects that with ArgumentException.
-			sHTML = sHTML.Replace("FILENAME", sSaveFile.Replace(sSaveFile.Substring(0,sSaveFile.LastIndexOf("\\")+1),""));
+			sHTML = sHTML.Replace("FILENAME", sSaveFile.Replace(sSaveFile.Substring(0,sSaveFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar)+1),""));
 			sHTML = sHTML.Replace("WIDTHPIXELS", iWidth.ToString());
 			sHTML = sHTML.Replace("HEIGHTPIXELS", iHeight.ToString());
 

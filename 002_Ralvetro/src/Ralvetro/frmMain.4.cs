@@ -658,6 +658,7 @@ namespace Ralvetro {
             // ------ menuTool_FilbertBrush -----
             this.menuFilbertBrush.Image = ((System.Drawing.Image)(resources.GetObject("menuFilbertBrush.Image")));
             this.menuFilbertBrush.Text = "F&ilbert Brush";
+            this.menuFilbertBrush.Activate += new System.EventHandler(this.BrushFilbert_Activate);
             // ------ menuTool_OvalWashBrush -----
             this.menuOvalWashBrush.Image = ((System.Drawing.Image)(resources.GetObject("menuOvalWashBrush.Image")));
             this.menuOvalWashBrush.Text = "&Oval Wash Brush";
@@ -674,6 +675,7 @@ namespace Ralvetro {
             // ------ menuTool_SquareWashBrush -----
             this.menuSquareWashBrush.Image = ((System.Drawing.Image)(resources.GetObject("menuSquareWashBrush.Image")));
             this.menuSquareWashBrush.Text = "S&quare Wash Brush";
+            this.menuSquareWashBrush.Activate += new System.EventHandler(this.Brush7_Activate);
             // ------ menuTool_SkyWashBrush -----
             this.menuSkyWashBrush.Image = ((System.Drawing.Image)(resources.GetObject("menuSkyWashBrush.Image")));
             this.menuSkyWashBrush.Text = "Sk&y Wash Brush";

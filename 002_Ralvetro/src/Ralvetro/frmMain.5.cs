@@ -252,6 +252,7 @@ namespace Ralvetro {
 			this.btnFileSave.Icon = ((System.Drawing.Icon)(resources.GetObject("btnFileSave.Icon")));
 			this.btnFileSave.IconSize = new System.Drawing.Size(32, 32);
 			this.btnFileSave.ToolTipText = "Save";
+			this.btnFileSave.Activate += new System.EventHandler(this.File_Save_Activate);
 			this.btnFilePrint.Icon = ((System.Drawing.Icon)(resources.GetObject("btnFilePrint.Icon")));
 			this.btnFilePrint.IconSize = new System.Drawing.Size(32, 32);
 			this.btnFilePrint.ToolTipText = "Print";

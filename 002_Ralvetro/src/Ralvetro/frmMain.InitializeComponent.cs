@@ -340,9 +340,10 @@ namespace Ralvetro {
 			((TD.SandBar.ToolbarItemBase)this.Connector_Menu).Text = "&Connector";
 			((TD.SandBar.ButtonItemBase)this.Connector_Draw).Image = ((System.Drawing.Image)(resources.GetObject("Connector_Draw.Image")));
 			((TD.SandBar.ToolbarItemBase)this.Connector_Draw).Text = "&Draw Connectors";
-			((TD.SandBar.ButtonItemBase)this.Connector_Draw).Activate += new System.EventHandler(this.ConnectorDraw_Activate);
+			((TD.SandBar.ButtonItemBase)this.Connector_Draw).Activate += new System.EventHandler(this.ModelConnector_Activate);
 			((TD.SandBar.ButtonItemBase)this.Connector_Draw_Relations).Image = ((System.Drawing.Image)(resources.GetObject("Connector_Draw_Relations.Image")));
 			((TD.SandBar.ToolbarItemBase)this.Connector_Draw_Relations).Text = "Draw Table Relations";
+			((TD.SandBar.ButtonItemBase)this.Connector_Draw_Relations).Activate += new System.EventHandler(this.ModelRelations_Activate);
 			((TD.SandBar.ToolbarItemBase)this.Connector_Single_Segment).BeginGroup = true;
 			((TD.SandBar.ButtonItemBase)this.Connector_Single_Segment).Image = ((System.Drawing.Image)(resources.GetObject("Connector_Single_Segment.Image")));
 			((TD.SandBar.ToolbarItemBase)this.Connector_Single_Segment).Text = "Single Segment";
