@@ -17,11 +17,6 @@ namespace Ralvetro.Tests
             return (FlowChart)typeof(DiagramControl.DiagramForm).GetProperty(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(Driver.Child(main).diagramForm1);
         }
 
-        static void Mouse(Control c, string what, int x, int y)
-        {
-            typeof(Control).GetMethod("On" + what, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
-        }
-
         [Fact]
         public void ThePalettesTableAddsANumberedTableWithItsKeyRowThatSaveWrites()
         {
@@ -30,8 +25,8 @@ namespace Ralvetro.Tests
             {
                 for (int i = 0; i < 2; i++)
                 {
-                    Mouse(Chart(main, "fcxbar"), "MouseDown", 40, 205);
-                    Mouse(Chart(main, "fcxbar"), "MouseUp", 40, 205);
+                    Driver.Mouse(Chart(main, "fcxbar"), "MouseDown", 40, 205);
+                    Driver.Mouse(Chart(main, "fcxbar"), "MouseUp", 40, 205);
                 }
                 Table[] tables = Chart(main).Objects.OfType<Table>().ToArray();
                 Assert.Equal(new[] { "Table1", "Table2" }, tables.Select(t => t.Caption));

@@ -57,6 +57,12 @@ namespace Ralvetro.Tests
 
         public static void Ok(Form f) { f.DialogResult = DialogResult.OK; }
 
+        // A left-button mouse event ("MouseDown", "MouseMove", "MouseUp") on the control at (x, y)
+        public static void Mouse(Control c, string what, int x, int y)
+        {
+            typeof(Control).GetMethod("On" + what, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
+        }
+
         // Clicks frmMain's menu item or toolbar button of that name
         public static void Click(frmMain main, string item)
         {

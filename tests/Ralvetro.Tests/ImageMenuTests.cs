@@ -25,9 +25,12 @@ namespace Ralvetro.Tests
             return file;
         }
 
-        static void Mouse(Control c, string what, int x, int y)
+        // A drag across the picture from x 5 to 35 along y
+        static void Stroke(ImageForm image, int y)
         {
-            typeof(Control).GetMethod("On" + what, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
+            Driver.Mouse(image, "MouseDown", 5, y);
+            for (int x = 6; x <= 35; x++) Driver.Mouse(image, "MouseMove", x, y);
+            Driver.Mouse(image, "MouseUp", 35, y);
         }
 
         [Fact]
@@ -37,9 +40,7 @@ namespace Ralvetro.Tests
             {
                 Driver.Run(main, "menuDipPen_Activate");
                 ImageForm image = Driver.Child(main).imageForm1;
-                Mouse(image, "MouseDown", 5, 15);
-                for (int x = 6; x <= 35; x++) Mouse(image, "MouseMove", x, 15);
-                Mouse(image, "MouseUp", 35, 15);
+                Stroke(image, 15);
                 Assert.NotEqual(Color.White.ToArgb(), Picture(main).GetPixel(20, 15).ToArgb());
                 Assert.Equal(Color.White.ToArgb(), Picture(main).GetPixel(20, 5).ToArgb());
             }
@@ -56,9 +57,7 @@ namespace Ralvetro.Tests
                 {
                     Assert.Equal(Color.White.ToArgb(), Picture(main).GetPixel(20, y).ToArgb());
                     Driver.Click(main, brush);
-                    Mouse(image, "MouseDown", 5, y);
-                    for (int x = 6; x <= 35; x++) Mouse(image, "MouseMove", x, y);
-                    Mouse(image, "MouseUp", 35, y);
+                    Stroke(image, y);
                     Assert.NotEqual(Color.White.ToArgb(), Picture(main).GetPixel(20, y).ToArgb());
                     y += 20;
                 }
@@ -75,7 +74,7 @@ namespace Ralvetro.Tests
                 Driver.Run(main, "Image_Mode_Transparent_GIF_Activate", Driver.Choose(FileMenuTests.Temp("transparent-Quantize8.gif")), f =>
                 {
                     Panel grid = f.Controls.OfType<Panel>().Single();
-                    Mouse(grid, "MouseMove", grid.Width / 16 - 1, 1);
+                    Driver.Mouse(grid, "MouseMove", grid.Width / 16 - 1, 1);
                     typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(grid, new object[] { EventArgs.Empty });
                     palette = (ColorPalette)f.GetType().GetField("cp", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(f);
                     f.DialogResult = DialogResult.Cancel;

@@ -102,7 +102,7 @@ namespace Ralvetro.Tests
                 Action<int, int> click = (start, length) =>
                 {
                     d.textBox1.Select(start, length);
-                    typeof(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(d.textBox1, new object[] { new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+                    Driver.Mouse(d.textBox1, "MouseUp", 0, 0);
                     d.lookUp.PerformClick();
                 };
                 click(27, 0); // in "library."
