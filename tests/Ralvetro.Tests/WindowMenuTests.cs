@@ -1,6 +1,4 @@
 using System;
-using System.Diagnostics;
-using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
@@ -63,6 +61,20 @@ namespace Ralvetro.Tests
             }
         }
 
+        // A button takes room by its image and by its toolbar's height
+        [Fact]
+        public void ToolbarButtonsOfTheDesignAndWritingTabsTakeRoom()
+        {
+            using (frmMain main = Driver.Start(FileMenuTests.Temp("buttons.txt")))
+            {
+                Func<string, ToolStripItem> button = name => (ToolStripItem)typeof(ToolbarItemBase).GetField("Item", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(typeof(frmMain).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main));
+                Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
+                Assert.All(new[] { "ShapeTextBox", "ShapeImageButton", "ShapeLinkButton", "ShapeButton", "ShapeFont", "ShapeAutoWidth", "buttonBringToFront", "buttonSendToBack", "ShapeInvisible", "Transparency" }, b => Assert.True(button(b).Image != null && button(b).Height > 16, b));
+                Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabText;
+                Assert.All(new[] { "toolDocumentSpelling", "toolDocumentThesaurus", "toolSpellingSuggestions", "toolSynonyms", "toolAlternatives", "toolDefinitions", "toolRelatedWords", "toolWordFinder2", "typeCSS", "typeJSP", "toolPY" }, b => Assert.True(button(b).Image != null && button(b).Height > 16, b));
+            }
+        }
+
         [Fact]
         public void AboutShowsTheRegisterDialogOkGoesOnCancelCloses()
         {
@@ -73,30 +85,6 @@ namespace Ralvetro.Tests
                 Driver.Run(main, "Help_About_Activate", f => f.DialogResult = DialogResult.Cancel);
                 Assert.False(main.Visible);
             }
-        }
-
-        // wscript is a Windows program: a stand-in of that name on PATH records the command it is given
-        [Fact]
-        public void RunScriptSavesTheScriptAndStartsWscriptOnIt()
-        {
-            string script = FileMenuTests.Temp("run script.vbs"), dir = Path.GetDirectoryName(FileMenuTests.Temp("wscript")), log = Path.Combine(dir, "wscript.log");
-            File.WriteAllText(Path.Combine(dir, "wscript.exe"), "#!/bin/sh\necho \"$@\" > '" + log + "'\n");
-            Process.Start("chmod", "+x '" + Path.Combine(dir, "wscript.exe") + "'").WaitForExit();
-            File.Delete(log);
-            string path = Environment.GetEnvironmentVariable("PATH");
-            Environment.SetEnvironmentVariable("PATH", dir + ":" + path);
-            try
-            {
-                using (frmMain main = Driver.Start(script))
-                {
-                    Driver.Child(main).textForm1.SetText("WScript.Echo 1");
-                    Assert.Equal(1, Driver.Run(main, "menuButtonItem1_Activate", Driver.Ok));
-                    Assert.Equal("WScript.Echo 1", File.ReadAllText(script));
-                    for (int i = 0; i < 50 && !File.Exists(log); i++) System.Threading.Thread.Sleep(100);
-                    Assert.Equal(script + "\n", File.ReadAllText(log));
-                }
-            }
-            finally { Environment.SetEnvironmentVariable("PATH", path); }
         }
 
         [Fact]

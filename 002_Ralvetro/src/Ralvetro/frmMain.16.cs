@@ -36,6 +36,7 @@ namespace Ralvetro
 																				 this.toolWordFinder2});
 			this.toolGrammar.Location = new System.Drawing.Point(2, 110);
 			this.toolGrammar.Name = "toolGrammar";
+			this.toolGrammar.Size = new System.Drawing.Size(214, 43);
 			this.toolGrammar.TabIndex = 20;
 			this.toolGrammar.Text = "Grammar";
 			this.toolDocumentSpelling.Image = ((System.Drawing.Image)(resources.GetObject("toolDocumentSpelling.Image")));
@@ -74,6 +75,7 @@ namespace Ralvetro
 																				this.Transparency});
 			this.toolLayers.Location = new System.Drawing.Point(2, 110);
 			this.toolLayers.Name = "toolLayers";
+			this.toolLayers.Size = new System.Drawing.Size(109, 43);
 			this.toolLayers.TabIndex = 21;
 			this.toolLayers.Text = "Layer";
 			this.buttonBringToFront.Image = ((System.Drawing.Image)(resources.GetObject("buttonBringToFront.Image")));
@@ -97,6 +99,7 @@ namespace Ralvetro
 																			  this.ShapeAutoWidth});
 			this.toolText.Location = new System.Drawing.Point(120, 110);
 			this.toolText.Name = "toolText";
+			this.toolText.Size = new System.Drawing.Size(55, 43);
 			this.toolText.TabIndex = 22;
 			this.toolText.Text = "Text";
 			this.ShapeFont.Image = ((System.Drawing.Image)(resources.GetObject("ShapeFont.Image")));
@@ -115,6 +118,7 @@ namespace Ralvetro
 																			  this.ShapeButton});
 			this.toolForm.Location = new System.Drawing.Point(180, 110);
 			this.toolForm.Name = "toolForm";
+			this.toolForm.Size = new System.Drawing.Size(101, 43);
 			this.toolForm.TabIndex = 23;
 			this.toolForm.Text = "Form";
 			this.ShapeTextBox.Image = ((System.Drawing.Image)(resources.GetObject("ShapeTextBox.Image")));
