@@ -3,6 +3,8 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# Run script starts wscript.exe, the Windows Script Host stand-in.
+export PATH="$PWD/stubs/wscript:$PATH"
 # Mono's file dialogs open on ~/Desktop and stop on a message box where it is missing.
 mkdir -p ~/Desktop
 dotnet build Ralvetro.slnx -nologo -v q || exit 1

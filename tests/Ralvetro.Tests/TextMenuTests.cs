@@ -64,6 +64,19 @@ namespace Ralvetro.Tests
             }
         }
 
+        // The script host is stubs/wscript, on PATH under test.sh
+        [Fact]
+        public void ExecuteSavesTheScriptAndStartsTheScriptHost()
+        {
+            string file = FileMenuTests.Temp("run script.vbs");
+            using (frmMain main = Driver.Start(file))
+            {
+                Driver.Child(main).textForm1.SetText("WScript.Echo 1");
+                Assert.Equal(1, Driver.Run(() => Driver.Click(main, "Language_Execute_as_Windows_Script"), Driver.Ok));
+                Assert.Equal("WScript.Echo 1", File.ReadAllText(file));
+            }
+        }
+
         [Fact]
         public void EditingTheLanguageWritesTxtXmlFromTheTemplateAndHighlightsTheWords()
         {
