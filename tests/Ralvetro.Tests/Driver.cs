@@ -66,8 +66,14 @@ namespace Ralvetro.Tests
         // Clicks frmMain's menu item or toolbar button of that name
         public static void Click(frmMain main, string item)
         {
+            Item(main, item).PerformClick();
+        }
+
+        // What shows frmMain's menu item or toolbar button of that name
+        public static ToolStripItem Item(frmMain main, string item)
+        {
             object sandBarItem = typeof(frmMain).GetField(item, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main);
-            ((ToolStripItem)typeof(TD.SandBar.ToolbarItemBase).GetField("Item", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(sandBarItem)).PerformClick();
+            return (ToolStripItem)typeof(TD.SandBar.ToolbarItemBase).GetField("Item", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(sandBarItem);
         }
 
         // Types the path into a file dialog and presses Open or Save

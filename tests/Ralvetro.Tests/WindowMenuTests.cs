@@ -67,11 +67,10 @@ namespace Ralvetro.Tests
         {
             using (frmMain main = Driver.Start(FileMenuTests.Temp("buttons.txt")))
             {
-                Func<string, ToolStripItem> button = name => (ToolStripItem)typeof(ToolbarItemBase).GetField("Item", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(typeof(frmMain).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main));
                 Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabDiagram;
-                Assert.All(new[] { "ShapeTextBox", "ShapeImageButton", "ShapeLinkButton", "ShapeButton", "ShapeFont", "ShapeAutoWidth", "buttonBringToFront", "buttonSendToBack", "ShapeInvisible", "Transparency" }, b => Assert.True(button(b).Image != null && button(b).Height > 16, b));
+                Assert.All(new[] { "ShapeTextBox", "ShapeImageButton", "ShapeLinkButton", "ShapeButton", "ShapeFont", "ShapeAutoWidth", "buttonBringToFront", "buttonSendToBack", "ShapeInvisible", "Transparency" }, b => Assert.True(Driver.Item(main, b).Image != null && Driver.Item(main, b).Height > 16, b));
                 Driver.Child(main).tab.SelectedTab = Driver.Child(main).tabText;
-                Assert.All(new[] { "toolDocumentSpelling", "toolDocumentThesaurus", "toolSpellingSuggestions", "toolSynonyms", "toolAlternatives", "toolDefinitions", "toolRelatedWords", "toolWordFinder2", "typeCSS", "typeJSP", "toolPY" }, b => Assert.True(button(b).Image != null && button(b).Height > 16, b));
+                Assert.All(new[] { "toolDocumentSpelling", "toolDocumentThesaurus", "toolSpellingSuggestions", "toolSynonyms", "toolAlternatives", "toolDefinitions", "toolRelatedWords", "toolWordFinder2", "typeCSS", "typeJSP", "toolPY" }, b => Assert.True(Driver.Item(main, b).Image != null && Driver.Item(main, b).Height > 16, b));
             }
         }
 
