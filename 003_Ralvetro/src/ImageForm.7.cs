@@ -147,8 +147,9 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 		BitmapData bmd = m_Bitmap.LockBits(new Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height),
 			ImageLockMode.ReadWrite, m_Bitmap.PixelFormat);
 
-		// Formats not listed below keep 4 bytes per pixel.
-		int iBytesPerPixel = 4;
+		// Formats not listed below take their size from the pixel format. Pixels of fewer than 3
+		// bytes are left unpainted.
+		int iBytesPerPixel = System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 
 		switch (m_Bitmap.PixelFormat)
 		{
@@ -238,9 +239,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 
 					// Column 0 and row 0 are excluded along with everything past the far edges.
-					// With x at least 1, the lowest offset used, x * bytes - 2, is 1 for 3-byte
-					// pixels and 2 for 4-byte pixels.
-					if (iPixelXCoordinate > 0 && 
+					if (iBytesPerPixel >= 3 &&
+						iPixelXCoordinate > 0 && 
 						iPixelYCoordinate > 0 &&                      
 						iPixelXCoordinate < m_Bitmap.Width &&
 						iPixelYCoordinate < m_Bitmap.Height)
@@ -250,8 +250,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 						// pixels wide has a Stride of 304, not 303.
 						byte* cRow = (byte*) bmd.Scan0 + (iPixelYCoordinate * bmd.Stride);
 						
-						iRedPixel = cRow [iPixelXCoordinate * iBytesPerPixel - 2];
-						iGreenPixel = cRow [iPixelXCoordinate * iBytesPerPixel - 1];
+						iRedPixel = cRow [iPixelXCoordinate * iBytesPerPixel + 1];
+						iGreenPixel = cRow [iPixelXCoordinate * iBytesPerPixel + 2];
 						iBluePixel = cRow [iPixelXCoordinate * iBytesPerPixel + 0];
 						
 						// The first ring seeds the comparison pixel and resets this ray's
@@ -326,10 +326,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (sPaintMode == "" &&
 									iHitCount > 2)
 								{
-									// The mark sets the byte at offset -2 to 255. All three used
+									// The mark sets the byte at offset +1 to 255. All three used
 									// flags are set together, so after one mark no branch fires
 									// again on that ray during this click.
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) 255;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) 255;
 
 									aColorUsedGreen[iRayCounter] = true;
 									aColorUsedBlue[iRayCounter] = true;
@@ -426,7 +426,7 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 								if (iHitCount > 2)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) 255;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) 255;
 
 									iWhitePixelCount++;
 
@@ -631,14 +631,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									99 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									100f;
 
 									iColor2F = (PaletteColor.R - 
 										0.5f * PaletteColor.R * 
 										iRadiusIteration / iRadiusBuild +
 										99 * 
-										cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+										cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 										100f;
 
 									iColor3F = (PaletteColor.B - 
@@ -652,8 +652,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									if (iColor2F > 255) iColor2F = 255;
 									if (iColor3F > 255) iColor3F = 255;
 
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) iColor1F;
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) iColor1F;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 										(byte) iColor2F;
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
 										(byte) iColor3F;
@@ -669,14 +669,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -690,10 +690,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -718,12 +718,12 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									iColor1F = ((PaletteColor.G - 
 										PaletteColor.G * 
 										iRadiusIteration / iRadiusBuild +
-										9 * cRow[iPixelXCoordinate * iBytesPerPixel - 2])) / 10;
+										9 * cRow[iPixelXCoordinate * iBytesPerPixel + 1])) / 10;
 
 									iColor2F = (PaletteColor.R - 
 										PaletteColor.R * 
 										iRadiusIteration / iRadiusBuild +
-										9 * cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 10;
+										9 * cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 10;
 
 									iColor3F = (PaletteColor.B - 
 										PaletteColor.B * 
@@ -734,10 +734,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									if (iColor2F > 255) iColor2F = 255;
 									if (iColor3F > 255) iColor3F = 255;
 
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 										(byte) iColor1F;
 
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 										(byte) iColor2F;
 
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -756,14 +756,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -777,10 +777,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] =
@@ -794,14 +794,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -815,10 +815,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -831,14 +831,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -852,10 +852,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -868,14 +868,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -889,10 +889,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -905,14 +905,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -926,10 +926,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -942,14 +942,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -963,10 +963,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -979,14 +979,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1000,10 +1000,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1015,14 +1015,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1036,10 +1036,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1052,14 +1052,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1073,10 +1073,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1097,14 +1097,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									if (iColor2F < 0) iColor2F = 0;
 									if (iColor3F < 0) iColor3F = 0;
 
-									if (cRow [iPixelXCoordinate * iBytesPerPixel - 2] != iColor1F)
+									if (cRow [iPixelXCoordinate * iBytesPerPixel + 1] != iColor1F)
 									{
-										cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) iColor1F;
+										cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) iColor1F;
 									}
 
-									if (cRow [iPixelXCoordinate * iBytesPerPixel - 1] != iColor2F)
+									if (cRow [iPixelXCoordinate * iBytesPerPixel + 2] != iColor2F)
 									{
-										cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) iColor2F;
+										cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) iColor2F;
 									}
 
 									if (cRow [iPixelXCoordinate * iBytesPerPixel + 0] != iColor3F)
@@ -1120,14 +1120,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1141,10 +1141,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1157,14 +1157,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1178,8 +1178,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) iColor1F;
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) iColor2F;
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) iColor1F;
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) iColor2F;
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = (byte) iColor3F;
 
 								break;
@@ -1193,14 +1193,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1214,10 +1214,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1230,14 +1230,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1251,10 +1251,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1278,12 +1278,12 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 									if (iGreenShift < 30)
 									{
-										cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) iColor1F;
+										cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) iColor1F;
 									}
 
 									if (iRedShift < 30)
 									{
-										cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) iColor2F;
+										cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) iColor2F;
 									}
 
 									if (iBlueShift < 30)
@@ -1298,8 +1298,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "Scratch":
 								if (iRedShift > 50)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) 255;
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) 255;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) 255;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) 255;
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = (byte) 255;
 								}
 
@@ -1309,8 +1309,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "Knife Diamond":
 								if (iRedShift > 30)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 0;
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 0;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 0;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 0;
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 0;
 								}
 
@@ -1320,10 +1320,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// shift is under 30. The sum is taken in int, so 200 and 255 give 227
 							// without overflow.
 							case "Knife Trowel":
-								if ((iGreenShift < 30)) cRow [iPixelXCoordinate * iBytesPerPixel - 2] =
+								if ((iGreenShift < 30)) cRow [iPixelXCoordinate * iBytesPerPixel + 2] =
 									(byte) ((iPreviousGreenPixel + iGreenPixel) / 2);
 
-								if ((iRedShift < 30)) cRow [iPixelXCoordinate * iBytesPerPixel - 1] =
+								if ((iRedShift < 30)) cRow [iPixelXCoordinate * iBytesPerPixel + 1] =
 									(byte) ((iPreviousRedPixel + iRedPixel) / 2);
 
 								if ((iBlueShift < 30)) 
@@ -1349,8 +1349,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) iColor1F;
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) iColor2F;
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) iColor1F;
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) iColor2F;
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = (byte) iColor3F;
 
 								break;
@@ -1362,14 +1362,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 									0.5f * PaletteColor.G * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow[iPixelXCoordinate * iBytesPerPixel - 2]) / 
+									cRow[iPixelXCoordinate * iBytesPerPixel + 1]) / 
 									11f;
 
 								iColor2F = (PaletteColor.R - 
 									0.5f * PaletteColor.R * 
 									iRadiusIteration / iRadiusBuild +
 									10 *
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1]) / 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2]) / 
 									11f;
 
 								iColor3F = (PaletteColor.B - 
@@ -1383,10 +1383,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1395,7 +1395,7 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								break;
 		
 							// Moves values between positions. The byte read as blue goes to offset
-							// -2, green to -1, and red to +0. The values come from bytes, so the
+							// +1, green to +2, and red to +0. The values come from bytes, so the
 							// clamps never fire.
 							case "Psychedelic":
 								iColor1F = iBluePixel;
@@ -1406,9 +1406,9 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor1F;
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor2F;
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
 									(byte) iColor3F;
@@ -1431,13 +1431,13 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 									if (iGreenShift < 30)
 									{
-										cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+										cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 											(byte) iColor1F;
 									}
 
 									if (iRedShift < 30)
 									{
-										cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+										cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 											(byte) iColor2F;
 									}
 
@@ -1473,13 +1473,13 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 								if (iGreenShift < 125)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 										(byte) iColor1F;
 								}
 
 								if (iRedShift < 125)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 										(byte) iColor2F;
 								}
 
@@ -1506,10 +1506,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 								if (iColor2F > 255) iColor2F = 255;
 								if (iColor3F > 255) iColor3F = 255;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) iColor1F;
 
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) iColor2F;
 
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
@@ -1520,8 +1520,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "Mask":
 								if (iRedShift > 30)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 0;
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 0;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 0;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 0;
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 0;
 								}
 
@@ -1530,8 +1530,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "WhiteMask":
 								if (iRedShift > 50)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = (byte) 255;
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = (byte) 255;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = (byte) 255;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = (byte) 255;
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = (byte) 255;
 								}
 
@@ -1540,9 +1540,9 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// Sets all three bytes to 5 per ring, so ring 10 gives 50. The value
 							// fits a byte up to ring 51.
 							case "LightGradient":
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) (iRadiusIteration * 5f);
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) (iRadiusIteration * 5f);
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
 									(byte) (iRadiusIteration * 5f);
@@ -1552,9 +1552,9 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// Gives 255 minus the ring number, so ring 1 gives 254 and ring 100
 							// gives 155.
 							case "DarkGradient":
-								cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 									(byte) (255 - iRadiusIteration);
-								cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+								cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 									(byte) (255 - iRadiusIteration);
 								cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
 									(byte) (255 - iRadiusIteration);
@@ -1567,8 +1567,8 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "Stencil":
 								if (iRadiusIteration - iRedShift > 20)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 0;
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 0;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 0;
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 0;
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 0;
 								}
 
@@ -1578,14 +1578,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "Watercolor":
 								if (iRadiusIteration - iRedShift > 20)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
-										(byte) (iGreenPixel - iRadiusIteration);
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
+										(byte) Math.Max(0, iGreenPixel - iRadiusIteration);
 
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
-										(byte) (iRedPixel - iRadiusIteration);
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
+										(byte) Math.Max(0, iRedPixel - iRadiusIteration);
 
 									cRow [iPixelXCoordinate * iBytesPerPixel + 0] = 
-										(byte) (iBluePixel - iRadiusIteration);
+										(byte) Math.Max(0, iBluePixel - iRadiusIteration);
 								}
 
 								break;
@@ -1594,10 +1594,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// byte wraps to 0.
 							case "Brighten":
 								if (iGreenPixel < 255) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] =(byte) (iGreenPixel + 1);
+									iBytesPerPixel + 2] =(byte) (iGreenPixel + 1);
 
 								if (iRedPixel < 255) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) (iRedPixel + 1);
+									iBytesPerPixel + 1] = (byte) (iRedPixel + 1);
 
 								if (iBluePixel < 255) cRow [iPixelXCoordinate * 
 									iBytesPerPixel + 0] = (byte) (iBluePixel + 1);
@@ -1606,13 +1606,13 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 							case "BrightenRed":
 								if (iGreenPixel < 255) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) (iGreenPixel + 1);
+									iBytesPerPixel + 2] = (byte) (iGreenPixel + 1);
 
 								break;
 
 							case "BrightenGreen":
 								if (iRedPixel < 255) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) (iRedPixel + 1);
+									iBytesPerPixel + 1] = (byte) (iRedPixel + 1);
 
 								break;
 
@@ -1625,10 +1625,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// Steps each channel down by 1, skipping any already at 0.
 							case "Darken":
 								if (iGreenPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) (iGreenPixel - 1);
+									iBytesPerPixel + 2] = (byte) (iGreenPixel - 1);
 
 								if (iRedPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) (iRedPixel - 1);
+									iBytesPerPixel + 1] = (byte) (iRedPixel - 1);
 
 								if (iBluePixel > 0) cRow [iPixelXCoordinate * 
 									iBytesPerPixel + 0] = (byte) (iBluePixel - 1);
@@ -1639,11 +1639,11 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// nothing and ring 25 lowers by 2.
 							case "Noise":
 								if (iGreenPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) (iGreenPixel - 
+									iBytesPerPixel + 2] = (byte) (iGreenPixel - 
 									iRadiusIteration / 10);
 
 								if (iRedPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) (iRedPixel - 
+									iBytesPerPixel + 1] = (byte) (iRedPixel - 
 									iRadiusIteration / 10);
 
 								if (iBluePixel > 0) cRow [iPixelXCoordinate * 
@@ -1654,11 +1654,11 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 							case "NoiseGreen":
 								if (iGreenPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) (iGreenPixel - 
+									iBytesPerPixel + 2] = (byte) (iGreenPixel - 
 									iRadiusIteration / 10);
 
 								if (iRedPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) (iRedPixel - 
+									iBytesPerPixel + 1] = (byte) (iRedPixel - 
 									iRadiusIteration / 10);
 
 								if (iBluePixel > 0) cRow [iPixelXCoordinate * 
@@ -1669,11 +1669,11 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 
 							case "NoiseBlue":
 								if (iGreenPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) (iGreenPixel - 
+									iBytesPerPixel + 2] = (byte) (iGreenPixel - 
 									iRadiusIteration / 10);
 
 								if (iRedPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) (iRedPixel - 
+									iBytesPerPixel + 1] = (byte) (iRedPixel - 
 									iRadiusIteration / 10);
 
 								if (iBluePixel > 0) cRow [iPixelXCoordinate * 
@@ -1685,11 +1685,11 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// ring / 100 is integer division, so rings below 100 add nothing.
 							case "Halo":
 								if (iGreenPixel < 255) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) 
+									iBytesPerPixel + 2] = (byte) 
 									(iGreenPixel + iRadiusIteration / 100);
 
 								if (iRedPixel < 255) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) 
+									iBytesPerPixel + 1] = (byte) 
 									(iRedPixel + iRadiusIteration / 100);
 
 								if (iBluePixel < 255) cRow [iPixelXCoordinate * 
@@ -1701,10 +1701,10 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// Copies the comparison pixel's value into each channel that is not 0.
 							case "Flood":
 								if (iGreenPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = iPreviousGreenPixel;
+									iBytesPerPixel + 2] = iPreviousGreenPixel;
 
 								if (iRedPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = iPreviousRedPixel;
+									iBytesPerPixel + 1] = iPreviousRedPixel;
 
 								if (iBluePixel > 0) cRow [iPixelXCoordinate * 
 									iBytesPerPixel + 0] = iPreviousBluePixel;
@@ -1714,11 +1714,11 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							// Integer average with the comparison pixel for each nonzero channel.
 							case "Bleed":
 								if (iGreenPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 2] = (byte) ((iPreviousGreenPixel
+									iBytesPerPixel + 2] = (byte) ((iPreviousGreenPixel
 									+ iGreenPixel) / 2);
 
 								if (iRedPixel > 0) cRow [iPixelXCoordinate * 
-									iBytesPerPixel - 1] = (byte) ((iPreviousRedPixel
+									iBytesPerPixel + 1] = (byte) ((iPreviousRedPixel
 									+ iRedPixel) / 2);
 
 								if (iBluePixel > 0) cRow [iPixelXCoordinate * 
@@ -1732,13 +1732,13 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "QuantizeBrush":
 								if (iGreenShift < 30)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 										(byte) ((iPreviousGreenPixel + iGreenPixel) / 2);
 								}
 
 								if (iRedShift < 30)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] =
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] =
 										(byte) ((iPreviousRedPixel + iRedPixel) / 2);
 								}
 
@@ -1756,13 +1756,13 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							case "Clone":
 								if (iGreenShift < 20)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 2] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 2] = 
 										(byte) iPreviousGreenPixel;
 								}
 
 								if (iRedShift < 20)
 								{
-									cRow [iPixelXCoordinate * iBytesPerPixel - 1] = 
+									cRow [iPixelXCoordinate * iBytesPerPixel + 1] = 
 										(byte) iPreviousRedPixel;
 								}
 
@@ -1791,6 +1791,11 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 		// Requests a repaint of the control.
 		Invalidate();
 	}
+
+	masterDC.Dispose();
+	memoryGraphics.Dispose();
+	memoryImage.Dispose();
+	dc.Dispose();
 }
 }
 }
