@@ -180,9 +180,9 @@ namespace Ralvetro
 								byte * imagePointer1 = (byte * )bitmapdata.Scan0 + yint * bitmapdata.Stride;
 
 								// With PixelSize 4 and xint 10, red, green and blue are read from
-								// bytes 38, 39 and 40 of the row.
-								br = *(imagePointer1 + xint * PixelSize - 4+2);
-								bg = *(imagePointer1 + xint * PixelSize - 1);
+								// bytes 41, 42 and 40 of the row.
+								br = *(imagePointer1 + xint * PixelSize + 1);
+								bg = *(imagePointer1 + xint * PixelSize + 2);
 								bb = *(imagePointer1 + xint * PixelSize );
 								//
 								if (layerIndex == 1) 
@@ -230,7 +230,7 @@ namespace Ralvetro
 												n_x++;
 										}
 										if ( n_x > 2 ) {
-											*(imagePointer1 + xint * PixelSize - 4+2) = 255; // MAX RED
+											*(imagePointer1 + xint * PixelSize + 1) = 255; // MAX RED
 											x_dir[0+a]=true;
 											iUse++;
 										}
@@ -275,7 +275,7 @@ namespace Ralvetro
 												n_y++;
 										}
 										if ( n_y > 2 ) {
-											*(imagePointer1 + xint * PixelSize - 1) = 255; // MAX GREEN
+											*(imagePointer1 + xint * PixelSize + 2) = 255; // MAX GREEN
 											y_dir[0+a]=true;
 											iUse++;
 										}

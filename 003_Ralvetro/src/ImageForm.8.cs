@@ -168,8 +168,7 @@ public partial class ImageForm : UserControl
 						TresholdB[a] = (byte)((byte)TresholdB[a] - iFallOffAmount);
 						spotCount = 0;
 					}
-					// Column 0 and row 0 are excluded, which keeps the byte at s * Density - 2
-					// inside the locked buffer for every pixel format handled.
+					// Column 0 and row 0 are excluded.
 					if (s > 0 && sr > 0 && s < m_Bitmap.Width && sr < m_Bitmap.Height)
 					{
 						// Get the address of the first line.
@@ -178,8 +177,8 @@ public partial class ImageForm : UserControl
 							byte * ptr = (byte *)bmpData.Scan0;
 							ptr = ptr + (sr*bmpData.Stride);
 
-							R = (byte) *(ptr + (s * Density)-2);
-							G = (byte) *(ptr + (s * Density) -1);
+							R = (byte) *(ptr + (s * Density)+1);
+							G = (byte) *(ptr + (s * Density) +2);
 							B = (byte) *(ptr + (s * Density));
 
                             
@@ -233,7 +232,7 @@ public partial class ImageForm : UserControl
                                     }
                                     if (sPaintMode == "" && ContrastR > 2)
                                     {
-                                        *(ptr + (s * Density) - 2) = 255;
+                                        *(ptr + (s * Density) + 1) = 255;
                                         RewardR[a] = true;
                                         Reward[a] = true;
                                         RewardG[a] = true;
@@ -287,7 +286,7 @@ public partial class ImageForm : UserControl
                                     }
                                     if (ContrastG > 2)
                                     {
-                                        *(ptr + (s * Density) - 1) = 255;
+                                        *(ptr + (s * Density) + 2) = 255;
                                         RewardR[a] = true;
                                         Reward[a] = true;
                                         RewardG[a] = true;
@@ -385,11 +384,11 @@ public partial class ImageForm : UserControl
 							{
 								if (GT < 20)
 								{
-									*(ptr + (s * Density) - 2) = GI;
+									*(ptr + (s * Density) + 2) = GI;
 								}
 								if (RT < 20)
 								{
-									*(ptr + (s * Density) - 1) = RI;
+									*(ptr + (s * Density) + 1) = RI;
 								}
 								if (BT < 20)
 								{

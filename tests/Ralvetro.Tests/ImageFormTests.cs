@@ -328,6 +328,33 @@ namespace Ralvetro.Tests
             c.Window.Dispose();
         }
 
+        // frmChild1's "Model Ray Cast": a click casts rays out to the first edge round it, and the model is their outline.
+        [Fact]
+        public void SavesTheOutlineTheRaysFindAsAModel()
+        {
+            Directory.CreateDirectory(Dir);
+            string path = Path.Combine(Dir, "half green.png");
+            using (Bitmap b = new Bitmap(40, 30))
+            {
+                using (Graphics g = Graphics.FromImage(b))
+                {
+                    g.Clear(Color.Black);
+                    g.FillRectangle(Brushes.Lime, 20, 0, 20, 30);
+                }
+                b.Save(path, ImageFormat.Png);
+            }
+            var c = new Canvas(path);
+            c.SetDiameter(20);
+            c.SetLength(90);
+            c.ModelRayCast();
+            Driver.Run(() => Record.Exception(() => c.Drag(MouseButtons.Left, 14, 15)), Choose("ray.x"));
+            var x = System.Text.RegularExpressions.Regex.Matches(File.ReadAllText(Path.Combine(Dir, "ray.x")), @"\n([\d.]+);[\d.]+;0;[,;]")
+                .Cast<System.Text.RegularExpressions.Match>().Select(m => double.Parse(m.Groups[1].Value)).ToList();
+            Assert.True(x.Count > 20, x.Count + " vertices");
+            Assert.All(x, v => Assert.InRange(v, 20, 21));
+            c.Window.Dispose();
+        }
+
         // Answers the Transparent dialog: clicks the white palette cell, then Finish.
         static void PickWhite(Form f)
         {
