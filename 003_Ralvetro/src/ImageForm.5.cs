@@ -756,6 +756,9 @@ namespace Ralvetro
 				}
 				m_Bitmap.UnlockBits( bitmapdata );
 				s.DrawImage( bitmap , 0 , 0 );
+				s.Dispose();
+				graphics.Dispose();
+				bitmap.Dispose();
 				// Queues a repaint of the control so the changed pixels are shown.
 				Invalidate();
 			}

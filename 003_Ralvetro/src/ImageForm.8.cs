@@ -444,7 +444,9 @@ public partial class ImageForm : UserControl
             // Repaints so the marked pixels and the model appear. Other mouse buttons change
             // nothing.
             Refresh();
+			f.Dispose();
 		}
+		g.Dispose();
 	}
 
 
