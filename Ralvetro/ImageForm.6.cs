@@ -17,8 +17,9 @@ namespace Ralvetro
 			double oldLastModelX = oldLastModelX = 0;
 			double oldLastModelY = oldLastModelY = 0;
 
-			// Bytes per pixel; unlisted formats keep 4.
-			int channels = 4;
+			// Bytes per pixel; unlisted formats take their size from the pixel format. Pixels of
+			// fewer than 3 bytes are left unpainted.
+			int channels = System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 			switch (m_Bitmap.PixelFormat)
 			{
 				case PixelFormat.Format8bppIndexed:
@@ -64,15 +65,15 @@ namespace Ralvetro
 						if (oldLastModelX != iModelX || oldLastModelY != iModelY)
 						{
 							// Points on row or column 0, or beyond the bitmap, are left untouched.
-							if (iModelX > 0 && iModelY > 0 && iModelX < m_Bitmap.Width && iModelY < m_Bitmap.Height)
+							if (channels >= 3 && iModelX > 0 && iModelY > 0 && iModelX < m_Bitmap.Width && iModelY < m_Bitmap.Height)
 							{
 								uint src = (uint)(iModelY * BitmapData.Stride);
 								byte* SrcColor =	(byte*)BitmapData.Scan0 + src;
 
 								SrcColor += iModelX * channels;
 
-								byte SrcR = *(SrcColor - 2);
-								byte SrcG = *(SrcColor - 1);
+								byte SrcR = *(SrcColor + 1);
+								byte SrcG = *(SrcColor + 2);
 								byte SrcB = *(SrcColor);
 								float R = 0;
 								float G = 0;
@@ -87,8 +88,8 @@ namespace Ralvetro
 												G = PaletteColor.G;
 												R = PaletteColor.R;
 												B = PaletteColor.B;
-												*(SrcColor - 2) = (byte) G;
-												*(SrcColor - 1) = (byte) R;
+												*(SrcColor + 1) = (byte) G;
+												*(SrcColor + 2) = (byte) R;
 												*(SrcColor) = (byte) B;
 										}
 											break;
@@ -108,6 +109,11 @@ namespace Ralvetro
 				TempGx.DrawImage(MyImage, 0, 0);
 				Invalidate();
 			}
+
+			TempGx.Dispose();
+			MyGr.Dispose();
+			MyImage.Dispose();
+			MyGx.Dispose();
 		}
 	}
 }
