@@ -589,8 +589,9 @@ namespace Ralvetro
 			BitmapData bmd = m_Bitmap.LockBits(new Rectangle(0,0,m_Bitmap.Width,m_Bitmap.Height),
 				ImageLockMode.ReadOnly,
 				m_Bitmap.PixelFormat);
-			// Formats not listed below keep 4 bytes per pixel.
-			int iPixelSize = (4)*1;
+			// Formats not listed below take their size from the pixel format. Pixels of fewer than 3
+			// bytes are left alone.
+			int iPixelSize = System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 			#pragma warning disable 612,618
 			switch (m_Bitmap.PixelFormat) {
 				case PixelFormat.Format24bppRgb:
@@ -689,10 +690,10 @@ namespace Ralvetro
 
 							// Strict greater-than also skips row 0 and column 0, not just points
 							// past the far edges.
-							if(nXPos > 0 && nYPos > 0 && nXPos < m_Bitmap.Width && nYPos < m_Bitmap.Height)
+							if(iPixelSize >= 3 && nXPos > 0 && nYPos > 0 && nXPos < m_Bitmap.Width && nYPos < m_Bitmap.Height)
 							{
 								byte* curpos;
-								curpos = ((byte*)bmd.Scan0 + nYPos*bmd.Stride + (nXPos*iPixelSize-2));
+								curpos = ((byte*)bmd.Scan0 + nYPos*bmd.Stride + (nXPos*iPixelSize));
 								red2 = *(curpos++);
 								green2 = *(curpos++);
 								blue2 = *(curpos++);
@@ -759,7 +760,7 @@ namespace Ralvetro
 										{
 											
 											byte* pos;
-											pos = ((byte*)bmd.Scan0 + nYPos*bmd.Stride + (nXPos*iPixelSize-2));
+											pos = ((byte*)bmd.Scan0 + nYPos*bmd.Stride + (nXPos*iPixelSize));
 											*(pos++) = 255;
 											*(pos++) = 255;
 											*(pos++) = 255;
