@@ -123,8 +123,9 @@ namespace Ralvetro
 						new Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height),
 						ImageLockMode.ReadOnly, m_Bitmap.PixelFormat);
 
-					// Formats not listed keep 4 bytes per pixel.
-					int PixelSize = 4;
+					// Formats not listed take their size from the pixel format. Pixels of fewer
+					// than 3 bytes are left alone.
+					int PixelSize = System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 					switch ( m_Bitmap.PixelFormat) 
 					{
 						case PixelFormat.Format24bppRgb:
@@ -173,7 +174,7 @@ namespace Ralvetro
 							}
 
 							// Column 0 and row 0 are skipped along with out-of-range points.
-							if ( xint >0 && yint>0 && xint < m_Bitmap.Width && yint < m_Bitmap.Height ) 
+							if ( PixelSize >= 3 && xint >0 && yint>0 && xint < m_Bitmap.Width && yint < m_Bitmap.Height ) 
 							{
 								// Stride can include row padding, so rows are addressed by Stride
 								// rather than Width*PixelSize.

@@ -19,7 +19,7 @@ namespace Ralvetro
 			byte cj = 0;
 			byte cm = 0;
 			byte cp = 0;
-			int ii = 4;
+			int ii = System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 
 			// Guards against running the stroke again while one is in progress.
 			if( bBrushing == false )
@@ -52,7 +52,8 @@ namespace Ralvetro
 				PixelFormat pixelformat = m_Bitmap.PixelFormat;
 
 				// ii is bytes per pixel: 4 for both 32 bpp formats, 3 for 24 bpp, 1 for 8 bpp
-				// indexed. Any other format keeps the default 4.
+				// indexed. Any other format keeps its own size; pixels of fewer than 3 bytes are
+				// left unpainted.
 				if( pixelformat != System.Drawing.Imaging.PixelFormat.Format32bppArgb )
 				{
 					if( pixelformat != System.Drawing.Imaging.PixelFormat.Format8bppIndexed )
@@ -118,7 +119,7 @@ namespace Ralvetro
 						}
 						
 						// Column 0 and row 0 are never painted, because the tests are strict.
-						if( ix > 0
+						if( ii >= 3 && ix > 0
 						&& iy > 0
 						&& ix < m_Bitmap.Width
 						&& iy < m_Bitmap.Height

@@ -121,8 +121,9 @@ public partial class ImageForm : UserControl
 			System.Drawing.Imaging.BitmapData bmpData =
 				m_Bitmap.LockBits(rect, System.Drawing.Imaging.ImageLockMode.ReadOnly,
 				m_Bitmap.PixelFormat);
-            // Bytes per pixel. Formats not listed below keep 4.
-            int Density=4;
+            // Bytes per pixel. Formats not listed below take their size from the pixel format.
+            // Pixels of fewer than 3 bytes are left alone.
+            int Density=System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 			switch (m_Bitmap.PixelFormat)
 			{
 				case System.Drawing.Imaging.PixelFormat.Format24bppRgb :
@@ -169,7 +170,7 @@ public partial class ImageForm : UserControl
 						spotCount = 0;
 					}
 					// Column 0 and row 0 are excluded.
-					if (s > 0 && sr > 0 && s < m_Bitmap.Width && sr < m_Bitmap.Height)
+					if (Density >= 3 && s > 0 && sr > 0 && s < m_Bitmap.Width && sr < m_Bitmap.Height)
 					{
 						// Get the address of the first line.
 						unsafe
