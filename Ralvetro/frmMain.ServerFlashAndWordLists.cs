@@ -582,4 +582,3 @@ namespace Ralvetro
 		}
 	}
 }
-namespace SWFScoutObject { } // frmMain.5.cs imports it; the SWFScout types stand in namespace SWFScout

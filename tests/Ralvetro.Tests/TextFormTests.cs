@@ -148,7 +148,7 @@ namespace Ralvetro.Tests
             Assert.Contains(@"\red0\green0\blue255;\red0\green128\blue0;", Rtf());
             Assert.Contains(@"{\cf1 int} x; {\cf2 // note}", Rtf());
 
-            // What frmMain.13.cs writes to TXT.xml from the language dialog: group 1 red and bold.
+            // What frmMain.LanguageAndPublishMenus.cs writes to TXT.xml from the language dialog: group 1 red and bold.
             string t = File.ReadAllText(Language("TXTTemplate.xml"));
             for (int i = 13; i >= 1; i--)
                 t = t.Replace("--w" + i, i == 1 ? "editor Ralvetro" : "").Replace("--f" + i, "Red").Replace("--b" + i, "0")
