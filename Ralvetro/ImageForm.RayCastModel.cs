@@ -22,14 +22,14 @@ public partial class ImageForm : UserControl
 			int p;
 			int q;
 			int u;
-			int r;
-			int s;
-			int sr;
+			int iRadius;
+			int iPixelX;
+			int iPixelY;
 
 			int j;
 			int k;
 			
-			int a=  1;
+			int iRay=  1;
 
 			byte R = 0;
 			byte G = 0;
@@ -123,82 +123,82 @@ public partial class ImageForm : UserControl
 				m_Bitmap.PixelFormat);
             // Bytes per pixel. Formats not listed below take their size from the pixel format.
             // Pixels of fewer than 3 bytes are left alone.
-            int Density=System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
+            int iBytesPerPixel=System.Drawing.Image.GetPixelFormatSize(m_Bitmap.PixelFormat) / 8;
 			switch (m_Bitmap.PixelFormat)
 			{
 				case System.Drawing.Imaging.PixelFormat.Format24bppRgb :
-					Density = 3;
+					iBytesPerPixel = 3;
 					SetFormText("Analyzing Format24bppRgb");
 					break;
 				case System.Drawing.Imaging.PixelFormat.Format8bppIndexed :
-					Density = 1;
+					iBytesPerPixel = 1;
 					SetFormText("Analyzing Format8bppIndexed");
 					break;
 				case System.Drawing.Imaging.PixelFormat.Format32bppArgb :
-					Density = 4;
+					iBytesPerPixel = 4;
 					SetFormText("Analyzing Format32bppArgb");
 					break;
 			}
 
-			for(r=1; r <= iRadiusSize; r++)
+			for(iRadius=1; iRadius <= iRadiusSize; iRadius++)
 			{
-				a = 0;
+				iRay = 0;
 				// stackIndex advances once per radius, not per ray, and each in-bounds ray zeroes
-				// it at r == 1, so at r == 2 every ray writes the same stack slot.
+				// it at iRadius == 1, so at iRadius == 2 every ray writes the same stack slot.
 				stackIndex = stackIndex + 1;
-				// Each pass of this loop is one ray. a counts the rays from 1 and indexes all
+				// Each pass of this loop is one ray. iRay counts the rays from 1 and indexes all
 				// per-ray arrays.
-				for(double l = 0; l < 2 * Math.PI; l += 2 * Math.PI/iRayCount)
+				for(double dAngle = 0; dAngle < 2 * Math.PI; dAngle += 2 * Math.PI/iRayCount)
 				{
 					// Mouse coordinates are scaled by Zoom into bitmap pixels. The first ray
 					// starts 60 degrees before angle zero.
-					rayX = (int)(e.X*Zoom) + r * Math.Cos(l-60*(Math.PI/180));
-					rayY = (int)(e.Y*Zoom) + r * Math.Sin(l-60*(Math.PI/180));
+					rayX = (int)(e.X*Zoom) + iRadius * Math.Cos(dAngle-60*(Math.PI/180));
+					rayY = (int)(e.Y*Zoom) + iRadius * Math.Sin(dAngle-60*(Math.PI/180));
 
-					s = (int)(rayX);
-					sr = (int)(rayY);
-					a = a + 1;
+					iPixelX = (int)(rayX);
+					iPixelY = (int)(rayY);
+					iRay = iRay + 1;
                     //Beginning to fading out the darkness proportially after a number of visible changes
 					if (spotCount > iFallOffBeginThreshold)
 					{
 						// After more than iFallOffBeginThreshold marks, the current ray's
 						// thresholds drop by iFallOffAmount and the counter restarts, so weaker
 						// edges are accepted further out.
-						TresholdR[a] = (byte)((byte)TresholdR[a] - iFallOffAmount);
-						TresholdG[a] = (byte)((byte)TresholdG[a] - iFallOffAmount);
-						TresholdB[a] = (byte)((byte)TresholdB[a] - iFallOffAmount);
+						TresholdR[iRay] = (byte)((byte)TresholdR[iRay] - iFallOffAmount);
+						TresholdG[iRay] = (byte)((byte)TresholdG[iRay] - iFallOffAmount);
+						TresholdB[iRay] = (byte)((byte)TresholdB[iRay] - iFallOffAmount);
 						spotCount = 0;
 					}
 					// Column 0 and row 0 are excluded.
-					if (Density >= 3 && s > 0 && sr > 0 && s < m_Bitmap.Width && sr < m_Bitmap.Height)
+					if (iBytesPerPixel >= 3 && iPixelX > 0 && iPixelY > 0 && iPixelX < m_Bitmap.Width && iPixelY < m_Bitmap.Height)
 					{
 						// Get the address of the first line.
 						unsafe
 						{
 							byte * ptr = (byte *)bmpData.Scan0;
-							ptr = ptr + (sr*bmpData.Stride);
+							ptr = ptr + (iPixelY*bmpData.Stride);
 
-							R = (byte) *(ptr + (s * Density)+1);
-							G = (byte) *(ptr + (s * Density) +2);
-							B = (byte) *(ptr + (s * Density));
+							R = (byte) *(ptr + (iPixelX * iBytesPerPixel)+1);
+							G = (byte) *(ptr + (iPixelX * iBytesPerPixel) +2);
+							B = (byte) *(ptr + (iPixelX * iBytesPerPixel));
 
                             
                             // The innermost ring supplies the reference colour and resets this
                             // ray's thresholds. Each in-bounds ray overwrites RI, GI and BI, so
-                            // later radii compare against the last ray seen at r == 1.
-                            if (r == 1)
+                            // later radii compare against the last ray seen at iRadius == 1.
+                            if (iRadius == 1)
                             {
                                 RI = R;
                                 GI = G;
                                 BI = B;
 
-								TresholdR[a] = cThresholdGreen;
-								TresholdG[a] = cThresholdRed;
-								TresholdB[a] = cThresholdBlue;
+								TresholdR[iRay] = cThresholdGreen;
+								TresholdG[iRay] = cThresholdRed;
+								TresholdB[iRay] = cThresholdBlue;
                                 stackIndex = 0;
 
                             }
-							if (r == 2)
+							if (iRadius == 2)
 							{
 								StackR[stackIndex] = R;
 								StackG[stackIndex] = G;
@@ -206,7 +206,7 @@ public partial class ImageForm : UserControl
 							}
 							// Differences are computed only from radius 3 on. At radii 1 and 2,
 							// RT, GT and BT keep whatever values they last had.
-							if (r > 2)
+							if (iRadius > 2)
 							{
 								RT = (byte) Math.Abs(R - RI);
 								GT = (byte) Math.Abs(G - GI);
@@ -218,7 +218,7 @@ public partial class ImageForm : UserControl
                                 // Once any channel marks a pixel on this ray, all three reward
                                 // flags are set. The later tests then skip the ray, so each ray
                                 // records at most one point: the first edge met walking outward.
-                                if (RT > TresholdR[a] && !Reward[a])
+                                if (RT > TresholdR[iRay] && !Reward[iRay])
                                 {
                                     ContrastR = 0;
                                     // Counts how many of stack slots 1..8 differ from this channel
@@ -226,32 +226,32 @@ public partial class ImageForm : UserControl
                                     // to mark the pixel.
                                     for (p = 1; p < 9; p++)
                                     {
-                                        if (Math.Abs((byte)R - (byte)StackR[p]) > TresholdR[a])
+                                        if (Math.Abs((byte)R - (byte)StackR[p]) > TresholdR[iRay])
                                         {
                                             ContrastR = ContrastR + 1;
                                         }
                                     }
                                     if (sPaintMode == "" && ContrastR > 2)
                                     {
-                                        *(ptr + (s * Density) + 1) = 255;
-                                        RewardR[a] = true;
-                                        Reward[a] = true;
-                                        RewardG[a] = true;
+                                        *(ptr + (iPixelX * iBytesPerPixel) + 1) = 255;
+                                        RewardR[iRay] = true;
+                                        Reward[iRay] = true;
+                                        RewardG[iRay] = true;
                                         spotCount = spotCount + 1;
 
                                         // The stored point keeps the fractional ray position, not
                                         // the rounded pixel.
-                                        pointx[a] = rayX;
-                                        pointy[a] = rayY;
+                                        pointx[iRay] = rayX;
+                                        pointy[iRay] = rayY;
                                     }
                                     // Every candidate above threshold lowers the neighbouring
                                     // rays' thresholds, whether or not the contrast test confirmed
                                     // it. The ray at index iRayCount + 1 wraps to ray 1.
-                                    if (a <= iRayCount)
+                                    if (iRay <= iRayCount)
                                     {
-                                        TresholdG[a + 1] = (byte)((byte)TresholdG[a + 1] - iRewardNeighborRay);
-                                        TresholdR[a + 1] = (byte)((byte)TresholdR[a + 1] - iRewardNeighborRay);
-                                        TresholdB[a + 1] = (byte)((byte)TresholdB[a + 1] - iRewardNeighborRay);
+                                        TresholdG[iRay + 1] = (byte)((byte)TresholdG[iRay + 1] - iRewardNeighborRay);
+                                        TresholdR[iRay + 1] = (byte)((byte)TresholdR[iRay + 1] - iRewardNeighborRay);
+                                        TresholdB[iRay + 1] = (byte)((byte)TresholdB[iRay + 1] - iRewardNeighborRay);
                                     }
                                     else
                                     {
@@ -262,11 +262,11 @@ public partial class ImageForm : UserControl
 
                                     // Ray 1 has no left neighbour, so it lowers its own slot
                                     // instead.
-                                    if (a > 1)
+                                    if (iRay > 1)
                                     {
-                                        TresholdG[a - 1] = (byte)((byte)TresholdG[a - 1] - iRewardNeighborRay);
-                                        TresholdR[a - 1] = (byte)((byte)TresholdR[a - 1] - iRewardNeighborRay);
-                                        TresholdB[a - 1] = (byte)((byte)TresholdB[a - 1] - iRewardNeighborRay);
+                                        TresholdG[iRay - 1] = (byte)((byte)TresholdG[iRay - 1] - iRewardNeighborRay);
+                                        TresholdR[iRay - 1] = (byte)((byte)TresholdR[iRay - 1] - iRewardNeighborRay);
+                                        TresholdB[iRay - 1] = (byte)((byte)TresholdB[iRay - 1] - iRewardNeighborRay);
                                     }
                                     else
                                     {
@@ -275,32 +275,32 @@ public partial class ImageForm : UserControl
                                         TresholdB[1] = (byte)((byte)TresholdB[1] - iRewardNeighborRay);
                                     }
                                 }
-                                if (GT > TresholdG[a] && !RewardR[a] && !RewardG[a])
+                                if (GT > TresholdG[iRay] && !RewardR[iRay] && !RewardG[iRay])
                                 {
                                     ContrastG = 0;
                                     for (q = 1; q < 9; q++)
                                     {
-                                        if (Math.Abs((byte)G - (byte)StackG[q]) > TresholdG[a])
+                                        if (Math.Abs((byte)G - (byte)StackG[q]) > TresholdG[iRay])
                                         {
                                             ContrastG = ContrastG + 1;
                                         }
                                     }
                                     if (ContrastG > 2)
                                     {
-                                        *(ptr + (s * Density) + 2) = 255;
-                                        RewardR[a] = true;
-                                        Reward[a] = true;
-                                        RewardG[a] = true;
+                                        *(ptr + (iPixelX * iBytesPerPixel) + 2) = 255;
+                                        RewardR[iRay] = true;
+                                        Reward[iRay] = true;
+                                        RewardG[iRay] = true;
                                         spotCount = spotCount + 1;
 
-                                        pointx[a] = rayX;
-                                        pointy[a] = rayY;
+                                        pointx[iRay] = rayX;
+                                        pointy[iRay] = rayY;
                                     }
-                                    if (a <= iRayCount)
+                                    if (iRay <= iRayCount)
                                     {
-                                        TresholdR[a + 1] = (byte)((byte)TresholdR[a + 1] - iRewardNeighborRay);
-                                        TresholdG[a + 1] = (byte)((byte)TresholdG[a + 1] - iRewardNeighborRay);
-                                        TresholdB[a + 1] = (byte)((byte)TresholdB[a + 1] - iRewardNeighborRay);
+                                        TresholdR[iRay + 1] = (byte)((byte)TresholdR[iRay + 1] - iRewardNeighborRay);
+                                        TresholdG[iRay + 1] = (byte)((byte)TresholdG[iRay + 1] - iRewardNeighborRay);
+                                        TresholdB[iRay + 1] = (byte)((byte)TresholdB[iRay + 1] - iRewardNeighborRay);
                                     }
                                     else
                                     {
@@ -308,11 +308,11 @@ public partial class ImageForm : UserControl
                                         TresholdG[1] = (byte)((byte)TresholdG[1] - iRewardNeighborRay);
                                         TresholdB[1] = (byte)((byte)TresholdB[1] - iRewardNeighborRay);
                                     }
-                                    if (a > 1)
+                                    if (iRay > 1)
                                     {
-                                        TresholdR[a - 1] = (byte)((byte)TresholdR[a - 1] - iRewardNeighborRay);
-                                        TresholdG[a - 1] = (byte)((byte)TresholdG[a - 1] - iRewardNeighborRay);
-                                        TresholdB[a - 1] = (byte)((byte)TresholdB[a - 1] - iRewardNeighborRay);
+                                        TresholdR[iRay - 1] = (byte)((byte)TresholdR[iRay - 1] - iRewardNeighborRay);
+                                        TresholdG[iRay - 1] = (byte)((byte)TresholdG[iRay - 1] - iRewardNeighborRay);
+                                        TresholdB[iRay - 1] = (byte)((byte)TresholdB[iRay - 1] - iRewardNeighborRay);
                                     }
                                     else
                                     {
@@ -322,34 +322,34 @@ public partial class ImageForm : UserControl
                                     }
                                 }                            
                                
-                                if (BT > TresholdB[a] && !RewardG[a])
+                                if (BT > TresholdB[iRay] && !RewardG[iRay])
                                 {
-                                    if (!RewardG[a])
+                                    if (!RewardG[iRay])
                                     {
                                         ContrastB = 0;
                                         for (u = 1; u < 9; u++)
                                         {
-                                            if (Math.Abs((byte)B - (byte)StackB[u]) > TresholdG[a])
+                                            if (Math.Abs((byte)B - (byte)StackB[u]) > TresholdG[iRay])
                                             {
                                                 ContrastB = ContrastB + 1;
                                             }
                                         }
                                         if (ContrastB > 2)
                                         {
-                                            *(ptr + (s * Density)) = 255;
-                                            RewardR[a] = true;
-                                            Reward[a] = true;
-                                            RewardG[a] = true;
+                                            *(ptr + (iPixelX * iBytesPerPixel)) = 255;
+                                            RewardR[iRay] = true;
+                                            Reward[iRay] = true;
+                                            RewardG[iRay] = true;
                                             spotCount = spotCount + 1;
 
-                                            pointx[a] = rayX;
-                                            pointy[a] = rayY;
+                                            pointx[iRay] = rayX;
+                                            pointy[iRay] = rayY;
                                         }
-                                        if (a <= iRayCount)
+                                        if (iRay <= iRayCount)
                                         {
-                                            TresholdB[a + 1] = (byte)((byte)TresholdB[a + 1] - iRewardNeighborRay);
-                                            TresholdR[a + 1] = (byte)((byte)TresholdR[a + 1] - iRewardNeighborRay);
-                                            TresholdG[a + 1] = (byte)((byte)TresholdG[a + 1] - iRewardNeighborRay);
+                                            TresholdB[iRay + 1] = (byte)((byte)TresholdB[iRay + 1] - iRewardNeighborRay);
+                                            TresholdR[iRay + 1] = (byte)((byte)TresholdR[iRay + 1] - iRewardNeighborRay);
+                                            TresholdG[iRay + 1] = (byte)((byte)TresholdG[iRay + 1] - iRewardNeighborRay);
                                         }
                                         else
                                         {
@@ -358,11 +358,11 @@ public partial class ImageForm : UserControl
                                             TresholdG[1] = (byte)((byte)TresholdG[1] - iRewardNeighborRay);
                                         }
 
-                                        if (a > 1)
+                                        if (iRay > 1)
                                         {
-                                            TresholdB[a - 1] = (byte)((byte)TresholdB[a - 1] - iRewardNeighborRay);
-                                            TresholdR[a - 1] = (byte)((byte)TresholdR[a - 1] - iRewardNeighborRay);
-                                            TresholdG[a - 1] = (byte)((byte)TresholdG[a - 1] - iRewardNeighborRay);
+                                            TresholdB[iRay - 1] = (byte)((byte)TresholdB[iRay - 1] - iRewardNeighborRay);
+                                            TresholdR[iRay - 1] = (byte)((byte)TresholdR[iRay - 1] - iRewardNeighborRay);
+                                            TresholdG[iRay - 1] = (byte)((byte)TresholdG[iRay - 1] - iRewardNeighborRay);
                                         }
                                         else
                                         {
@@ -374,9 +374,9 @@ public partial class ImageForm : UserControl
                                 }
                                 else
                                 {
-                                    OldR[a] = R;
-                                    OldG[a] = G;
-                                    OldB[a] = B;
+                                    OldR[iRay] = R;
+                                    OldG[iRay] = G;
+                                    OldB[iRay] = B;
                                 }
                             }
 							// Channels within 20 of the reference colour are flattened to it, so
@@ -385,15 +385,15 @@ public partial class ImageForm : UserControl
 							{
 								if (GT < 20)
 								{
-									*(ptr + (s * Density) + 2) = GI;
+									*(ptr + (iPixelX * iBytesPerPixel) + 2) = GI;
 								}
 								if (RT < 20)
 								{
-									*(ptr + (s * Density) + 1) = RI;
+									*(ptr + (iPixelX * iBytesPerPixel) + 1) = RI;
 								}
 								if (BT < 20)
 								{
-									*(ptr + (s * Density)) = BI;
+									*(ptr + (iPixelX * iBytesPerPixel)) = BI;
 								}
 							}
 						}
