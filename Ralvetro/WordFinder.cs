@@ -495,9 +495,17 @@ namespace Ralvetro
             myResourceStreamReader.Close();
             string[] sResourceText2 = sResourceText.Split('\n');
 
-            StreamReader objReader = File.OpenText(sFile);
-            string sFileText = objReader.ReadToEnd();
-            objReader.Close();
+            string sFileText;
+            try
+            {
+                StreamReader objReader = File.OpenText(sFile);
+                sFileText = objReader.ReadToEnd();
+                objReader.Close();
+            }
+            catch
+            {
+                return;
+            }
             string[] sFile2 = sFileText.Split('\n');
 
             int iHits = 0;
