@@ -817,7 +817,7 @@ namespace Ralvetro
 					// "C:\docs\Pic.JPG" gives the prefix "C:\docs\Pic." and the extension "jpg".
 					// The comparisons below are against lowercase names without the dot.
 					FilePrefix = FilePath.Substring(0, FilePath.LastIndexOf(".") + 1);
-					FileExt = FilePath.Replace(FilePrefix, "").ToLower();
+					FileExt = FilePath.Substring(FilePrefix.Length).ToLower();
 					// Text-like files open in the writing editor and bring its tab forward. The
 					// early return skips the trailing break.
 					if(FileExt == "txt" | FileExt == "aspx" | FileExt == "cs")
