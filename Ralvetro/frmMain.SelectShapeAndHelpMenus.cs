@@ -72,8 +72,8 @@ namespace Ralvetro
 		/// Exports the active child's content as an RGB BMP, an RGB JPEG and an indexed GIF.
 		/// Size&gt;0 gives a square of that many pixels, and Size&lt;0 uses the diagram selection.
 		/// Size 0 matches neither diagram branch, so the bitmap stays the blank selection-sized one
-		/// from the else branch. The active MDI child must be a frmChild1. With none open, the tab
-		/// check throws, and only the custom-size caller catches that.
+		/// from the else branch. The active MDI child must be a frmChild1. With none open, nothing
+		/// is exported.
 		/// </summary>
 		private void CreateIcon(int Size)
 		{
@@ -84,6 +84,8 @@ namespace Ralvetro
 			int iWidth=0;
 			int iHeight=0;
 			frmChild1 frmActiveChild=(frmChild1)this.ActiveMdiChild;
+			if(frmActiveChild==null)
+				return;
 			Bitmap bmp;
 			if(Size>0)
 			{
@@ -177,7 +179,7 @@ namespace Ralvetro
 				FileStream fs2=File.Create(fdlg.FileName.Replace(".bmp","-RGB.jpg"));
 				bmp.Save(fs2,ImageFormat.Jpeg);
 				fs2.Close();
-				frmActiveChild.imageForm1.SetFileTarget(fdlg.FileName.Replace(".gif", "-Indexed.gif"));
+				frmActiveChild.imageForm1.SetFileTarget(fdlg.FileName.Replace(".bmp", "-Indexed.gif"));
 				if(Size>0)
 				{
 					// The fixed-size case quantizes at SizeX by SizeY. The custom case below uses
