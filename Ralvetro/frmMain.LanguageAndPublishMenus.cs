@@ -256,7 +256,14 @@ namespace Ralvetro
 		private void TrueTypeFont_Activate(object sender, EventArgs e)
 		{
 			System.Drawing.Text.PrivateFontCollection pfc=new System.Drawing.Text.PrivateFontCollection();
-			pfc.AddFontFile(@"c:\\Designer\\Fonts\\Nationfd.ttf");
+			try
+			{
+				pfc.AddFontFile(@"c:\\Designer\\Fonts\\Nationfd.ttf");
+			}
+			catch
+			{
+				return;
+			}
 			// The family name must match the name stored inside the font file, or the FontFamily
 			// constructor throws ArgumentException.
 			FontFamily ff=new FontFamily("National First Font Dotted",pfc);
