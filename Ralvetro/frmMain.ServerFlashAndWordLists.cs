@@ -348,7 +348,7 @@ namespace Ralvetro
 					string sCode = GetSWFHTML(iWidth, iHeight, sFile);
 					// The page path is the movie path with ".swf" swapped for ".htm", so trip.swf
 					// gives trip.htm in the same folder, as the bare src name needs.
-					string sFileHTML = sFile.Replace(".swf",".htm");
+					string sFileHTML = Path.ChangeExtension(sFile, ".htm");
 					System.IO.StreamWriter sw = new StreamWriter(sFileHTML);
 					sw.Write(sCode);
 					sw.Close();
