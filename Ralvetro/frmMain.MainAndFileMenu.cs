@@ -921,8 +921,10 @@ namespace Ralvetro
 
 
 			}
-			catch
-			{}
+			catch (Exception ex)
+			{
+				MessageBox.Show(this, ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error);
+			}
 		}
 
 	}
