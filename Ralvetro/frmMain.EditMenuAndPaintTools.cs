@@ -566,12 +566,14 @@ namespace Ralvetro
 		/// <summary>
 		/// The painting effects set length 360 and opacity 20 before choosing the draw mode, and
 		/// the mode string is passed on exactly as written. The child's caption becomes the effect
-		/// name followed by " | ". These handlers have no try block, so they need an open frmChild1
-		/// as the active MDI child.
+		/// name followed by " | ". These handlers have no try block; the ones on the menus return
+		/// at once when no document is open.
 		/// </summary>
 		private void DarkenEdges_Activate(object sender, EventArgs e)
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetLength(360);
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("Darken Edges");
@@ -593,6 +595,8 @@ namespace Ralvetro
 		private void QuantizePaintedColor()
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetLength(360);
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("Quantize");
@@ -609,6 +613,8 @@ namespace Ralvetro
 		private void Smudge()
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("Bleed");
 			myFormChild.Text="Smudge | ";
@@ -624,6 +630,8 @@ namespace Ralvetro
 		private void ShadowEdges()
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetLength(360);
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("Darken Edges");
@@ -668,6 +676,8 @@ namespace Ralvetro
 		private void PaintedColorToWhite()
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetLength(360);
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("White Mask");
@@ -680,6 +690,8 @@ namespace Ralvetro
 		private void PaintedColorToBlack()
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetLength(360);
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("Black Mask");
@@ -695,6 +707,8 @@ namespace Ralvetro
 		private void HighlightEdges()
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.imageForm1.SetLength(360);
 			myFormChild.imageForm1.SetOpacity(20);
 			myFormChild.imageForm1.SetDrawMode("Lighten Edges");
@@ -703,6 +717,8 @@ namespace Ralvetro
 		private void View_Grid_Activate(object sender, EventArgs e)
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			// The diagram tab is selected first so that the grid change is on screen. The caption
 			// is then replaced with the command name.
 			myFormChild.tab.SelectedTab=myFormChild.tabDiagram;
@@ -712,6 +728,8 @@ namespace Ralvetro
 		private void View_Snap_To_Activate(object sender, EventArgs e)
 		{
 			frmChild1 myFormChild=(frmChild1)this.ActiveMdiChild;
+			if(myFormChild==null)
+				return;
 			myFormChild.tab.SelectedTab=myFormChild.tabDiagram;
 			myFormChild.diagramForm1.ViewSnapTo();
 			myFormChild.Text="View Snap To | ";
