@@ -24,9 +24,8 @@ namespace Ralvetro
 				{
 					ColorDialog c = new ColorDialog();
 					c.FullOpen = true;
-					// The first custom slot takes the current clrpick instead of ColorHistory1.
-					// The other fifteen slots are the history slots.
-					int[] customColors = { clrpick.ToArgb(), ColorHistory2, ColorHistory3, ColorHistory4, ColorHistory5, ColorHistory6, ColorHistory7, ColorHistory8, ColorHistory9, ColorHistory10, ColorHistory11, ColorHistory12, ColorHistory13, ColorHistory14, ColorHistory15, ColorHistory16 };
+					// The sixteen custom slots are the history slots.
+					int[] customColors = { ColorHistory1, ColorHistory2, ColorHistory3, ColorHistory4, ColorHistory5, ColorHistory6, ColorHistory7, ColorHistory8, ColorHistory9, ColorHistory10, ColorHistory11, ColorHistory12, ColorHistory13, ColorHistory14, ColorHistory15, ColorHistory16 };
 					c.CustomColors = customColors;
 					c.ShowHelp = false;
 					// The dialog starts from the main form's BackColor, not from the colour of the
