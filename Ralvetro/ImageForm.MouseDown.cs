@@ -166,14 +166,20 @@ switch(pencilType)
                     }
                     // The mapped point is truncated to whole pixels and must lie inside m_Bitmap,
                     // because GetPixel throws for points outside it.
-                    SetColor(this.m_Bitmap.GetPixel( (int)((e.X - this.AutoScrollPosition.X)/this.Zoom), (int)((e.Y - this.AutoScrollPosition.Y)/this.Zoom) ));
+                    int px = (int)((e.X - this.AutoScrollPosition.X)/this.Zoom);
+                    int py = (int)((e.Y - this.AutoScrollPosition.Y)/this.Zoom);
+                    if (px >= 0 && py >= 0 && px < this.m_Bitmap.Width && py < this.m_Bitmap.Height)
+                        SetColor(this.m_Bitmap.GetPixel(px, py));
                     return;
                 }
                 else
                 {
                     if (e.Button == System.Windows.Forms.MouseButtons.Middle)
                     {
-                        SetBackgroundColor(this.m_Bitmap.GetPixel( (int)((e.X - this.AutoScrollPosition.X)/this.Zoom), (int)((e.Y - this.AutoScrollPosition.Y)/this.Zoom) ));
+                        int px = (int)((e.X - this.AutoScrollPosition.X)/this.Zoom);
+                        int py = (int)((e.Y - this.AutoScrollPosition.Y)/this.Zoom);
+                        if (px >= 0 && py >= 0 && px < this.m_Bitmap.Width && py < this.m_Bitmap.Height)
+                            SetBackgroundColor(this.m_Bitmap.GetPixel(px, py));
                         return;
                     }
                 }
