@@ -224,7 +224,7 @@ namespace Ralvetro
 									// A tension near zero makes the closed curve through the five
 									// points almost a polygon.
 									float Tension = 0.05F;
-									PointF[] PolyHightLiner1 = {new Point(e.X,e.Y),new Point(oldX,oldY),new Point(oldX2,oldY2),new Point(oldX3,oldY3), new Point(oldX4,oldY4)};
+									PointF[] PolyHightLiner1 = {new PointF((float)((e.X - this.AutoScrollPosition.X)/Zoom),(float)((e.Y - this.AutoScrollPosition.Y)/Zoom)),new PointF((float)((oldX - this.AutoScrollPosition.X)/Zoom),(float)((oldY - this.AutoScrollPosition.Y)/Zoom)),new PointF((float)((oldX2 - this.AutoScrollPosition.X)/Zoom),(float)((oldY2 - this.AutoScrollPosition.Y)/Zoom)),new PointF((float)((oldX3 - this.AutoScrollPosition.X)/Zoom),(float)((oldY3 - this.AutoScrollPosition.Y)/Zoom)), new PointF((float)((oldX4 - this.AutoScrollPosition.X)/Zoom),(float)((oldY4 - this.AutoScrollPosition.Y)/Zoom))};
 									SetAntiAliasingMode(Canvas,iAntiAliasing);
 									SolidBrush HighLiner = new SolidBrush(Color.FromArgb(90,PaletteColor));							
 									Canvas.FillClosedCurve(HighLiner,PolyHightLiner1, FillMode.Alternate,Tension);
@@ -249,7 +249,7 @@ namespace Ralvetro
 									// overlaps solidly, where Highliner's Alternate leaves them
 									// empty.
 									float Tension = -2;
-									PointF[] PolyHightLiner1 = {new Point(e.X,e.Y),new Point(oldX,oldY),new Point(oldX2,oldY2),new Point(oldX3,oldY3), new Point(oldX4,oldY4)};
+									PointF[] PolyHightLiner1 = {new PointF((float)((e.X - this.AutoScrollPosition.X)/Zoom),(float)((e.Y - this.AutoScrollPosition.Y)/Zoom)),new PointF((float)((oldX - this.AutoScrollPosition.X)/Zoom),(float)((oldY - this.AutoScrollPosition.Y)/Zoom)),new PointF((float)((oldX2 - this.AutoScrollPosition.X)/Zoom),(float)((oldY2 - this.AutoScrollPosition.Y)/Zoom)),new PointF((float)((oldX3 - this.AutoScrollPosition.X)/Zoom),(float)((oldY3 - this.AutoScrollPosition.Y)/Zoom)), new PointF((float)((oldX4 - this.AutoScrollPosition.X)/Zoom),(float)((oldY4 - this.AutoScrollPosition.Y)/Zoom))};
 									SetAntiAliasingMode(Canvas,iAntiAliasing);
 									SolidBrush HighLiner = new SolidBrush(Color.FromArgb(90,PaletteColor));							
 									Canvas.FillClosedCurve(HighLiner,PolyHightLiner1, FillMode.Winding,Tension);
