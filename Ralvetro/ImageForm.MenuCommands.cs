@@ -244,6 +244,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
 
 
             switch (sTempExt) {
+                case "jpeg":
                 case "jpg":
                     m_Bitmap.Save (fs, System.Drawing.Imaging.ImageFormat.Jpeg);
                     break;
@@ -273,6 +274,9 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
                     break;
                 case "gif":
                     m_Bitmap.Save (fs, System.Drawing.Imaging.ImageFormat.Gif);
+                    break;
+                default:
+                    m_Bitmap.Save (fs, System.Drawing.Imaging.ImageFormat.Png);
                     break;
 
 
@@ -328,6 +332,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
             
             switch (sCurrentFileExt)
             {
+                case "jpeg":
                 case ".jpg":
                     m_Bitmap.Save(fsTemp, System.Drawing.Imaging.ImageFormat.Jpeg);
                     break;
@@ -357,6 +362,9 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
                     break;
                 case ".gif":
                     m_Bitmap.Save(fsTemp, System.Drawing.Imaging.ImageFormat.Gif);
+                    break;
+                default:
+                    m_Bitmap.Save(fsTemp, System.Drawing.Imaging.ImageFormat.Png);
                     break;
             }
 
@@ -434,7 +442,7 @@ sCurrentFile.LastIndexOf(".") + 1), "").ToLower();
 
             // File.Move throws when the destination exists, so any file already at the new name is
             // deleted first.
-            if (File.Exists (sCurrentFile)) {    
+            if (File.Exists (sCurrentFile) && !String.Equals(sCurrentFile, sCurrentOld, StringComparison.OrdinalIgnoreCase)) {    
                 File.Delete (sCurrentFile);
             }
             File.Move(sCurrentOld, sCurrentFile);

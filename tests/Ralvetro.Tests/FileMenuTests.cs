@@ -119,6 +119,9 @@ namespace Ralvetro.Tests
                 Assert.True(File.Exists(renamed));
                 Assert.False(File.Exists(file));
                 Assert.Equal(renamed, Driver.Child(main).imageForm1.GetFilename());
+                // the same name again leaves the file where it is
+                Driver.Run(main, "File_Rename_Activate", Driver.Ok);
+                Assert.True(File.Exists(renamed));
             }
         }
     

@@ -120,6 +120,11 @@ namespace Ralvetro.Tests
             Driver.Run(c.FileSave, Choose("new.png"));
             Assert.Equal(40, new Bitmap(file).Width);
             Assert.Equal(c.GetWidth(), new Bitmap(Path.Combine(Dir, "new.png")).Width);
+            // a name whose extension has four letters
+            Driver.Run(c.FileSaveAs, Choose("new.jpeg"));
+            Assert.Equal(c.GetWidth(), new Bitmap(Path.Combine(Dir, "new.jpeg")).Width);
+            c.FileSave();
+            Assert.Equal(c.GetWidth(), new Bitmap(Path.Combine(Dir, "new.jpeg")).Width);
             c.Window.Dispose();
         }
 
