@@ -254,9 +254,9 @@ namespace Ralvetro
                 }
             }
             if (bSmoothing)
-                OffsetFilterAbs(b, p);   // much faster than offsetFilterAntiAlias
-            else
                 OffsetFilterAntiAlias(b, fp);
+            else
+                OffsetFilterAbs(b, p);   // much faster than offsetFilterAntiAlias
             return true;
 		}
 
@@ -310,9 +310,9 @@ namespace Ralvetro
                 }
             }
             if (bSmoothing)
-                OffsetFilterAbs(b, p);   // much faster than offsetFilterAntiAlias
-            else
                 OffsetFilterAntiAlias(b, fp);
+            else
+                OffsetFilterAbs(b, p);   // much faster than offsetFilterAntiAlias
             return true;
 		}
 
@@ -406,9 +406,9 @@ namespace Ralvetro
 		        }
 		    }
             if (bSmoothing)
-                OffsetFilterAbs(b, p); // much faster than offsetFilterAntiAlias
-            else
                 OffsetFilterAntiAlias(b, fp);
+            else
+                OffsetFilterAbs(b, p); // much faster than offsetFilterAntiAlias
             return true;
 		}
 
@@ -694,7 +694,7 @@ namespace Ralvetro
 				// Create key for the associated command
 				Reg_Key_Shell = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(Description + "\\Shell\\Open\\Command");
 				// "%1" is quoted so a path containing spaces arrives as one argument.
-				Reg_Key_Shell.SetValue("", Exec_cmd + " \"%1\"");
+				Reg_Key_Shell.SetValue("", "\"" + Exec_cmd + "\" \"%1\"");
 
 			}
 			catch(Exception)
