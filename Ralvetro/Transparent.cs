@@ -152,7 +152,7 @@ namespace Ralvetro
 
 		private unsafe void panel1_Click(object sender, System.EventArgs e)
 		{
-			if (cp != null) {
+			if ((cp != null) && (cp.Entries.Length > 0)) {
 				Bitmap b = new Bitmap(_gifImage.Width, _gifImage.Height, PixelFormat.Format8bppIndexed);
 				ColorPalette newPalette = b.Palette;
 				int i = 0;
@@ -224,10 +224,11 @@ namespace Ralvetro
 			sfd.Title="Save Transparent GIF and Icon";
 			sfd.AddExtension=true;
 			sfd.ShowHelp=false;
-			if(sfd.ShowDialog() == System.Windows.Forms.DialogResult.OK) {
-				_gifImage.Save(sfd.FileName.Replace(".gif","-Transparent.gif"), ImageFormat.Gif);
+			if((_gifImage != null) && (sfd.ShowDialog() == System.Windows.Forms.DialogResult.OK)) {
+				string sBase = sfd.FileName.Substring(0, sfd.FileName.Length - System.IO.Path.GetExtension(sfd.FileName).Length);
+				_gifImage.Save(sBase + "-Transparent.gif", ImageFormat.Gif);
 				// The icon path is taken from the chosen name, so it is written next to the GIF.
-				string sIcoName = sfd.FileName.Replace(".gif","16Color.ico");
+				string sIcoName = sBase + "16Color.ico";
 				Icon ico = null;
 				System.IO.FileStream fs = System.IO.File.Create(sIcoName);
 				Bitmap b = (Bitmap)_gifImage;
