@@ -218,6 +218,7 @@ namespace Ralvetro
 			aspLexicalState.LexicalScopes.Add(aspLexicalScope);
 			aspLexicalScope.StartLexicalPatternGroup = new LexicalPatternGroup(LexicalPatternType.Sequence, "ASPDirectiveStartToken", language.HighlightingStyles["ASPDirectiveDelimiterStyle"], "<%");
 			aspLexicalScope.EndLexicalPatternGroup = new LexicalPatternGroup(LexicalPatternType.Sequence, "ASPDirectiveEndToken", language.HighlightingStyles["ASPDirectiveDelimiterStyle"], "%>");
+			cSharpLanguage.IsUpdating = false;
 			
 			language.IsUpdating = false;
 		}
@@ -272,6 +273,7 @@ namespace Ralvetro
 			// After the start tag closes, everything is handed to C# until the sequence "</"
 			// followed by "script" is found, so a C# block cannot contain that text.
 			scriptStartTagLexicalScope.LexicalStateTransition = new LexicalScopeLexicalStateTransition(cSharpLanguage.LexicalStates["DefaultState"], new LexicalPatternGroup(LexicalPatternType.Sequence, "EndTagStartToken", language.HighlightingStyles["TagDelimiterStyle"], "</", "script"));
+			cSharpLanguage.IsUpdating = false;
 
 			language.IsUpdating = false;
 		}
