@@ -30,6 +30,8 @@ Partial Public Class DiagramForm
     Inherits System.Windows.Forms.UserControl
     Implements IMessageFilter
 
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Boolean
+
     Public Sub SaveImageRectangle(ByVal X As Single, ByVal Y As Single, ByVal Width As Single, ByVal Height As Single, ByVal Filename As String)
         Dim bmpFC As Bitmap, recBounds As RectangleF
 
@@ -39,21 +41,24 @@ Partial Public Class DiagramForm
         recBounds = fcx.DocExtents
         fcx.DocExtents = New RectangleF(X, Y, Width, Height)
         bmpFC = fcx.CreateBmpFromChart()
-        bmpFC.Save(Filename, ImageFormat.Jpeg)
+        Try
+            bmpFC.Save(Filename, ImageFormat.Jpeg)
+        Finally
 
-        fcx.DocExtents = recBounds
-        ' After restoring, the view is fitted, the zoom is reset to 100 and the document is
-        ' fitted to its objects with a margin of 5. The extents therefore end up fitted to the
-        ' objects, not as they were.
-        fcx.ZoomToFit()
-        fcx.ZoomFactor = 100
-        fcx.FitDocToObjects(5)
+            fcx.DocExtents = recBounds
+            ' After restoring, the view is fitted, the zoom is reset to 100 and the document is
+            ' fitted to its objects with a margin of 5. The extents therefore end up fitted to the
+            ' objects, not as they were.
+            fcx.ZoomToFit()
+            fcx.ZoomFactor = 100
+            fcx.FitDocToObjects(5)
 
-        fcx.Refresh()
+            fcx.Refresh()
 
-        ' The bitmap is released only after the file is written. The caller gets the file, not
-        ' the image.
-        bmpFC.Dispose()
+            ' The bitmap is released once the write is over, whether it worked or not. The caller
+            ' gets the file, not the image.
+            bmpFC.Dispose()
+        End Try
     End Sub
 
     Public Sub ViewZoomToFit()
@@ -73,9 +78,14 @@ Partial Public Class DiagramForm
         Dim bmp1 As Bitmap = fcx.CreateBmpFromChart
         rc.Width = bmp1.Width - 1
         rc.Height = bmp1.Height - 1
-        bmp1 = BitmapCopy(bmp1, rc)
+        Dim bmpCopy As Bitmap = BitmapCopy(bmp1, rc)
+        bmp1.Dispose()
+        bmp1 = bmpCopy
 
-        tmp = Image.FromHbitmap(bmp1.GetHbitmap)
+        Dim hBmp As IntPtr = bmp1.GetHbitmap
+        tmp = Image.FromHbitmap(hBmp)
+        DeleteObject(hBmp)
+        bmp1.Dispose()
         Return tmp
     End Function
 
@@ -371,9 +381,9 @@ Partial Public Class DiagramForm
                 Dim boxes As Box = fcx.Objects(cntr)
                 If boxes.Selected = True Then
                     Dim rect As RectangleF = boxes.BoundingRect
-                    ' This uses the extents' Height rather than Bottom, so it is measured from
-                    ' Y = 0. For example, height 300 and box height 40 give Y = 260.
-                    rect.Y = fcx.DocExtents.Height - rect.Height
+                    ' The bottom edge is placed on the bottom edge of the document extents. For
+                    ' example, Bottom 300 and box height 40 give Y = 260.
+                    rect.Y = fcx.DocExtents.Bottom - rect.Height
                     boxes.BoundingRect = rect
                 End If
             End If
@@ -381,7 +391,7 @@ Partial Public Class DiagramForm
                 Dim tables As Table = fcx.Objects(cntr)
                 If tables.Selected = True Then
                     Dim rect As RectangleF = tables.BoundingRect
-                    rect.Y = fcx.DocExtents.Height - rect.Height
+                    rect.Y = fcx.DocExtents.Bottom - rect.Height
                     tables.BoundingRect = rect
                 End If
             End If

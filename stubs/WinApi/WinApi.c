@@ -1,6 +1,7 @@
 /* Stand-in for the Windows API entry points (shell32, user32, gdi32) that Ralvetro's jobs reach, for Mono on X11. */
 #include <X11/Xlib.h>
 #include <X11/Xutil.h>
+#include <dlfcn.h>
 
 /* No Windows shell posts WM_DROPFILES here: accept the window, report no dropped files. */
 long long DragAcceptFiles(void *hwnd, int accept) { return 0; }
@@ -28,6 +29,15 @@ void *CreateDC(const char *driver, const char *device, const char *output, void 
 int DeleteDC(void *hdc)
 {
 	return hdc && !XCloseDisplay(hdc);
+}
+
+/* Under Mono a bitmap handle from Bitmap.GetHbitmap is a libgdiplus image of its own: deleting the
+   handle disposes that image. */
+int DeleteObject(void *hobject)
+{
+	int (*dispose)(void *) = (int (*)(void *))dlsym(dlopen("libgdiplus.so.0", RTLD_LAZY), "GdipDisposeImage");
+
+	return hobject && dispose && !dispose(hobject);
 }
 
 /* The colour of screen pixel (x, y) as a COLORREF 0x00BBGGRR; CLR_INVALID (-1) off the screen. */

@@ -103,17 +103,20 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
-        public void PdfFromTheViewTakesTheImageTabAndSkipsATabWithoutOne()
+        public void PdfFromTheViewTakesTheImageOrDiagramTabAndSkipsATabWithoutOne()
         {
             using (frmMain main = Main())
             {
                 Assert.Equal(0, Driver.Run(main, "PDFFromImage_Activate"));
-                string png = Temp("view.png"), path = Temp("view.pdf");
+                string png = Temp("view.png"), path = Temp("view.pdf"), diagram = Temp("diagram.pdf");
                 using (var bmp = new Bitmap(40, 30)) bmp.Save(png);
                 child.imageForm1.FileOpen(png);
                 child.tab.SelectedTab = child.tabImage;
                 Driver.Run(main, "PDFFromImage_Activate", Cancel, Cancel, Driver.Choose(path));
                 Assert.Equal(40, ImageWidth(PdfReader.Open(path, PdfDocumentOpenMode.Import).Pages[0]));
+                child.tab.SelectedTab = child.tabDiagram;
+                Driver.Run(main, "PDFFromImage_Activate", Cancel, Cancel, Driver.Choose(diagram));
+                Assert.True(ImageWidth(PdfReader.Open(diagram, PdfDocumentOpenMode.Import).Pages[0]) > 0);
             }
         }
 
