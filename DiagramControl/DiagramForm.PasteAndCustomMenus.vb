@@ -327,7 +327,7 @@ Partial Public Class DiagramForm
                 ofd.Filter = "Text Files (*.txt)|*.txt|All files (*.*)|*.*"
                 Command("FileOpen")
             Case "Open XML"
-                ofd.Filter = "Text Files (*.txt)|*.txt|All files (*.*)|*.*"
+                ofd.Filter = "XML Files (*.xml)|*.xml|All files (*.*)|*.*"
                 Command("FileOpen")
             Case "Open Text"
                 ' Keeps the dialog's current file name so it can be restored after the text file
@@ -337,8 +337,8 @@ Partial Public Class DiagramForm
                 ofd.FileName = ""
                 If ofd.ShowDialog() = DialogResult.OK Then
                     LoadText(ofd.FileName, "OpenText")
+                    Me.Text = Application.ProductName + " - " + ofd.FileName
                 End If
-                Me.Text = Application.ProductName + " - " + ofd.FileName
                 ofd.FileName = fn
             Case "Save"
                 Command("FileSave")
@@ -464,7 +464,7 @@ Partial Public Class DiagramForm
         fas.ProperName = "EvoModeler File"
 
         ' Add process execution string to the open action
-        fas.AddCommand("open", Application.ExecutablePath + " %1")
+        fas.AddCommand("open", """" + Application.ExecutablePath + """ ""%1""")
 
         ' Associate emd extension
         fas.Create()
@@ -476,7 +476,7 @@ Partial Public Class DiagramForm
         fas.ProperName = "EvoModeler XML File"
 
         ' Add process execution string to the open action
-        fas.AddCommand("open", Application.ExecutablePath + " %1")
+        fas.AddCommand("open", """" + Application.ExecutablePath + """ ""%1""")
 
         ' Associate xml extension
         fas.Create()

@@ -135,6 +135,6 @@ Public Class DiagramFileTests
         Dim ext As RegistryKey = Registry.ClassesRoot.OpenSubKey(".emd")
         Assert.Equal("Ralvetro/EvoModeler", ext.GetValue("Content Type"))
         Dim open As RegistryKey = Registry.ClassesRoot.OpenSubKey(ext.GetValue("") & "\shell\open\command")
-        Assert.Equal(Application.ExecutablePath & " %1", open.GetValue(""))
+        Assert.Equal("""" & Application.ExecutablePath & """ ""%1""", open.GetValue(""))
     End Sub
 End Class
