@@ -69,11 +69,11 @@ Partial Public Class DiagramForm
 #Region " Relative Screen functions. Not needed, but ... "
 
 	Private Function GetRelativeScreenX(ByVal iPercentWidth As Integer)
-		Return CInt(CInt(Me.Width * iPercentWidth / 100) / 100)
+		Return CInt(Me.Width * iPercentWidth / 100)
 	End Function
 
 	Private Function GetRelativeScreenY(ByVal iPercentHeight As Integer)
-		Return CInt(CInt(Me.Height * iPercentHeight / 100) / 100)
+		Return CInt(Me.Height * iPercentHeight / 100)
 	End Function
 
 #End Region
