@@ -119,6 +119,7 @@ Partial Class DiagramForm
 						Else
 							Dim AlignRect As RectangleF = node.BoundingRect
 							AlignRect.Offset(pOffset)
+							node.BoundingRect = AlignRect
 							fcx.ScrollTo(node.BoundingRect.X - 300, node.BoundingRect.Y - 300)
 							fcx.ZoomToFit()
 						End If
@@ -163,7 +164,7 @@ Partial Class DiagramForm
 		Next obj
 
 		For Each obj In clipboard
-			If TypeOf obj Is Node Then
+			If TypeOf obj Is Node AndAlso Not (clipboard.Count = 1 AndAlso TypeOf obj Is Box) Then
 				Dim objNode As Node = DirectCast(obj, Node)
 				Dim newBound As RectangleF = objNode.BoundingRect
 				' Math.Abs keeps the size positive when the offset is larger than the shape. For
@@ -450,12 +451,10 @@ Partial Class DiagramForm
 	End Function
 
 	''' <summary>
-	''' The chart is cleared before loading, so a file that cannot be loaded leaves an empty chart.
+	''' The chart is cleared after the file loads, so a file that cannot be loaded is reported and the chart is kept.
 	''' </summary>
 	Private Sub LoadXML(ByVal file As String)
 
-
-		fcx.ClearAll()
 
 		Dim doc As New XmlDocument
 		' With no resolver, external entities and DTDs referenced by the file are not fetched.
@@ -463,9 +462,12 @@ Partial Class DiagramForm
 
 		Try
 			doc.Load(file)
-		Catch
+		Catch ex As Exception
+			System.Windows.Forms.MessageBox.Show(ex.Message)
 			Exit Sub
 		End Try
+
+		fcx.ClearAll()
 
 		Dim docNode As XmlNode
 		' Each top-level child of the document, including a declaration or comment, starts its own

@@ -46,6 +46,16 @@ Public Class DiagramFileTests
         Dim boxes = Chart(d).Objects.OfType(Of Box)().ToList()
         Assert.Equal({"root", "item", "text"}, boxes.Select(Function(b) b.Text))
         Assert.Equal({boxes(0), boxes(1)}, Chart(d).Objects.OfType(Of Arrow)().Select(Function(a) a.Origin))
+        ' a file that is not XML is reported, and the chart stays as it was
+        IO.File.WriteAllText(file, "not xml")
+        OnFileDialog(file)
+        OnDialog(Function(f)
+                     If f.GetType().Name <> "MessageBoxForm" Then Return False
+                     Click(f, "OK")
+                     Return True
+                 End Function)
+        d.Command("OpenXML")
+        Assert.Equal(3, Chart(d).Objects.OfType(Of Box)().Count())
     End Sub
 
     <Fact>
