@@ -540,7 +540,7 @@ Partial Public Class DiagramForm
             ErrInfo = ex.Message
         End Try
     End Function
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Dim objReader As StreamWriter
         Try
@@ -550,8 +550,8 @@ Partial Public Class DiagramForm
             objReader.Close()
             bAns = True
         Catch Ex As Exception
-            ' ErrInfo is passed ByVal, so the caller sees only the False result and not this
-            ' message.
+            ' ErrInfo is passed ByRef, so the caller sees this message along with the False
+            ' result.
             ErrInfo = Ex.Message
         End Try
         Return bAns
