@@ -201,9 +201,11 @@ Partial Public Class DiagramForm
                 sModelDirectXNodes = sModelDirectXNodes & "3;4,6,7;;  // back triangle 2" & vbNewLine
                 sModelDirectXNodes = sModelDirectXNodes & "MeshMaterialList {" & vbNewLine
                 sModelDirectXNodes = sModelDirectXNodes & "1; // one material" & vbNewLine
-                sModelDirectXNodes = sModelDirectXNodes & "2; // two faces" & vbNewLine
+                sModelDirectXNodes = sModelDirectXNodes & "4; // four faces" & vbNewLine
                 sModelDirectXNodes = sModelDirectXNodes & "0; // face 0 material 0" & vbNewLine
-                sModelDirectXNodes = sModelDirectXNodes & "0;;    // face 1 material 0" & vbNewLine
+                sModelDirectXNodes = sModelDirectXNodes & "0; // face 1 material 0" & vbNewLine
+                sModelDirectXNodes = sModelDirectXNodes & "0; // face 2 material 0" & vbNewLine
+                sModelDirectXNodes = sModelDirectXNodes & "0;;    // face 3 material 0" & vbNewLine
 
                 sModelDirectXNodes = sModelDirectXNodes & vbNewLine & vbNewLine
                 sModelDirectXNodes = sModelDirectXNodes & "Material {     // material 0" & vbNewLine
