@@ -92,8 +92,11 @@ Partial Public Class DiagramForm
                 .Height = tmpImage.Height - 1
 
             End With
-            tmpImage = BitmapCopy(tmpImage, theBounds)
+            Dim srcImage As Bitmap = tmpImage
+            tmpImage = BitmapCopy(srcImage, theBounds)
+            srcImage.Dispose()
             tmpImage.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
+            tmpImage.Dispose()
             sCurrentBMP = sfd.FileName
         End If
         ' Restored so the save dialog defaults to the chart's file name next time.
