@@ -167,8 +167,8 @@ Partial Public Class DiagramForm
         Dim tbl As Table
         Dim i As Integer
 
-        Try
-            For i = 0 To fcx.Selection.Objects.Count - 1
+        For i = 0 To fcx.Selection.Objects.Count - 1
+            Try
 
                 If TypeOf fcx.Selection.Objects(i) Is Box Then
                     bx = fcx.Selection.Objects(i)
@@ -186,11 +186,11 @@ Partial Public Class DiagramForm
                     sHeight = iHeight - tbl.ShadowOffsetY - 1
                     tbl.Resize(sWidth, sHeight)
                 End If
-            Next i
 
-        Catch e As Exception
+            Catch e As Exception
 
-        End Try
+            End Try
+        Next i
 
     End Sub
     Public Sub SetShapeLayout()
