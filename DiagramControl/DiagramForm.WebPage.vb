@@ -84,6 +84,7 @@ Partial Public Class DiagramForm
             Dim bmpCurrentScreen As System.Drawing.Bitmap
             bmpCurrentScreen = fcx.CreateBmpFromChart()
             bmpCurrentScreen.Save(sFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+            bmpCurrentScreen.Dispose()
 
             ' The directory part is stripped, so the page refers to the picture by name only.
             ' C:\out\chart.jpg becomes chart.jpg, and the picture must stay in the page's folder.
@@ -177,14 +178,14 @@ Partial Public Class DiagramForm
                                                   " tabindex = " & Chr(34) & "[TOP]" & Chr(34) & _
                                                    " [END]/>"
 
-                        Case "Hyperlink", "GIS", "DynamicImage", "ImageMap", "Table", "GridView", "DataList", "DetailsView"
+                        Case Else
 
 
-                            If Box.Tag = "" Then
+                            If Box.Tag = "" OrElse Box.Tag.ToString.Length < 3 Then
                                 sHTMLElement = ""
                             Else
-                                ' Tag here is always one of the names in the Case list, so it has
-                                ' at least three characters and Substring cannot start below zero.
+                                ' Shorter tags are handled above, so Tag here has at least
+                                ' three characters and Substring cannot start below zero.
                                 Dim sLink As String = Box.Tag.Substring(Box.Tag.Length - 3).ToLower
                                 Dim sDot As String = Box.Tag.Substring(Box.Tag.Length - 1).ToLower
                                 If sLink = "jpg" Or sLink = "png" Or sLink = "gif" Or sLink = "bmp" Or sLink = "jpeg" Then
@@ -244,7 +245,7 @@ Partial Public Class DiagramForm
                     If sHTMLElement <> "" Then
                         ' [TOP] also fills the TextBox tabindex, so tab order follows the boxes'
                         ' vertical positions.
-                        sHTMLElement = sHTMLElement.Replace("[I]", i.ToString).Replace("[WIDTH]", Box.BoundingRect.Width).Replace("[HEIGHT]", Box.BoundingRect.Height).Replace("[TOP]", Box.BoundingRect.Top).Replace("[BACKCOLOR]", System.Drawing.ColorTranslator.ToHtml(Box.FillColor).ToString).Replace("[BORDERCOLOR]", System.Drawing.ColorTranslator.ToHtml(Box.FillColor).ToString).Replace("[TEXT]", HtmlAttributeEncode(Box.Text)).Replace("[FONTNAME]", HtmlAttributeEncode(Box.Font.Name)).Replace("[FONTSIZE]", Box.Font.Size)
+                        sHTMLElement = sHTMLElement.Replace("[I]", i.ToString).Replace("[WIDTH]", Box.BoundingRect.Width).Replace("[HEIGHT]", Box.BoundingRect.Height).Replace("[TOP]", Box.BoundingRect.Top).Replace("[BACKCOLOR]", System.Drawing.ColorTranslator.ToHtml(Box.FillColor).ToString).Replace("[BORDERCOLOR]", System.Drawing.ColorTranslator.ToHtml(Box.FrameColor).ToString).Replace("[TEXT]", HtmlAttributeEncode(Box.Text)).Replace("[FONTNAME]", HtmlAttributeEncode(Box.Font.Name)).Replace("[FONTSIZE]", Box.Font.Size)
 
 
                         sHTMLElement = sHTMLElement.Replace("[IMAGEURL]", HtmlAttributeEncode(Box.Tag))
@@ -329,15 +330,16 @@ Partial Public Class DiagramForm
             Dim sFile As String = ""
             bResult = False
             bResult = SaveTextToFile(sBgHeader, sfd.FileName, sFile)
+            If bResult Then
+                'Open the file in the default web browser
+                Process.Start(sfd.FileName)
 
-            'Open the file in the default web browser
-            Process.Start(sfd.FileName)
+                ' The dialog's name is turned back into the diagram's .emd name, so the current file
+                ' refers to the diagram, not the page.
+                sfd.FileName = Replace(sfd.FileName, ".htm", ".emd")
 
-            ' The dialog's name is turned back into the diagram's .emd name, so the current file
-            ' refers to the diagram, not the page.
-            sfd.FileName = Replace(sfd.FileName, ".htm", ".emd")
-
-            sCurrentFile = sfd.FileName
+                sCurrentFile = sfd.FileName
+            End If
 
         End If
 
