@@ -300,7 +300,7 @@ Partial Public Class DiagramForm
     ''' buffer needs length + 1 characters. Example: for a 20-character path, give a capacity and
     ''' fnsize of at least 21. A Declare without Auto or Unicode marshals the StringBuilder as ANSI.
     ''' </summary>
-    Private Declare Function DragQueryFile Lib "shell32.dll" (ByVal hdrop As IntPtr, _
+    Private Declare Unicode Function DragQueryFile Lib "shell32.dll" (ByVal hdrop As IntPtr, _
       ByVal ifile As Integer, _
       ByVal fname As StringBuilder, _
       ByVal fnsize As Integer) As Integer
