@@ -257,6 +257,7 @@ Public Class Layout
 
     Private Sub TreeLayoutType_BackButtonClick(ByVal sender As System.Object, ByVal e As ActiproSoftware.Wizard.WizardPageCancelEventArgs) Handles TreeLayoutType.BackButtonClick
         ' Without this, Back from the first tree page would land on index 3, the last graph page.
+        e.Cancel = True
         AutomaticLayoutWizard.SelectedIndex = 0
     End Sub
 End Class
