@@ -65,6 +65,8 @@ Public Class WallpaperForm
             key.SetValue("TileWallpaper", 1.ToString)
         End If
 
+        key.Close()
+
 
         'Broadcast a WM_SETTINGCHANGE message to apply settings
         Call SystemParametersInfo( _
