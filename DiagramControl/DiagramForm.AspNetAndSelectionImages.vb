@@ -45,9 +45,8 @@ Partial Public Class DiagramForm
             Dim gy As Integer = 0
             Dim sImageDiv As String = "<div style=""position:absolute; left:[LEFT]px; top:[TOP]px; overflow:clip;z-index:[Z]  ""; >"
             Dim sImageCloseDiv As String = "</div>"
-            ' Replace is case-sensitive. A name without a lowercase ".aspx" gives the same path as
-            ' the page itself.
-            Dim sImageFileName As String = sfd.FileName.Replace(".aspx", ".jpg")
+            ' The picture takes the page's path with the extension .jpg.
+            Dim sImageFileName As String = IO.Path.ChangeExtension(sfd.FileName, ".jpg")
 
             ' The background bitmap below is rendered from the document as fitted here with no
             ' margin.
@@ -207,7 +206,7 @@ Partial Public Class DiagramForm
             Dim sMsg As String = ""
             bReturn = SaveTextToFile(sVal1, sfd.FileName, sMsg)
             ' sCurrentFile ends up holding the .emd name, not the .aspx just written.
-            sfd.FileName = Replace(sfd.FileName, ".aspx", ".emd")
+            sfd.FileName = IO.Path.ChangeExtension(sfd.FileName, ".emd")
             sCurrentFile = sfd.FileName
         End If
     End Sub

@@ -72,9 +72,9 @@ Partial Public Class DiagramForm
             sHTMLBGTag = "<div style=""position:absolute; left:[LEFT]px; top:[TOP]px; overflow:clip;z-index:[Z]  ""; >"
             sHTMLEndTag = "</div>"
             Dim sFileName As String
-            ' The picture takes the page's path with .htm replaced by .jpg, so C:\out\chart.htm
+            ' The picture takes the page's path with the extension .jpg, so C:\out\chart.htm
             ' gives C:\out\chart.jpg beside the page.
-            sFileName = sfd.FileName.Replace(".htm", ".jpg")
+            sFileName = IO.Path.ChangeExtension(sfd.FileName, ".jpg")
 
 
             'Fit all of the objects on the chart
@@ -336,7 +336,7 @@ Partial Public Class DiagramForm
 
                 ' The dialog's name is turned back into the diagram's .emd name, so the current file
                 ' refers to the diagram, not the page.
-                sfd.FileName = Replace(sfd.FileName, ".htm", ".emd")
+                sfd.FileName = IO.Path.ChangeExtension(sfd.FileName, ".emd")
 
                 sCurrentFile = sfd.FileName
             End If

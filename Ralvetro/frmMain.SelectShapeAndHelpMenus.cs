@@ -170,24 +170,25 @@ namespace Ralvetro
 			fdlg.InitialDirectory=sFilename;
 			if(fdlg.ShowDialog()==DialogResult.OK)
 			{
-				// Replace swaps every ".bmp" in the chosen path, so "logo.bmp" yields
-				// logo-RGB.bmp, logo-RGB.jpg and logo-Indexed.gif. The BMP must be written and
-				// closed before quantizing, because the GIF is built from that file.
-				FileStream fs=File.Create(fdlg.FileName.Replace(".bmp","-RGB.bmp"));
+				// The chosen name loses its extension, so "logo.bmp" yields logo-RGB.bmp,
+				// logo-RGB.jpg and logo-Indexed.gif. The BMP must be written and closed before
+				// quantizing, because the GIF is built from that file.
+				string sBase=Path.ChangeExtension(fdlg.FileName, null);
+				FileStream fs=File.Create(sBase+"-RGB.bmp");
 				bmp.Save(fs,ImageFormat.Bmp);
 				fs.Close();
-				FileStream fs2=File.Create(fdlg.FileName.Replace(".bmp","-RGB.jpg"));
+				FileStream fs2=File.Create(sBase+"-RGB.jpg");
 				bmp.Save(fs2,ImageFormat.Jpeg);
 				fs2.Close();
-				frmActiveChild.imageForm1.SetFileTarget(fdlg.FileName.Replace(".bmp", "-Indexed.gif"));
+				frmActiveChild.imageForm1.SetFileTarget(sBase+"-Indexed.gif");
 				if(Size>0)
 				{
 					// The fixed-size case quantizes at SizeX by SizeY. The custom case below uses
 					// iWidth by iHeight, which matches the cropped selection bitmap.
 					frmActiveChild.imageForm1.QuantizeFile(
 						8, 255, SizeX, SizeY, System.Drawing.Imaging.ImageFormat.Gif, 
-						fdlg.FileName.Replace(".bmp", "-RGB.bmp"),
-						fdlg.FileName.Replace(".bmp","-Indexed.gif"),
+						sBase+"-RGB.bmp",
+						sBase+"-Indexed.gif",
 						false
 						);
 					frmActiveChild.imageForm1.ImageModeTransparentIcon();
@@ -199,8 +200,8 @@ namespace Ralvetro
 						iWidth, 
 						iHeight, 
 						System.Drawing.Imaging.ImageFormat.Gif, 
-						fdlg.FileName.Replace(".bmp", "-RGB.bmp"),
-						fdlg.FileName.Replace(".bmp","-Indexed.gif"),
+						sBase+"-RGB.bmp",
+						sBase+"-Indexed.gif",
 						false
 						);
 					frmActiveChild.imageForm1.ImageModeTransparentIcon();
