@@ -454,8 +454,8 @@ Partial Public Class DiagramForm
 				ofd.FileName = ""
 				If ofd.ShowDialog() = DialogResult.OK Then
 					LoadText(ofd.FileName, "OpenText")
+					Me.Text = Application.ProductName & " - " & ofd.FileName
 				End If
-				Me.Text = Application.ProductName & " - " & ofd.FileName
 				ofd.FileName = fileName
 
 			Case "OpenTextAsUMLState"
