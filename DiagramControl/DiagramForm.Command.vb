@@ -1425,9 +1425,11 @@ Partial Public Class DiagramForm
 
 						textInXof = textInXof + "MeshMaterialList {" + vbNewLine
 						textInXof = textInXof + "1; // one material" + vbNewLine
-						textInXof = textInXof + "2; // two faces" + vbNewLine
+						textInXof = textInXof + "4; // four faces" + vbNewLine
 						textInXof = textInXof + "0; // face 0 material 0" + vbNewLine
-						textInXof = textInXof + "0;;    // face 1 material 0" + vbNewLine
+						textInXof = textInXof + "0; // face 1 material 0" + vbNewLine
+						textInXof = textInXof + "0; // face 2 material 0" + vbNewLine
+						textInXof = textInXof + "0;;    // face 3 material 0" + vbNewLine
 
 
 						textInXof = textInXof + vbNewLine + vbNewLine

@@ -137,6 +137,8 @@ Public Class DiagramFileTests
         Dim x As String = IO.File.ReadAllText(file)
         Assert.StartsWith("xof ", x)
         Assert.Equal(2, x.Split({"Mesh CubeMesh"}, StringSplitOptions.None).Length - 1)
+        ' one material for each of a mesh's four triangles
+        Assert.Matches("MeshMaterialList {\s+1;[^\n]*\n4;[^\n]*\n(0;[^\n]*\n){3}0;;", x)
     End Sub
 
     <Fact>
