@@ -451,7 +451,8 @@ Partial Class DiagramForm
 	End Function
 
 	''' <summary>
-	''' The chart is cleared after the file loads, so a file that cannot be loaded is reported and the chart is kept.
+	''' The chart is cleared only after the file loads, so a file that cannot be loaded is reported
+	''' and the chart is kept.
 	''' </summary>
 	Private Sub LoadXML(ByVal file As String)
 

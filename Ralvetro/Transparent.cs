@@ -225,7 +225,7 @@ namespace Ralvetro
 			sfd.AddExtension=true;
 			sfd.ShowHelp=false;
 			if((_gifImage != null) && (sfd.ShowDialog() == System.Windows.Forms.DialogResult.OK)) {
-				string sBase = sfd.FileName.Substring(0, sfd.FileName.Length - System.IO.Path.GetExtension(sfd.FileName).Length);
+				string sBase = System.IO.Path.ChangeExtension(sfd.FileName, null);
 				_gifImage.Save(sBase + "-Transparent.gif", ImageFormat.Gif);
 				// The icon path is taken from the chosen name, so it is written next to the GIF.
 				string sIcoName = sBase + "16Color.ico";
