@@ -359,11 +359,9 @@ namespace Ralvetro
 					Owner=g2.txt.Text;
 					doc.SecurityManager = new PDFSecurityManager();
 					doc.SecurityManager.KeySize = EncryptionKeySize.Encryption128Bit;
-					// Encoding.ASCII turns every non-ASCII character into '?', so "pässwort" is
-					// stored as "p?sswort". Any other password that differs only in those
-					// characters opens the file too.
-					doc.SecurityManager.UserPassword = Encoding.ASCII.GetBytes(User);
-					doc.SecurityManager.OwnerPassword = Encoding.ASCII.GetBytes(Owner);
+					// PDF passwords are Latin-1 (ISO-8859-1) bytes, as a reader takes them.
+					doc.SecurityManager.UserPassword = Encoding.GetEncoding("iso-8859-1").GetBytes(User);
+					doc.SecurityManager.OwnerPassword = Encoding.GetEncoding("iso-8859-1").GetBytes(Owner);
 					// The owner password keeps full rights. The user password allows printing at
 					// full quality and accessibility extraction, and denies every other
 					// permission.

@@ -49,10 +49,9 @@ namespace Ralvetro
 					strOwnerPassword = frmGetText2.txt.Text;
 					objPdfDocument.SecurityManager = new O2S.Components.PDF4NET.Security.PDFSecurityManager();
 					objPdfDocument.SecurityManager.KeySize = O2S.Components.PDF4NET.Security.EncryptionKeySize.Key128Bits;
-					// ASCII encoding turns any non-ASCII character into '?', so such passwords do
-					// not round-trip.
-					objPdfDocument.SecurityManager.UserPassword = System.Text.Encoding.ASCII.GetBytes(strUserPassword);
-					objPdfDocument.SecurityManager.OwnerPassword = System.Text.Encoding.ASCII.GetBytes(strOwnerPassword);
+					// PDF passwords are Latin-1 (ISO-8859-1) bytes, as a reader takes them.
+					objPdfDocument.SecurityManager.UserPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(strUserPassword);
+					objPdfDocument.SecurityManager.OwnerPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(strOwnerPassword);
 					//allows printing and accessibility extraction only
 					objPdfDocument.SecurityManager.AllowPrint = true;
 					objPdfDocument.SecurityManager.FullQualityPrint = true;
@@ -138,8 +137,8 @@ namespace Ralvetro
 						strOwnerPassword = frmGetText2.txt.Text;
 						objPdfDocument.SecurityManager = new O2S.Components.PDF4NET.Security.PDFSecurityManager();
 						objPdfDocument.SecurityManager.KeySize = O2S.Components.PDF4NET.Security.EncryptionKeySize.Key128Bits;
-						objPdfDocument.SecurityManager.UserPassword = System.Text.Encoding.ASCII.GetBytes(strUserPassword);
-						objPdfDocument.SecurityManager.OwnerPassword = System.Text.Encoding.ASCII.GetBytes(strOwnerPassword);
+						objPdfDocument.SecurityManager.UserPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(strUserPassword);
+						objPdfDocument.SecurityManager.OwnerPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(strOwnerPassword);
 						//allows printing and accessibility extraction only
 						objPdfDocument.SecurityManager.AllowPrint = true;
 						objPdfDocument.SecurityManager.FullQualityPrint = true;
@@ -242,8 +241,8 @@ namespace Ralvetro
 				if (sUserPassword != "" && sOwnerPassword != "") {
 					objPdfDocument.SecurityManager = new O2S.Components.PDF4NET.Security.PDFSecurityManager();
 					objPdfDocument.SecurityManager.KeySize = O2S.Components.PDF4NET.Security.EncryptionKeySize.Key128Bits;
-					objPdfDocument.SecurityManager.OwnerPassword = System.Text.Encoding.ASCII.GetBytes(sOwnerPassword);
-					objPdfDocument.SecurityManager.UserPassword = System.Text.Encoding.ASCII.GetBytes(sUserPassword);
+					objPdfDocument.SecurityManager.OwnerPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(sOwnerPassword);
+					objPdfDocument.SecurityManager.UserPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(sUserPassword);
 					//allows printing and accessibility extraction only
 					objPdfDocument.SecurityManager.AllowPrint = true;
 					objPdfDocument.SecurityManager.FullQualityPrint = true;

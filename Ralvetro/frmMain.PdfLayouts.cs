@@ -61,10 +61,9 @@ namespace Ralvetro
 					// either one exports an unencrypted file.
 					doc.SecurityManager = new O2S.Components.PDF4NET.Security.PDFSecurityManager();
 					doc.SecurityManager.KeySize = O2S.Components.PDF4NET.Security.EncryptionKeySize.Key128Bit;
-					// Encoding.ASCII turns every non-ASCII character into '?', so passwords that
-					// differ only in such characters produce the same bytes.
-					doc.SecurityManager.UserPassword = System.Text.Encoding.ASCII.GetBytes(sUserPassword);
-					doc.SecurityManager.OwnerPassword = System.Text.Encoding.ASCII.GetBytes(sOwnerPassword);
+					// PDF passwords are Latin-1 (ISO-8859-1) bytes, as a reader takes them.
+					doc.SecurityManager.UserPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(sUserPassword);
+					doc.SecurityManager.OwnerPassword = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(sOwnerPassword);
 					doc.SecurityManager.AllowPrint = true;
 					doc.SecurityManager.FullQualityPrint = true;
 					doc.SecurityManager.AllowModifyDocument = false;

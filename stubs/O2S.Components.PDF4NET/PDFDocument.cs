@@ -93,8 +93,8 @@ namespace O2S.Components.PDF4NET
 			if (m != null && m.UserPassword.Length + m.OwnerPassword.Length > 0)
 			{
 				doc.SecurityHandler.SetEncryptionToV2((int)m.KeySize);
-				doc.SecuritySettings.UserPassword = Encoding.ASCII.GetString(m.UserPassword);
-				doc.SecuritySettings.OwnerPassword = Encoding.ASCII.GetString(m.OwnerPassword);
+				doc.SecuritySettings.UserPassword = Encoding.GetEncoding("iso-8859-1").GetString(m.UserPassword);
+				doc.SecuritySettings.OwnerPassword = Encoding.GetEncoding("iso-8859-1").GetString(m.OwnerPassword);
 				doc.SecuritySettings.PermitPrint = m.AllowPrint;
 				doc.SecuritySettings.PermitFullQualityPrint = m.FullQualityPrint;
 				doc.SecuritySettings.PermitModifyDocument = m.AllowModifyDocument;

@@ -94,11 +94,13 @@ namespace Ralvetro.Tests
             {
                 string path = Temp("single-secure.pdf");
                 Driver.Run(main, "menuPDFOneColumn_Activate",
-                    f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "writer"; Driver.Find(f, "Finish").PerformClick(); },
+                    f => { var w = (PDFWizard)f; w.suserpassword.Text = "reader"; w.sownerpassword.Text = "wr\u00efter"; Driver.Find(f, "Finish").PerformClick(); },
                     Driver.Choose(path));
                 Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, PdfDocumentOpenMode.Import));
                 Assert.Equal(2, PdfReader.Open(path, "reader", PdfDocumentOpenMode.Import).PageCount);
-                Assert.Equal(2, PdfReader.Open(path, "writer", PdfDocumentOpenMode.Import).PageCount);
+                Assert.Equal(2, PdfReader.Open(path, "wr\u00efter", PdfDocumentOpenMode.Import).PageCount);
+                // a character outside ASCII is kept, not made a '?' that other passwords match
+                Assert.Throws<PdfReaderException>(() => PdfReader.Open(path, "wr?ter", PdfDocumentOpenMode.Import));
             }
         }
 
