@@ -134,7 +134,8 @@ Partial Public Class DiagramForm
 
                 ' Do things for all objects in that group
                 For a = 0 To g.AttachedObjects.Count - 1
-                    If TypeOf g.AttachedObjects(a) Is Box Then
+                    ' An attached box that is selected too is added once, with the selection.
+                    If TypeOf g.AttachedObjects(a) Is Box AndAlso Not src.Selection.Objects.Contains(g.AttachedObjects(a)) Then
                         objBox = New Box(g.AttachedObjects(a))
                         clipboard.Add(g.AttachedObjects(a))
                     End If
@@ -143,7 +144,9 @@ Partial Public Class DiagramForm
             End If
         Next b
 
-        ' Add selected objects to the clipboard
+        ' Add selected objects to the clipboard, after the group members: selection index i is
+        ' clipboard index iSelectionStart + i.
+        Dim iSelectionStart As Integer = clipboard.Count
         For b = 0 To src.Selection.Objects.Count - 1
             clipboard.Add(src.Selection.Objects(b))
         Next b
@@ -189,7 +192,7 @@ Partial Public Class DiagramForm
                         ' Boxes were already replaced by copies in the loop above, so the rebuilt
                         ' arrow joins the copied boxes rather than the shapes still on the chart.
                         ' That loop must therefore run first.
-                        clipboard(b) = New Arrow(curArrow, clipboard(nvd_origidx), clipboard(nvd_destidx))
+                        clipboard(b) = New Arrow(curArrow, clipboard(iSelectionStart + nvd_origidx), clipboard(iSelectionStart + nvd_destidx))
                     End If
                 End If
             Next

@@ -41,4 +41,31 @@ Public Class ClipboardTests
         d.EditCut()
         Assert.DoesNotContain(boxes(1), Chart(d).Objects)
     End Sub
+
+    ' A group master's attached box comes along with it, once, and a copied arrow joins the copies of its own boxes.
+    <Fact>
+    Public Sub CopyOfAGroupMasterTakesItsAttachedBoxOnceAndArrowsKeepTheirEnds()
+        Dim d As DiagramForm = NewDiagram()
+        d.Command("ShapeStepRectangle")
+        d.Command("ShapeChoiceDiamond")
+        Dim boxes = Chart(d).Objects.OfType(Of Box)().ToDictionary(Function(b) b.Text)
+        Chart(d).Selection.Clear()
+        Chart(d).Selection.AddObject(boxes("Choice 1"))
+        Chart(d).Selection.AddObject(boxes("Step 1"))
+        d.ObjectGroup()
+        For Each withAttached As Boolean In {False, True}
+            Chart(d).Selection.Clear()
+            Chart(d).Selection.AddObject(boxes("Choice 1"))
+            If withAttached Then Chart(d).Selection.AddObject(boxes("Step 1"))
+            Chart(d).Selection.AddObject(boxes("Choice 2"))
+            Chart(d).Selection.AddObject(Chart(d).Objects.OfType(Of Arrow)().First())
+            d.Command("Copy")
+            d.Command("Paste")
+            Dim pasted = Chart(d).Selection.Objects.Cast(Of ChartObject)().ToList()
+            Assert.Equal({"Step 1", "Choice 1", "Choice 2"}, pasted.OfType(Of Box)().Select(Function(b) b.Text).OrderBy(Function(t) t.Length).ThenBy(Function(t) t))
+            Dim arrow As Arrow = pasted.OfType(Of Arrow)().Single()
+            Assert.Equal({"Choice 1", "Choice 2"}, {CType(arrow.Origin, Box).Text, CType(arrow.Destination, Box).Text})
+            Assert.True(pasted.Contains(arrow.Origin) AndAlso pasted.Contains(arrow.Destination))
+        Next
+    End Sub
 End Class
