@@ -82,7 +82,16 @@ Partial Public Class DiagramForm
                 NewText = NewText.Replace("IsEmbedded", "false")
                 NewText = NewText.Replace("Number", i.ToString)
 
+                NewText = NewText.Replace("ColorRed", NewTable.CaptionColor.R.ToString)
+                NewText = NewText.Replace("ColorGreen", NewTable.CaptionColor.G.ToString)
+                NewText = NewText.Replace("ColorBlue", NewTable.CaptionColor.B.ToString)
+                NewText = NewText.Replace("ColorAlpha", NewTable.CaptionColor.A.ToString)
                 NewText = NewText.Replace("TextName", """" & NewTable.Caption & """")
+
+                NewText = NewText.Replace("RectX", NewTable.BoundingRect.X)
+                NewText = NewText.Replace("RectY", NewTable.BoundingRect.Y)
+                NewText = NewText.Replace("RectWidth", CInt(NewTable.BoundingRect.X + NewTable.BoundingRect.Width))
+                NewText = NewText.Replace("RectHeight", CInt(NewTable.BoundingRect.Y + NewTable.BoundingRect.Height))
                 XMLList &= NewText & vbCrLf
             End If
 

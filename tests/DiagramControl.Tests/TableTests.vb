@@ -67,4 +67,16 @@ Public Class TableTests
         Click(f, "OK")
         Return True
     End Function
+
+    ' The movie-script lines of a table take its caption, caption colour and edges, as a box's take its text.
+    <Fact>
+    Public Sub FontTextListFillsEveryPlaceholderForATable()
+        Dim d As DiagramForm = NewDiagram()
+        d.AddTable()
+        Dim t As Table = Chart(d).Tables(0)
+        t.CaptionColor = Color.FromArgb(10, 20, 30)
+        Dim r As RectangleF = t.BoundingRect
+        Dim lines As String = d.GetFontTextList()
+        Assert.Contains("Text0 = Movie.AddText (""" & t.Caption & """,10,20,30,255,Font0, " & r.X & ", " & r.Y & ", " & CInt(r.Right) & ", " & CInt(r.Bottom) & ")", lines)
+    End Sub
 End Class
