@@ -96,6 +96,8 @@ Partial Public Class DiagramForm
                         Case Else
                             sVal1 &= sImageDiv.Replace("[LEFT]", Int(b.BoundingRect.Left)).Replace("[TOP]", Int(b.BoundingRect.Top)).Replace("[Z]", b.ZIndex.ToString) & vbCrLf
                     End Select
+                    ' A tag with no markup of its own (ImageMap, Table and the others) writes nothing.
+                    sVal2 = ""
                     Select Case b.Tag
                         Case "ImageButton"
                             sVal2 = "<asp:ImageButton Width=" & Chr(34) & "[WIDTH]" & Chr(34) & "  Height=" & Chr(34) & "[HEIGHT]" & Chr(34) & "  ImageUrl=" & Chr(34) & "[IMAGEURL]" & Chr(34) & " ID=" & Chr(34) & "ImageButton[I]" & Chr(34) & " BorderColor=" & Chr(34) & "#ffff66" & Chr(34) & " BackColor=" & Chr(34) & "[BACKCOLOR]" & Chr(34) & " Font-Names=" & Chr(34) & "[FONTNAME]" & Chr(34) & " Font-Size=" & Chr(34) & "[FONTSIZE]" & Chr(34) & " Runat=" & Chr(34) & "server" & Chr(34) & " [END]/>"

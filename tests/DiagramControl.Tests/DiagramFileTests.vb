@@ -120,10 +120,15 @@ Public Class DiagramFileTests
         d.Command("ShapeStepRectangle")
         Chart(d).Selection.AddObject(Chart(d).Objects(1))
         d.AddShape(0, "Label", 0, 0, -1)
+        ' a box tagged for a control that the page leaves out, after it
+        d.Command("ShapeChoiceDiamond")
+        Chart(d).Selection.Clear()
+        Chart(d).Selection.AddObject(Chart(d).Objects(2))
+        d.AddShape(0, "Table", 0, 0, -1)
         Dim file As String = TempFile("page.aspx")
         OnFileDialog(file)
         d.FileSaveasASPNET()
-        Assert.Contains(">Step 2</asp:Label>", IO.File.ReadAllText(file))
+        Assert.Equal(1, IO.File.ReadAllText(file).Split({">Step 2</asp:Label>"}, StringSplitOptions.None).Length - 1)
         Assert.True(IO.File.Exists(file.Replace(".aspx", ".jpg")))
     End Sub
 
