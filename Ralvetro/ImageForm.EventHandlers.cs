@@ -587,7 +587,7 @@ namespace Ralvetro
 
 			Font drawFont = new Font("Arial", 10);
 			BitmapData bmd = m_Bitmap.LockBits(new Rectangle(0,0,m_Bitmap.Width,m_Bitmap.Height),
-				ImageLockMode.ReadOnly,
+				ImageLockMode.ReadWrite,
 				m_Bitmap.PixelFormat);
 			// Formats not listed below take their size from the pixel format. Pixels of fewer than 3
 			// bytes are left alone.

@@ -119,7 +119,7 @@ public partial class ImageForm : UserControl
 			// Lock the bitmap's bits.  
 			Rectangle rect = new Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height);
 			System.Drawing.Imaging.BitmapData bmpData =
-				m_Bitmap.LockBits(rect, System.Drawing.Imaging.ImageLockMode.ReadOnly,
+				m_Bitmap.LockBits(rect, System.Drawing.Imaging.ImageLockMode.ReadWrite,
 				m_Bitmap.PixelFormat);
             // Bytes per pixel. Formats not listed below take their size from the pixel format.
             // Pixels of fewer than 3 bytes are left alone.

@@ -357,6 +357,21 @@ namespace Ralvetro.Tests
                 .Cast<System.Text.RegularExpressions.Match>().Select(m => double.Parse(m.Groups[1].Value)).ToList();
             Assert.True(x.Count > 20, x.Count + " vertices");
             Assert.All(x, v => Assert.InRange(v, 20, 21));
+            // a ray marks the edge pixel it stops at, full in the channel that changed, in a 24-bit picture too
+            string bmp = Path.Combine(Dir, "half green.bmp");
+            using (Bitmap b = new Bitmap(40, 30, PixelFormat.Format24bppRgb))
+            {
+                using (Graphics g = Graphics.FromImage(b))
+                {
+                    g.Clear(Color.Black);
+                    g.FillRectangle(new SolidBrush(Color.FromArgb(0, 128, 0)), 20, 0, 20, 30);
+                }
+                b.Save(bmp, ImageFormat.Bmp);
+            }
+            c.FileOpen(bmp);
+            c.ModelRayCast();
+            Driver.Run(() => Record.Exception(() => c.Drag(MouseButtons.Left, 14, 15)), Choose("ray24.x"));
+            using (Bitmap p = c.Pixels) Assert.Contains(255, Enumerable.Range(0, 30).Select(y => (int)p.GetPixel(20, y).G));
             c.Window.Dispose();
         }
 
