@@ -267,8 +267,8 @@ namespace Ralvetro
 										}
 									
 										if( cFloodColorB != (float) pRow[ iPixelX * iBytesPerPixel ]
-										&& cFloodColorG != (float) pRow[ iPixelX * iBytesPerPixel ]
-										&& cFloodColorR != (float) pRow[ iPixelX * iBytesPerPixel ]
+										&& cFloodColorG != (float) pRow[ (iPixelX * iBytesPerPixel) + 1 ]
+										&& cFloodColorR != (float) pRow[ (iPixelX * iBytesPerPixel) + 2 ]
 										)
 										{
 											pRow[ iPixelX * iBytesPerPixel ] = (byte) Math.Min( ( PaletteColor.B + ((iOpacity-1) * pRow[ iPixelX * iBytesPerPixel ] ) ) / iOpacity , 255);
