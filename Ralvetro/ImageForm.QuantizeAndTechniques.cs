@@ -97,6 +97,11 @@ namespace Ralvetro
 
 					bDirty = false;
 				}
+				else
+				{
+					// Nothing was written, so there is no new file to open.
+					bOpenNewFile = false;
+				}
 			}
 			finally
 			{

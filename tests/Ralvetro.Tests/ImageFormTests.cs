@@ -307,6 +307,9 @@ namespace Ralvetro.Tests
             Assert.True(File.Exists(Path.Combine(Dir, "icon-Transparent.gif")));
             using (Icon i = new Icon(Path.Combine(Dir, "icon16Color.ico")))
                 Assert.Equal(40, i.Width);
+            // cancelling the save of a quantized copy writes and opens nothing
+            Assert.Equal(1, Driver.Run(() => c.Quantize(8, 255, 40, 30, "-Quantize8", ImageFormat.Gif, ".gif", true)));
+            Assert.Equal(gif, c.GetFilename());
             c.Window.Dispose();
         }
 
