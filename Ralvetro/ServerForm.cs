@@ -25,7 +25,8 @@ namespace Ralvetro
 		private System.Windows.Forms.TextBox requestCountText;
 		private System.Windows.Forms.TextBox textURL;
 		private System.Windows.Forms.TextBox label;
-		private Socket mySocket;
+		// Each connection thread holds its own client socket.
+		[ThreadStatic] private static Socket mySocket;
 		private Socket listenSocket;
 		private int listenThreadCount=0;
 		private bool shutdown=false;
@@ -344,12 +345,11 @@ namespace Ralvetro
                     Socket newSocket = socket.Accept();
 					if(newSocket.Connected)
 					{
-                        mySocket = newSocket;
 						sMyWebServerRoot=Path.ToString();
 						lock(this)
 						{
 							listenThreadCount++;
-							Thread ListenThread=new Thread(new ThreadStart(HandleConnection));
+							Thread ListenThread=new Thread(delegate() { mySocket = newSocket; HandleConnection(); });
 							ListenThread.Start();
 							ListenThread.Name=listenThreadCount.ToString();
 							if(shutdown)

@@ -34,6 +34,18 @@ namespace Ralvetro.Tests
             }
         }
 
+        // Sends a GET on an open connection and reads the answer until the server closes it
+        static string Ask(TcpClient client, string file)
+        {
+            client.ReceiveTimeout = 5000;
+            NetworkStream stream = client.GetStream();
+            byte[] request = System.Text.Encoding.ASCII.GetBytes("GET /" + file + " HTTP/1.1\r\nHost: localhost\r\n\r\n");
+            stream.Write(request, 0, request.Length);
+            var answer = new MemoryStream();
+            try { stream.CopyTo(answer); } catch (IOException) { }
+            return System.Text.Encoding.ASCII.GetString(answer.ToArray());
+        }
+
         [Fact]
         public void ServesFilesFallsBackToTheDefaultPageAndStops()
         {
@@ -50,6 +62,17 @@ namespace Ralvetro.Tests
             Assert.Equal("<p>hello</p>", System.Text.Encoding.ASCII.GetString(Get(url + "page.htm", out type)));
             Assert.Equal("text/html", type);
             Assert.Equal("<p>default</p>", System.Text.Encoding.ASCII.GetString(Get(url + "missing.htm", out type)));
+            // two clients connected at once each get the answer to their own request
+            using (var first = new TcpClient("127.0.0.1", port))
+            {
+                Thread.Sleep(300);
+                using (var second = new TcpClient("127.0.0.1", port))
+                {
+                    Thread.Sleep(300);
+                    Assert.EndsWith("<p>hello</p>", Ask(first, "page.htm"));
+                    Assert.EndsWith("<p>default</p>", Ask(second, "missing.htm"));
+                }
+            }
             server.StopServer();
             Assert.Throws<SocketException>(() => new TcpClient("127.0.0.1", port));
         }
