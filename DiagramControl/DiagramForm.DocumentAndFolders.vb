@@ -233,6 +233,7 @@ exit_path:
     Public Function LoadEachImage()
         fcxbarMode = "Design Elements"
         TextureNameEnumerator = 0
+        LoadCount = 0
         Dim fileExt As String
         ' LoadCount wraps at the end of the list, so the loop runs until TextureNameEnumerator has
         ' counted one entry per file.
@@ -244,7 +245,7 @@ exit_path:
             ' Extension is the last three characters, lower-cased.
             fileExt = Mid(ImageFileList(LoadCount), Len(ImageFileList(LoadCount)) - 2, 3).ToLower
             If fileExt.ToLower = "jpg" Or fileExt.ToLower = "gif" Or fileExt.ToLower = "bmp" Then
-                If LoadCount > 0 Then
+                If LoadCount >= 0 Then
                     Dim str As String = ImageFileList(TextureNameEnumerator)
                     Dim pixelsHeight, pixelsWidth As Integer
                     Dim bm As Bitmap = Image.FromFile(str)

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports DiagramControl
 Imports MindFusion.FlowChartX
 
@@ -11,6 +12,25 @@ Public Class ShapeTests
         Dim b As Box = Chart(d).Objects.OfType(Of Box)().Single()
         Assert.Equal("Decision", b.Text)
         Assert.Equal(EBoxStyle.bsRhombus, b.Style)
+    End Sub
+
+    ' A picture chosen through the palette's folder link puts each picture of its kind in that folder on the palette.
+    <Fact>
+    Public Sub FolderLinkPutsTheFoldersPicturesOnThePalette()
+        Dim d As DiagramForm = NewDiagram()
+        Dim two As String = TempFile("a.jpg"), one As String = TempFile("only.jpg")
+        For Each file As String In {two, Path.Combine(Path.GetDirectoryName(two), "b.jpg"), one}
+            Using b As New Bitmap(30, 20)
+                b.Save(file, Imaging.ImageFormat.Jpeg)
+            End Using
+        Next
+        Dim link As LinkLabel = d.Controls.Find("llFolderName", True)(0)
+        ' a folder of two pictures, then one of a single picture
+        For Each file As String In {two, one}
+            OnFileDialog(file)
+            link.GetType().GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
+            Assert.Equal(Directory.GetFiles(Path.GetDirectoryName(file)), Chart(d, "fcxbar").Objects.OfType(Of Box)().Select(Function(b) CStr(b.Tag)))
+        Next
     End Sub
 
     <Fact>
