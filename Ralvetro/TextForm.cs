@@ -3542,7 +3542,7 @@ namespace Ralvetro
 				// Set up Command
 				cmdkey = Registry.ClassesRoot.CreateSubKey(
 					appName + @"\Shell\Open\Command");
-				cmdkey.SetValue("", executable + " \"%1\"");
+				cmdkey.SetValue("", "\"" + executable + "\" \"%1\"");
 			}
 			catch(Exception)
 			{

@@ -545,9 +545,9 @@ namespace Ralvetro {
 				// The path is relative to the class, not the extension. Every extension mapped to
 				// the same class therefore shares one open command.
 				rkOpen = Registry.ClassesRoot.CreateSubKey(Class + "\\Shell\\Open\\Command");
-				// The shell replaces %1 with the file's path. Quoting it keeps paths containing
-				// spaces as one argument, for example "C:\My Files\a.txt".
-				rkOpen.SetValue("",app + " \"%1\"");
+				// The shell replaces %1 with the file's path. Quoting it and the program keeps paths
+				// containing spaces whole, for example "C:\My Files\a.txt".
+				rkOpen.SetValue("","\"" + app + "\" \"%1\"");
 			} catch (Exception) {
 			} finally {
 				// Each key is closed only if it was created. A throw partway through can leave

@@ -100,7 +100,7 @@ namespace Ralvetro.Tests
                 using (RegistryKey ext = Registry.ClassesRoot.OpenSubKey(".rvt"))
                     Assert.Equal("RVT File", ext.GetValue(""));
                 using (RegistryKey open = Registry.ClassesRoot.OpenSubKey("RVT File\\Shell\\Open\\Command"))
-                    Assert.Equal(Application.ExecutablePath + " \"%1\"", open.GetValue(""));
+                    Assert.Equal("\"" + Application.ExecutablePath + "\" \"%1\"", open.GetValue(""));
             }
         }
     }
