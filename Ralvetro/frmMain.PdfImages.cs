@@ -391,7 +391,7 @@ namespace Ralvetro
 
 							lines[z].Trim();
 
-							for (int y = 0; y < header.Length - 1; y++) {
+							for (int y = 0; y < header.Length; y++) {
 
 								string[] fields = header[y].Split("|".ToCharArray());
 

@@ -209,14 +209,14 @@ namespace Ralvetro
 
 						bool bbook = false;
 
-						// Both loops stop one element short. With '\n'-split text, the last
-						// element is whatever follows the final newline.
-						for (int i = 0; i < lineArray.Length - 1; i++)
+						// Both loops take every element, the text after the last newline too;
+						// an empty outline element matches nothing.
+						for (int i = 0; i < lineArray.Length; i++)
 						{
 							bbook = false;
 							lineArray[i].Trim();
 
-							for (int j = 0; j < lines.Length - 1; j++)
+							for (int j = 0; j < lines.Length; j++)
 							{
 								string sline = lines[j];
 
