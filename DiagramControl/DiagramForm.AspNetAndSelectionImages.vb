@@ -150,7 +150,7 @@ Partial Public Class DiagramForm
                     If sVal2 <> "" Then
                         ' [I] is the object index, so IDs such as Button5 are unique per object.
                         sVal2 = sVal2.Replace("[I]", i.ToString).Replace("[WIDTH]", b.BoundingRect.Width).Replace("[HEIGHT]", b.BoundingRect.Height).Replace("[BACKCOLOR]", System.Drawing.ColorTranslator.ToHtml(b.FillColor).ToString).Replace("[TEXT]", b.Text).Replace("[FONTNAME]", b.Font.Name).Replace("[FONTSIZE]", b.Font.Size)
-                        sVal2 = sVal2.Replace("[IMAGEURL]", b.Tag)
+                        sVal2 = sVal2.Replace("[IMAGEURL]", b.Tag).Replace("[TAG]", b.Tag)
                         ' Each font flag inserts its attribute in front of [END] and keeps [END],
                         ' so the flags chain. The leftover [END] is removed when the markup is
                         ' appended.

@@ -125,10 +125,15 @@ Public Class DiagramFileTests
         Chart(d).Selection.Clear()
         Chart(d).Selection.AddObject(Chart(d).Objects(2))
         d.AddShape(0, "Table", 0, 0, -1)
+        Chart(d).Selection.Clear()
+        Chart(d).Selection.AddObject(Chart(d).Objects(0))
+        d.AddShape(0, "Hyperlink", 0, 0, -1)
         Dim file As String = TempFile("page.aspx")
         OnFileDialog(file)
         d.FileSaveasASPNET()
-        Assert.Equal(1, IO.File.ReadAllText(file).Split({">Step 2</asp:Label>"}, StringSplitOptions.None).Length - 1)
+        Dim html As String = IO.File.ReadAllText(file)
+        Assert.Equal(1, html.Split({">Step 2</asp:Label>"}, StringSplitOptions.None).Length - 1)
+        Assert.Contains("NavigateUrl=""Hyperlink""", html)
         Assert.True(IO.File.Exists(file.Replace(".aspx", ".jpg")))
     End Sub
 
