@@ -378,10 +378,10 @@ namespace Ralvetro
 
 						// SPLIT BY LINE
 						string[] header = sOutline.Split("\n".ToCharArray());
-						// At most 100 matched prefixes fit. outline_id also advances for
-						// line-break entries, so they use up slots too.
-						O2S.Components.PDF4NET.PDFOutline[] outlines = new O2S.Components.PDF4NET.PDFOutline[100];
-						for (int c = 0 ; c < 100 ; c++) {
+						// Each line can match each outline entry once, so every match has a slot.
+						// outline_id also advances for line-break entries, so they use up slots too.
+						O2S.Components.PDF4NET.PDFOutline[] outlines = new O2S.Components.PDF4NET.PDFOutline[lines.Length * header.Length];
+						for (int c = 0 ; c < outlines.Length ; c++) {
 							outlines[c] = null;
 						}
 						bool bFoundHeader = false;
@@ -473,10 +473,10 @@ namespace Ralvetro
 
 												string headerText = lines[z];
 
-												// A level-2 heading needs an earlier level-0 or
-												// level-1 heading, because outlines[last_outline]
-												// must already be set.
-												outlines[outline_id] = outlines[last_outline].Outlines.Add(sHeader.Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
+												// Without an earlier level-0 or level-1 heading,
+												// outlines[last_outline] is empty and the heading is
+												// a top-level bookmark; level 3 and 4 do the same.
+												outlines[outline_id] = (outlines[last_outline] == null ? objPdfDocument.Outlines : outlines[last_outline].Outlines).Add(sHeader.Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
 
 												// head_2 tracks the latest level-2 entry, which is
 												// the parent for level 3.
@@ -494,9 +494,7 @@ namespace Ralvetro
 
 												string headerText = lines[z];
 
-												// A level-3 heading needs an earlier level-2 entry
-												// in outlines[head_2].
-												outlines[outline_id] = outlines[head_2].Outlines.Add(lines[z].Replace("{C}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
+												outlines[outline_id] = (outlines[head_2] == null ? objPdfDocument.Outlines : outlines[head_2].Outlines).Add(lines[z].Replace("{C}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
 
 												if (last_outline_level == 2 && n > last_outline_level) {
 													head_3 = outline_id;
@@ -512,7 +510,7 @@ namespace Ralvetro
 
 												string headerText = lines[z];
 
-												outlines[outline_id] = outlines[head_3].Outlines.Add(lines[z].Replace("{D}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
+												outlines[outline_id] = (outlines[head_3] == null ? objPdfDocument.Outlines : outlines[head_3].Outlines).Add(lines[z].Replace("{D}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.Down, objPdfDocument.Pages[objPdfDocument.Pages.Count - 1], 0);
 
 											}
 

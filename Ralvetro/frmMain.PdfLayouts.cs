@@ -200,9 +200,11 @@ namespace Ralvetro
 						char[] delimit = { '|' };
 						string[] splits;
 
-						O2S.Components.PDF4NET.PDFOutline[] o = new O2S.Components.PDF4NET.PDFOutline[100];
+						// Each text line can match each outline entry once, so o has a slot for every
+						// possible match.
+						O2S.Components.PDF4NET.PDFOutline[] o = new O2S.Components.PDF4NET.PDFOutline[lineArray.Length * lines.Length];
 
-						for (int k = 0; k < 100; k++)
+						for (int k = 0; k < o.Length; k++)
 						{
 							o[k] = null;
 						}
@@ -291,9 +293,10 @@ namespace Ralvetro
 											}
 											else if (nIndex == 1)//section
 											{
-												// A section is added under o[m1], so a chapter must
-												// come before it; until then o[m1] is null.
-												o[m0] = o[m1].Outlines.Add(lineArray[i].Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
+												// A section is added under o[m1]. Before any chapter
+												// o[m1] is null, and the section is a top-level
+												// bookmark; the lower levels do the same.
+												o[m0] = (o[m1] == null ? doc.Outlines : o[m1].Outlines).Add(lineArray[i].Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
 												// Taken together, the two tests make this section
 												// the parent slot (m2) whenever any heading came
 												// before it. The same pattern sets m3 and m4 for the
@@ -310,7 +313,7 @@ namespace Ralvetro
 											}
 											else if (nIndex == 2)//sub-section
 											{
-												o[m0] = o[m2].Outlines.Add(lineArray[i].Replace("{A}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
+												o[m0] = (o[m2] == null ? doc.Outlines : o[m2].Outlines).Add(lineArray[i].Replace("{A}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
 
 												if (nPreviousLevel == 1 && nIndex > nPreviousLevel)
 												{
@@ -324,7 +327,7 @@ namespace Ralvetro
 											}
 											else if (nIndex == 3)//unit
 											{
-												o[m0] = o[m3].Outlines.Add(lineArray[i].Replace("{B}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
+												o[m0] = (o[m3] == null ? doc.Outlines : o[m3].Outlines).Add(lineArray[i].Replace("{B}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
 
 												if (nPreviousLevel == 2 && nIndex > nPreviousLevel)
 												{
@@ -338,13 +341,12 @@ namespace Ralvetro
 											}
 											else if (nIndex == 4)//sub-unit
 											{
-												o[m0] = o[m4].Outlines.Add(lineArray[i].Replace("{C}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
+												o[m0] = (o[m4] == null ? doc.Outlines : o[m4].Outlines).Add(lineArray[i].Replace("{C}", "").Trim(), new O2S.Components.PDF4NET.Graphics.PDFColor(System.Drawing.Color.Black), true, O2S.Components.PDF4NET.OutlineDisplay.FitPageToWindow, doc.Pages[doc.Pages.Count - 1], 0f);
 											}
 										}
 
 										// m0 counts every prefix match, including line-break
-										// entries, and indexes o. More than 100 matches runs past
-										// the end of o.
+										// entries, and indexes o.
 										m0++;
 										nPreviousLevel = nIndex;
 									}

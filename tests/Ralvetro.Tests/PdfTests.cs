@@ -87,6 +87,25 @@ namespace Ralvetro.Tests
             }
         }
 
+        // More than a hundred headings, and a sub-section before any chapter, in both layouts.
+        [Fact]
+        public void PdfOutlinesTakeAnyNumberOfHeadingsAndALowerLevelFirst()
+        {
+            using (frmMain main = Main())
+            {
+                child.textForm1.SetText("{C}Detail\n" + string.Join("\n", Enumerable.Range(1, 101).Select(i => "{A}Chapter " + i)));
+                string single = Temp("many-single.pdf"), columns = Temp("many-columns.pdf");
+                Driver.Run(main, "menuPDFOneColumn_Activate", f => Driver.Find(f, "Finish").PerformClick(), Driver.Choose(single));
+                Driver.Run(main, "Scratch_Activate", Cancel, Cancel, Driver.Ok, Driver.Ok, Driver.Choose(columns));
+                foreach (string path in new[] { single, columns })
+                {
+                    PdfDocument pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import);
+                    Assert.Equal(102, pdf.Outlines.Count);
+                    Assert.EndsWith("Detail", pdf.Outlines[0].Title);
+                }
+            }
+        }
+
         [Fact]
         public void SingleColumnPdfWithBothPasswordsOpensOnlyWithThem()
         {
