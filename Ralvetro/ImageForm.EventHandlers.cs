@@ -15,7 +15,6 @@ namespace Ralvetro
 	{
 		private void SaveFile(string sFileName)
 		{
-			bDirty = false;
 			// grab current Name
 			sCurrentFile = sFileName;
 			// The extension is the last four characters, so "photo.jpg" gives ".jpg" and
@@ -53,6 +52,7 @@ namespace Ralvetro
 							#pragma warning disable 612,618
 				switch(sCurrentFileExt)
 				{
+					case "jpeg":
 					case ".jpg":
 						m_Bitmap.Save(fs, ImageFormat.Jpeg); 
 						break;
@@ -71,7 +71,7 @@ namespace Ralvetro
 					case "tiff":
 						m_Bitmap.Save(fs, ImageFormat.Tiff); 
 						break;
-					case "tif":
+					case ".tif":
 						m_Bitmap.Save(fs, ImageFormat.Tiff); 
 						break;
 					case ".wmf":

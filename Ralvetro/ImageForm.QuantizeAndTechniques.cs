@@ -30,10 +30,6 @@ namespace Ralvetro
 			{
 				quantizedImage = quantizer.Quantize(smallImage);
 
-				// Set before the dialog opens, so it holds the suggested name if the user cancels;
-				// a chosen name replaces it. mTransparentGIF_Click loads from this value.
-				sCurrentFileStep = sNewFile;
-
 				SaveFileDialog saveFileDialog1 = new SaveFileDialog();
 				saveFileDialog1.ShowHelp = false;
 
@@ -63,6 +59,7 @@ namespace Ralvetro
 	
 				if(DialogResult.OK == saveFileDialog1.ShowDialog()) 
 				{
+					// Only a written file becomes the step that mTransparentGIF_Click loads.
 					sCurrentFile = sCurrentFileStep = sNewFile = saveFileDialog1.FileName;
 					// Keeps the last four characters, so "C:\img\a.tiff" gives "tiff" and
 					// "C:\img\a.jpg" gives ".jpg". This is why the "exif" and "tiff" cases have no
@@ -72,6 +69,7 @@ namespace Ralvetro
 					System.IO.FileStream x = (System.IO.FileStream) saveFileDialog1.OpenFile();
 					switch(sCurrentFileExt) 
 					{
+						case "jpeg" :
 						case ".jpg" :    quantizedImage.Save(x, ImageFormat.Jpeg);
 							break;
 						case ".emf" :    quantizedImage.Save(x, ImageFormat.Emf);

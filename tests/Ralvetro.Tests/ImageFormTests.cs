@@ -128,6 +128,23 @@ namespace Ralvetro.Tests
             c.Window.Dispose();
         }
 
+        // The FileSave command's two dialogs: a .tif or .jpeg name is written too, and a cancel leaves the picture unsaved.
+        [Fact]
+        public void FileSaveCommandWritesTifAndJpegAndACancelKeepsThePictureUnsaved()
+        {
+            var c = new Canvas(Picture("png"));
+            foreach (string name in new[] { "saved.tif", "saved.jpeg" })
+            {
+                Driver.Run(() => c.Command("FileSave"), Choose(name), Choose(name));
+                Assert.Equal(40, new Bitmap(Path.Combine(Dir, name)).Width);
+            }
+            c.SetDrawMode("Pen Dip");
+            c.Drag(MouseButtons.Left, 30, 20, 32, 22);
+            Driver.Run(() => c.Command("FileSave"), Choose("unsaved.png"));
+            Assert.True(c.GetDirty());
+            c.Window.Dispose();
+        }
+
         [Fact]
         public void Zooms()
         {
@@ -307,9 +324,14 @@ namespace Ralvetro.Tests
             Assert.True(File.Exists(Path.Combine(Dir, "icon-Transparent.gif")));
             using (Icon i = new Icon(Path.Combine(Dir, "icon16Color.ico")))
                 Assert.Equal(40, i.Width);
-            // cancelling the save of a quantized copy writes and opens nothing
+            // cancelling the save of a quantized copy writes and opens nothing, and leaves the written step
             Assert.Equal(1, Driver.Run(() => c.Quantize(8, 255, 40, 30, "-Quantize8", ImageFormat.Gif, ".gif", true)));
             Assert.Equal(gif, c.GetFilename());
+            Driver.Run(c.ImageModeTransparentIcon, PickWhite, Choose("icon2.gif"));
+            Assert.True(File.Exists(Path.Combine(Dir, "icon2-Transparent.gif")));
+            // a four-letter extension is written too
+            Driver.Run(() => c.Quantize(8, 255, 40, 30, "-Quantize8", ImageFormat.Gif, ".gif", true), Choose("quantized.jpeg"));
+            Assert.Equal(40, c.GetWidth());
             c.Window.Dispose();
         }
 
