@@ -461,10 +461,9 @@ public partial class ImageForm : UserControl
 	private void DrawEdgeCrossHair(Bitmap b, int iX, int iY, int nThreshold)
 	{
 
-		// hist_x is indexed by byte column and hist_y by row, so both must stay below 4096. For
-		// 24-bit data that is roughly 1365 pixels of width.
-		hist_x = new double[4096];
-		hist_y = new double[4096];
+		// hist_x is indexed by byte column and hist_y by row.
+		hist_x = new double[b.Width * 3];
+		hist_y = new double[b.Height];
 
 		// m_Undo keeps m_Bitmap as it was before this call.
 		m_Undo = (Bitmap) m_Bitmap.Clone();
@@ -778,7 +777,9 @@ public partial class ImageForm : UserControl
 			byte * p = (byte *)(void *)Scan0;
 			byte * pSrc = (byte *)(void *)SrcScan0;
 				
-			int nOffset = stride - b.Width*3;
+			// Each row walks Width - 2 pixels, so the 6 bytes of the two skipped pixels are
+			// added to the row's padding.
+			int nOffset = stride + 6 - b.Width*3;
 			int nWidth = b.Width -2;
 			int nHeight = b.Height-2;
 			

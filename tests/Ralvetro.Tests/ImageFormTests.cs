@@ -247,6 +247,37 @@ namespace Ralvetro.Tests
             c.Window.Dispose();
         }
 
+        // The 3x3 filters: each inner pixel, down to the last inner row, takes its own neighbours; the border stays.
+        [Fact]
+        public void SmoothBlendsEachInnerPixelWithItsOwnNeighbours()
+        {
+            var c = new Canvas(Picture("png"));
+            c.FilterSmooth();
+            Assert.Equal(Blue.ToArgb(), At(c, 10, 20).ToArgb());
+            Assert.NotEqual(Color.White.ToArgb(), At(c, 20, 28).ToArgb());
+            Assert.Equal(Color.White.ToArgb(), At(c, 39, 10).ToArgb());
+            c.Window.Dispose();
+        }
+
+        // frmChild1's "Model Complex": a corner click shows its edge cross-hair, far right on a wide picture too.
+        [Fact]
+        public void CornerClickOnAWidePictureShowsItsEdgeCrossHair()
+        {
+            Directory.CreateDirectory(Dir);
+            string path = Path.Combine(Dir, "wide.png");
+            using (Bitmap b = new Bitmap(1400, 20))
+            {
+                using (Graphics g = Graphics.FromImage(b)) g.Clear(Color.White);
+                b.Save(path, ImageFormat.Png);
+            }
+            var c = new Canvas(path);
+            c.ModelComplex();
+            double zoom = c.GetZoomAmount();
+            c.Drag(MouseButtons.Left, (int)(1390 * zoom), (int)(10 * zoom));
+            Assert.Equal(Color.Black.ToArgb(), At(c, 1390, 10).ToArgb());
+            c.Window.Dispose();
+        }
+
         [Theory]
         [InlineData("ImageAdjustmentsBrightness", 100, 160, 220, "40")]
         [InlineData("ImageAdjustmentsContrast", 0, 112, 230, "40")]
