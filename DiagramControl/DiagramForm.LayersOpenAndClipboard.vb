@@ -275,15 +275,15 @@ Partial Public Class DiagramForm
                 Dim nvd As Box = Me.fcx.Selection.Objects(b)
 
                 If nvd.ShadowOffsetX > 0 Then
-                    If nvd.BoundingRect.X + nvd.BoundingRect.Width + nvd.ShadowOffsetX > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X + nvd.ShadowOffsetX
+                    If nvd.BoundingRect.X + nvd.BoundingRect.Width + nvd.ShadowOffsetX - Me.RectPasteSelection.X > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X + nvd.ShadowOffsetX
                 Else
-                    If nvd.BoundingRect.X + nvd.BoundingRect.Width > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X
+                    If nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X
                 End If
 
                 If nvd.ShadowOffsetY > 0 Then
-                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height + nvd.ShadowOffsetY > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y + nvd.ShadowOffsetY
+                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height + nvd.ShadowOffsetY - Me.RectPasteSelection.Y > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y + nvd.ShadowOffsetY
                 Else
-                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y
+                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y
                 End If
 
             End If
@@ -343,15 +343,15 @@ Partial Public Class DiagramForm
                 Dim nvd As Box = Me.fcx.Objects(b)
 
                 If nvd.ShadowOffsetX > 0 Then
-                    If nvd.BoundingRect.X + nvd.BoundingRect.Width + nvd.ShadowOffsetX > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X + nvd.ShadowOffsetX
+                    If nvd.BoundingRect.X + nvd.BoundingRect.Width + nvd.ShadowOffsetX - Me.RectPasteSelection.X > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X + nvd.ShadowOffsetX
                 Else
-                    If nvd.BoundingRect.X + nvd.BoundingRect.Width > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X
+                    If nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = nvd.BoundingRect.X + nvd.BoundingRect.Width - Me.RectPasteSelection.X
                 End If
 
                 If nvd.ShadowOffsetY > 0 Then
-                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height + nvd.ShadowOffsetY > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y + nvd.ShadowOffsetY
+                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height + nvd.ShadowOffsetY - Me.RectPasteSelection.Y > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y + nvd.ShadowOffsetY
                 Else
-                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y
+                    If nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = nvd.BoundingRect.Y + nvd.BoundingRect.Height - Me.RectPasteSelection.Y
                 End If
 
             End If
@@ -395,8 +395,8 @@ Partial Public Class DiagramForm
         For b = 0 To target.Selection.Objects.Count - 1
             If TypeOf target.Selection.Objects(b) Is Box Then
                 Dim no As Box = target.Selection.Objects(b)
-                If no.BoundingRect.X + no.BoundingRect.Width > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = no.BoundingRect.X + no.BoundingRect.Width - Me.RectPasteSelection.X
-                If no.BoundingRect.Y + no.BoundingRect.Height > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = no.BoundingRect.Y + no.BoundingRect.Height - Me.RectPasteSelection.Y
+                If no.BoundingRect.X + no.BoundingRect.Width - Me.RectPasteSelection.X > Me.RectPasteSelection.Width Then Me.RectPasteSelection.Width = no.BoundingRect.X + no.BoundingRect.Width - Me.RectPasteSelection.X
+                If no.BoundingRect.Y + no.BoundingRect.Height - Me.RectPasteSelection.Y > Me.RectPasteSelection.Height Then Me.RectPasteSelection.Height = no.BoundingRect.Y + no.BoundingRect.Height - Me.RectPasteSelection.Y
             End If
         Next b
 

@@ -68,4 +68,23 @@ Public Class ClipboardTests
             Assert.True(pasted.Contains(arrow.Origin) AndAlso pasted.Contains(arrow.Destination))
         Next
     End Sub
+
+    ' The selection's and the chart's rectangles span every box, wherever a smaller one lies, and a paste lands beside them.
+    <Fact>
+    Public Sub RectanglesAndPasteSpanEveryBoxOfTheSelection()
+        Dim d As DiagramForm = NewDiagram()
+        Dim wide As Box = Chart(d).CreateBox(100, 100, 80, 40)
+        Dim narrow As Box = Chart(d).CreateBox(120, 200, 20, 20)
+        Chart(d).Selection.Clear()
+        For Each b As Box In {wide, narrow}
+            b.ShadowOffsetX = 0
+            b.ShadowOffsetY = 0
+            Chart(d).Selection.AddObject(b)
+        Next
+        Assert.Equal(New Rectangle(100, 100, 80, 120), d.GetSelectedRectangle())
+        Assert.Equal(New Rectangle(100, 100, 80, 120), d.GetBoundingRectangle())
+        d.Command("Copy")
+        d.Command("Paste")
+        Assert.Equal({180.0F, 200.0F}, Chart(d).Selection.Objects.OfType(Of Box)().Select(Function(b) b.BoundingRect.X).OrderBy(Function(x) x))
+    End Sub
 End Class
