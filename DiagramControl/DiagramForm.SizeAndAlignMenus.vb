@@ -51,7 +51,9 @@ Partial Public Class DiagramForm
                 NewText = NewText.Replace("ColorGreen", NewBox.TextColor.G.ToString)
                 NewText = NewText.Replace("ColorBlue", NewBox.TextColor.B.ToString)
                 NewText = NewText.Replace("ColorAlpha", NewBox.TextColor.A.ToString)
-                NewText = NewText.Replace("TextName", """" & NewBox.Text & """")
+                ' Quotes are doubled and line breaks joined in with vbCr and vbLf, so the text stays
+                ' one script literal.
+                NewText = NewText.Replace("TextName", """" & NewBox.Text.Replace("""", """""").Replace(vbCr, """ & vbCr & """).Replace(vbLf, """ & vbLf & """) & """")
 
                 NewText = NewText.Replace("RectX", NewBox.BoundingRect.X)
                 NewText = NewText.Replace("RectY", NewBox.BoundingRect.Y)
@@ -86,7 +88,7 @@ Partial Public Class DiagramForm
                 NewText = NewText.Replace("ColorGreen", NewTable.CaptionColor.G.ToString)
                 NewText = NewText.Replace("ColorBlue", NewTable.CaptionColor.B.ToString)
                 NewText = NewText.Replace("ColorAlpha", NewTable.CaptionColor.A.ToString)
-                NewText = NewText.Replace("TextName", """" & NewTable.Caption & """")
+                NewText = NewText.Replace("TextName", """" & NewTable.Caption.Replace("""", """""").Replace(vbCr, """ & vbCr & """).Replace(vbLf, """ & vbLf & """) & """")
 
                 NewText = NewText.Replace("RectX", NewTable.BoundingRect.X)
                 NewText = NewText.Replace("RectY", NewTable.BoundingRect.Y)

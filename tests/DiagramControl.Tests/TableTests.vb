@@ -68,7 +68,7 @@ Public Class TableTests
         Return True
     End Function
 
-    ' The movie-script lines of a table take its caption, caption colour and edges, as a box's take its text.
+    ' The movie-script lines of a table take its caption, caption colour and edges, as a box's take its text, quotes and line breaks kept in one script literal.
     <Fact>
     Public Sub FontTextListFillsEveryPlaceholderForATable()
         Dim d As DiagramForm = NewDiagram()
@@ -76,7 +76,9 @@ Public Class TableTests
         Dim t As Table = Chart(d).Tables(0)
         t.CaptionColor = Color.FromArgb(10, 20, 30)
         Dim r As RectangleF = t.BoundingRect
+        Chart(d).CreateBox(0, 0, 40, 20).Text = "say ""hi""" & vbCrLf & "bye"
         Dim lines As String = d.GetFontTextList()
         Assert.Contains("Text0 = Movie.AddText (""" & t.Caption & """,10,20,30,255,Font0, " & r.X & ", " & r.Y & ", " & CInt(r.Right) & ", " & CInt(r.Bottom) & ")", lines)
+        Assert.Contains("Text1 = Movie.AddText (" & "'say ''hi''' & vbCr & '' & vbLf & 'bye',".Replace("'", """"), lines)
     End Sub
 End Class
