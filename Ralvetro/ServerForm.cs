@@ -331,7 +331,9 @@ namespace Ralvetro
 			{
                 WriteLog("\r\nStarting server on " + ListAddress[0].ToString() + ":" + PortNumber.ToString());
                 WriteLog("\r\nURL: http://" + ListAddress[0].ToString() + ":" + PortNumber.ToString());
-                this.textURL.Text = "http://" + ListAddress[0].ToString() + ":" + PortNumber.ToString();
+                // This runs on the listening thread, so the box is set on the window's own thread.
+                MethodInvoker showURL = delegate { this.textURL.Text = "http://" + ListAddress[0].ToString() + ":" + PortNumber.ToString(); };
+                if (this.textURL.InvokeRequired) this.textURL.BeginInvoke(showURL); else showURL();
                 sServerURL = "http://" + ListAddress[0].ToString() + ":" + PortNumber.ToString();
 
                 System.Net.IPAddress localaddr = System.Net.IPAddress.Parse(ListAddress[0].ToString());
@@ -467,8 +469,11 @@ namespace Ralvetro
 		private void SendHeader(string sHttpVersion,string sMIMEHeader,int iTotBytes, string sStatusCode)
 		{
 			//Program below is for calculatig how many request are being comeing to the server 
-			requestCount=requestCount + 1;
-			this.requestCountText.Text=requestCount.ToString();
+			// Each connection has its own thread: the count is taken under a lock and shown on the
+			// window's own thread.
+			lock(this) { requestCount=requestCount + 1; }
+			MethodInvoker showCount = delegate { this.requestCountText.Text=requestCount.ToString(); };
+			if (this.requestCountText.InvokeRequired) this.requestCountText.BeginInvoke(showCount); else showCount();
 			if(sMIMEHeader.Length==0)
 			{
 				sMIMEHeader="text/html";

@@ -6,8 +6,10 @@ using Xunit;
 
 namespace Ralvetro.Tests
 {
-    public class ServerFormTests
+    public class ServerFormTests : System.IDisposable
     {
+        public void Dispose() { System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = false; }
+
         static int FreePort()
         {
             var l = new TcpListener(IPAddress.Loopback, 0);
@@ -54,6 +56,11 @@ namespace Ralvetro.Tests
             File.WriteAllText(Path.Combine(root, "page.htm"), "<p>hello</p>");
             File.WriteAllText(Path.Combine(root, "default.htm"), "<p>default</p>");
             var server = new ServerForm();
+            var window = new System.Windows.Forms.Form();
+            window.Controls.Add(server);
+            window.Show();
+            // the request count is shown on the window's thread, as .NET asks of a debugged program
+            System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = true;
             int port = FreePort();
             server.StartServer(port, root);
             server.SetDefaultFile(Path.Combine(root, "default.htm"));
@@ -73,8 +80,11 @@ namespace Ralvetro.Tests
                     Assert.EndsWith("<p>default</p>", Ask(second, "missing.htm"));
                 }
             }
+            System.Windows.Forms.Application.DoEvents();
+            Assert.Equal("4", window.Controls.Find("requestCountText", true)[0].Text);
             server.StopServer();
             Assert.Throws<SocketException>(() => new TcpClient("127.0.0.1", port));
+            window.Dispose();
         }
     }
 }
