@@ -622,6 +622,7 @@ namespace Ralvetro
 
 								Canvas.FillPath(PencilBrush,path);
 								OutlinePen.LineJoin = LineJoin.Bevel;
+								Canvas.DrawPath(OutlinePen,path);
 
 								PencilBrush.Dispose();
 								path.Dispose();

@@ -196,6 +196,24 @@ namespace Ralvetro.Tests
             c.Window.Dispose();
         }
 
+        // The coloured pencil fills its stroke see-through and outlines it in the full colour.
+        [Fact]
+        public void PencilColoredOutlinesItsStrokeInThePaletteColour()
+        {
+            var c = new Canvas(Picture("png"));
+            c.SetColor(Color.Red);
+            c.SetDiameter(2);
+            c.SetDrawMode("Pencil Colored");
+            c.Drag(MouseButtons.Left, 5, 20, 10, 22, 16, 20, 22, 24, 28, 20, 34, 24);
+            Bitmap after = c.Pixels;
+            int red = 0;
+            for (int x = 0; x < after.Width; x++)
+                for (int y = 0; y < after.Height; y++)
+                    if (after.GetPixel(x, y).ToArgb() == Color.Red.ToArgb()) red++;
+            Assert.True(red > 10, red + " red pixels");
+            c.Window.Dispose();
+        }
+
         [Fact]
         public void RightClickPicksTheColourThePenDraws()
         {
