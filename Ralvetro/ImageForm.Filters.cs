@@ -680,7 +680,7 @@ namespace Ralvetro
 			// The extension key names the ProgID in Description, the ProgID holds the title, and
 			// its Shell\Open\Command runs this executable. Every extension shares that one ProgID,
 			// so all of them show "Bitmap Document". Any exception from these writes under
-			// HKEY_CLASSES_ROOT, such as a lack of rights, is swallowed.
+			// HKEY_CLASSES_ROOT, such as a lack of rights, is shown in a message box.
 			try
 			{
 				// Create extension key
@@ -697,8 +697,9 @@ namespace Ralvetro
 				Reg_Key_Shell.SetValue("", "\"" + Exec_cmd + "\" \"%1\"");
 
 			}
-			catch(Exception)
+			catch(Exception ex)
 			{
+				System.Windows.Forms.MessageBox.Show(ex.Message);
 			}
 			finally
 			{

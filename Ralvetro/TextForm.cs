@@ -3544,9 +3544,9 @@ namespace Ralvetro
 					appName + @"\Shell\Open\Command");
 				cmdkey.SetValue("", "\"" + executable + "\" \"%1\"");
 			}
-			catch(Exception)
+			catch(Exception ex)
 			{
-				// silently ignore
+				System.Windows.Forms.MessageBox.Show(ex.Message);
 			}
 			finally
 			{

@@ -518,8 +518,8 @@ namespace Ralvetro {
 
 		/// <summary>
 		/// Writes three HKEY_CLASSES_ROOT entries: the extension points at a class key, the class
-		/// key holds a display name, and the class's Shell\Open\Command holds this executable. Any
-		/// failure while writing is caught and discarded, so callers learn nothing, and the shell
+		/// key holds a display name, and the class's Shell\Open\Command holds this executable. A
+		/// failure while writing, such as a lack of rights, is shown in a message box, and the shell
 		/// notification is still sent.
 		/// </summary>
 		private void Associate(string sExtension, string sClass, string sType) {
@@ -548,7 +548,8 @@ namespace Ralvetro {
 				// The shell replaces %1 with the file's path. Quoting it and the program keeps paths
 				// containing spaces whole, for example "C:\My Files\a.txt".
 				rkOpen.SetValue("","\"" + app + "\" \"%1\"");
-			} catch (Exception) {
+			} catch (Exception ex) {
+				MessageBox.Show(ex.Message, Text);
 			} finally {
 				// Each key is closed only if it was created. A throw partway through can leave
 				// later handles null.

@@ -1,4 +1,5 @@
 using System;
+using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
@@ -101,6 +102,19 @@ namespace Ralvetro.Tests
                     Assert.Equal("RVT File", ext.GetValue(""));
                 using (RegistryKey open = Registry.ClassesRoot.OpenSubKey("RVT File\\Shell\\Open\\Command"))
                     Assert.Equal("\"" + Application.ExecutablePath + "\" \"%1\"", open.GetValue(""));
+                // a key this machine won't write (here a file stands where it would go) says why
+                string blocked = Path.Combine("/etc/mono/registry/ClassesRoot", ".rvtblocked");
+                File.WriteAllText(blocked, "");
+                try
+                {
+                    Assert.Equal(2, Driver.Run(main, "File_Associate_Activate", f =>
+                    {
+                        f.Controls.Find("txtExtension", true)[0].Text = "rvtblocked";
+                        Driver.Find(f, "&Associate").PerformClick();
+                        Driver.Ok(f);
+                    }));
+                }
+                finally { File.Delete(blocked); }
             }
         }
     }
