@@ -314,12 +314,6 @@ namespace Ralvetro
 			// reset to 0 after a crop, so the next crop needs fresh clicks.
 			if ((iLastClickX > 0) && (iLastClickY > 0) && (iLastRClickX > 0) && (iLastRClickY > 0))
 			{
-				// Clicks are in zoomed screen pixels. At zoom 2.0, a click at 400 maps to image
-				// pixel 200.
-				iLastClickX = (int) (iLastClickX / fZoomLevel);
-				iLastClickY = (int) (iLastClickY / fZoomLevel);
-				iLastRClickX = (int) (iLastRClickX / fZoomLevel);
-				iLastRClickY = (int) (iLastRClickY / fZoomLevel);
 				ParameterText pText = new ParameterText();
 				string sPath = sCurrentFile.Substring(0, sCurrentFile.LastIndexOf("\\")) + "\\";
 				string sFilename = sCurrentFile.Replace(sPath, "").Replace(sCurrentFileExt, "");
@@ -329,6 +323,13 @@ namespace Ralvetro
 				{
 					string sNewName = pText.sValue;
 					string sNewFile = sPath + sNewName + sCurrentFileExt;
+
+					// Clicks are in zoomed screen pixels. At zoom 2.0, a click at 400 maps to image
+					// pixel 200.
+					iLastClickX = (int) (iLastClickX / fZoomLevel);
+					iLastClickY = (int) (iLastClickY / fZoomLevel);
+					iLastRClickX = (int) (iLastRClickX / fZoomLevel);
+					iLastRClickY = (int) (iLastRClickY / fZoomLevel);
 
 					m_Bitmap = Crop(m_Bitmap, iLastClickX, iLastClickY, iLastRClickX, iLastRClickY);
 
