@@ -271,12 +271,14 @@ private unsafe void DrawRayNoFlicker(MouseEventArgs e, bool bModelVertices,
 							iCachePosition = 0;
 						}
 
-						// The cache is written only on the second ring, at slot iCachePosition.
+						// The cache is written only on the second ring, whose samples fill slots 1 to 8
+						// in turn.
 						if (iRadiusIteration == 2)
 						{
 							cRedCacheArray[iCachePosition] = (byte) iRedPixel;
 							cGreenCacheArray[iCachePosition] = (byte) iGreenPixel;
 							cBlueCacheArray[iCachePosition] = (byte) iBluePixel;
+							iCachePosition = iCachePosition % 8 + 1;
 						}
 
 

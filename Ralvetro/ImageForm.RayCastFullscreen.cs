@@ -121,7 +121,7 @@ namespace Ralvetro
 					// taken and released once per centre pixel.
 					BitmapData bitmapdata = m_Bitmap.LockBits(
 						new Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height),
-						ImageLockMode.ReadOnly, m_Bitmap.PixelFormat);
+						ImageLockMode.ReadWrite, m_Bitmap.PixelFormat);
 
 					// Formats not listed take their size from the pixel format. Pixels of fewer
 					// than 3 bytes are left alone.
@@ -197,9 +197,11 @@ namespace Ralvetro
 									UpdateNeighbors=0;
 								}
 								//
+								// Ring 2's samples fill slots 1 to 8 in turn.
 								if (layerIndex == 2) 
 								{
 									mask_box_r[UpdateNeighbors] = br; mask_box_g[UpdateNeighbors] = bg; mask_box_b[UpdateNeighbors] = bb;
+									UpdateNeighbors = UpdateNeighbors % 8 + 1;
 								}
 								//
 								if ( layerIndex > 2 )
