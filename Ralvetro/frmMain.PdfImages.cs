@@ -537,9 +537,15 @@ namespace Ralvetro
 
 					}
 			
+					// Text with no heading has no page yet, so it gets one here.
+					bool bNoHeading = objPdfPage == null;
+					if (bNoHeading) objPdfPage = objPdfDocument.AddPage();
+
 					SingleColumn(objPdfDocument, sContent, sHeader, 1.0F, objPdfPage, objBodyFont, objHeadingFont, leftmargin, topmargin, rightmargin, bottommargin, 30.0F, dParagraphSpacing);
 
-					if (frmPDF.cover.Text != "") {
+					if (bNoHeading) {
+						// That page holds the whole text and is kept.
+					} else if (frmPDF.cover.Text != "") {
 						// Drops the page created for the text before the first heading. When a
 						// cover exists it holds index 0, so that page sits at index 1.
 						objPdfDocument.Pages.RemoveAt(1);

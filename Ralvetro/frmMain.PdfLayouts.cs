@@ -105,9 +105,9 @@ namespace Ralvetro
 			try
 			{
 				// The first font dialog picks the body font and the second picks the heading and
-				// page-number font. Cancelling or a conversion failure leaves that font null, and
-				// it is passed on as null.
-				if (FontChooser.ShowDialog() == DialogResult.OK)
+				// page-number font. Cancelling keeps the dialog's current font. A conversion
+				// failure leaves that font null, and it is passed on as null.
+				FontChooser.ShowDialog();
 				{
 					System.Drawing.Font drawFont = FontChooser.Font;
 					ttHTFont = new O2S.Components.PDF4NET.Graphics.Fonts.TrueTypeFont(drawFont, true, true);
@@ -119,7 +119,7 @@ namespace Ralvetro
 
 			try
 			{
-				if (FontChooser.ShowDialog() == DialogResult.OK)
+				FontChooser.ShowDialog();
 				{
 					System.Drawing.Font drawFont = FontChooser.Font;
 					ttFontBold = new O2S.Components.PDF4NET.Graphics.Fonts.TrueTypeFont(drawFont, true, true);

@@ -106,6 +106,22 @@ namespace Ralvetro.Tests
             }
         }
 
+        // Text with no heading in one column; two columns with both font dialogs cancelled.
+        [Fact]
+        public void PdfsHoldTheTextWithNoHeadingAndWithTheFontDialogsCancelled()
+        {
+            using (frmMain main = Main())
+            {
+                string single = Temp("plain-single.pdf"), columns = Temp("plain-columns.pdf");
+                Driver.Run(main, "Scratch_Activate", Cancel, Cancel, Cancel, Cancel, Driver.Choose(columns));
+                child.textForm1.SetText("Only body text.");
+                Driver.Run(main, "menuPDFOneColumn_Activate", f => Driver.Find(f, "Finish").PerformClick(), Driver.Choose(single));
+                // the text before the first heading, then heading and body, each with its page number
+                Assert.Equal(new[] { 2, 3, 3 }, PdfReader.Open(columns, PdfDocumentOpenMode.Import).Pages.Cast<PdfPage>().Select(Texts));
+                Assert.Equal(new[] { 2 }, PdfReader.Open(single, PdfDocumentOpenMode.Import).Pages.Cast<PdfPage>().Select(Texts));
+            }
+        }
+
         [Fact]
         public void SingleColumnPdfWithBothPasswordsOpensOnlyWithThem()
         {
