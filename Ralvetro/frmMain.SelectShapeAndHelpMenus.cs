@@ -227,16 +227,15 @@ namespace Ralvetro
 		}
 
 		/// <summary>
-		/// Drops on the text tab go to the text editor. Elsewhere, each dropped file opens in its
-		/// own new child window. With no active child, the first member access throws and the empty
-		/// catch swallows it, so the drop is ignored.
+		/// Drops on the text tab go to the text editor. Elsewhere, and with no active child, each
+		/// dropped file opens in its own new child window.
 		/// </summary>
 		private void frmMain_DragDrop(object sender, System.Windows.Forms.DragEventArgs e)
 		{
 			try
 			{
 				frmChild1 frmActiveChild=(frmChild1)this.ActiveMdiChild;
-				if(frmActiveChild.tab.SelectedTab==frmActiveChild.tabText)
+				if(frmActiveChild!=null && frmActiveChild.tab.SelectedTab==frmActiveChild.tabText)
 				{
 					System.Collections.ArrayList arrayList; 
 					arrayList=frmActiveChild.textForm1.GetFiles(e);

@@ -54,6 +54,19 @@ namespace Ralvetro.Tests
         }
 
         [Fact]
+        public void DroppedFileWithNoChildOpensInANewChild()
+        {
+            string file = Temp("drop.txt");
+            using (frmMain main = Driver.Start())
+            {
+                main.ActiveMdiChild.Dispose();
+                var drop = new DragEventArgs(new DataObject(DataFormats.FileDrop, new[] { file }), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy);
+                Driver.Run(() => typeof(frmMain).GetMethod("frmMain_DragDrop", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(main, new object[] { main, drop }));
+                Assert.Equal("alpha beta\ngamma delta\n", Driver.Child(main).textForm1.GetText().Replace("\r", ""));
+            }
+        }
+
+        [Fact]
         public void SaveChecksTheLicenceThenWritesTheNamedText()
         {
             string file = Temp("save.txt");
