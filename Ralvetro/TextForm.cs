@@ -3423,10 +3423,12 @@ namespace Ralvetro
 			try
 			{
 				string fileName;
-				// Language.None matches no case, so it loads nothing and only updates the check
-				// marks.
+				// Language.None loads nothing and sets no language, as at the start.
 				switch (language)
 				{
+					case Language.None:
+						editor.Document.Language = null;
+						break;
 					case Language.CSharp:
 					case Language.VBDotNet:
 					case Language.SQL:
@@ -4381,14 +4383,14 @@ namespace Ralvetro
 			
 			try
 			{
-				// A failed load is swallowed, but sCurrentFile is still set to the requested name.
+				// A failed load is swallowed, and sCurrentFile is set only after loading returns.
 				saveFileDialog.FileName = sFileName;
 				editor.Document.LoadFile(sFileName);
+				sCurrentFile = sFileName;
 			}
 			catch
 			{
 			}
-			sCurrentFile = sFileName;
 			if(editor.Document.Text.Length>0)
 			{
 				editor.Select();
@@ -4402,7 +4404,7 @@ namespace Ralvetro
 			SaveFileDialog saveFileDialog = new SaveFileDialog();
 			saveFileDialog.ShowHelp=false;
 
-			if(sCurrentFile!="")
+			if(sCurrentFile!="" && sCurrentFile.LastIndexOf(".")>0)
 			{
 				// sPath keeps the trailing backslash: "C:\a\b.cs" gives "C:\a\".
 				string sPath = sCurrentFile.Substring(0,sCurrentFile.LastIndexOfAny(new char[] {'\\','/'})+1);

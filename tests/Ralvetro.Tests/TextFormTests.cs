@@ -52,6 +52,9 @@ namespace Ralvetro.Tests
             Assert.Equal("int a;" + NL + "int b;" + NL, text.GetText());
             Assert.Equal(dir, text.GetCurrentPath());
             Assert.False(text.GetDirty());
+            // a file that cannot be read leaves the open file's name, so a save goes back to it
+            text.FileOpen(Path.Combine(dir, "missing.cs"));
+            Assert.Equal(Path.Combine(dir, "a.cs"), text.GetFilename());
         }
 
         [Fact]
@@ -160,6 +163,8 @@ namespace Ralvetro.Tests
             text.NaturalLanguage();
             text.SetText("{A}Heading\r\nbody");
             Assert.Contains(@"{\cf1\b \{A\}Heading}\par", Rtf());
+            text.LoadXmlLanguageDefinition(TextForm.Language.None);
+            Assert.DoesNotContain(@"\cf1", Rtf());
         }
 
         [Fact]
@@ -195,6 +200,10 @@ namespace Ralvetro.Tests
             catch (System.ComponentModel.Win32Exception) { } // no desktop opener for .rtf here
             Assert.Contains(@"{\cf1 int} x;", File.ReadAllText(rtf));
             File.Delete(rtf);
+            // a name with no dot
+            text.FileOpen(Write("notes", "plain"));
+            Driver.Run(() => text.FileSaveasWebPage("aspx"), Driver.Choose(Path.Combine(dir, "notes.aspx")));
+            Assert.Contains("plain", File.ReadAllText(Path.Combine(dir, "notes.aspx")));
         }
     }
 }
