@@ -661,7 +661,8 @@ namespace Ralvetro
 									// HANDLE A 404 DEFAULT
 
 									UpdateRequestText(sFromBrowser,"FileMissing");
-									sFilename=defaultFilePath;
+									// A default without a folder is taken from the web root, as for "/".
+									sFilename=System.IO.Path.Combine(this.sMyWebServerRoot, defaultFilePath);
 									string sTryMimeType=GetMimeType(sFilename);
 
 									// Open the file and send it as response

@@ -82,6 +82,9 @@ namespace Ralvetro.Tests
             }
             System.Windows.Forms.Application.DoEvents();
             Assert.Equal("4", window.Controls.Find("requestCountText", true)[0].Text);
+            // a default page named without its folder is found in the web root
+            server.SetDefaultFile("default.htm");
+            Assert.Equal("<p>default</p>", System.Text.Encoding.ASCII.GetString(Get(url + "missing.htm", out type)));
             server.StopServer();
             Assert.Throws<SocketException>(() => new TcpClient("127.0.0.1", port));
             window.Dispose();
