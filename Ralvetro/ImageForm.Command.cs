@@ -47,10 +47,10 @@ public partial class ImageForm : UserControl {
             case "FileRevert":
 
                 if (sCurrentFile != null) {
-                   // Image.FromFile keeps the file locked until the bitmap is disposed, unlike the
-                   // buffered load in FileOpen. No undo snapshot is taken, so Revert cannot be
-                   // undone. The false argument ignores any embedded colour profile.
-                   m_Bitmap = (Bitmap)System.Drawing.Image.FromFile(sCurrentFile, false);
+                   // Read into memory, as FileOpen does, so the file is not locked and can be saved
+                   // over. No undo snapshot is taken, so Revert cannot be undone. The false
+                   // argument ignores any embedded colour profile.
+                   m_Bitmap = (Bitmap)System.Drawing.Image.FromStream(new MemoryStream(File.ReadAllBytes(sCurrentFile)), false);
                    this.AutoScroll = true;
                    this.AutoScrollMinSize = new Size((int)(m_Bitmap.Width * Zoom), (int)(m_Bitmap.Height * Zoom));
                    Invalidate();

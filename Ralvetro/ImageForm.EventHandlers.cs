@@ -180,8 +180,8 @@ namespace Ralvetro
 		/// <summary>
 		/// Draws the scaled, sheared or translated image onto the control's surface, copies iWidth
 		/// by iHeight pixels from that surface into a new bitmap, and reloads the result through a
-		/// temp.bmp next to the current file. Any other sType leaves both sizes at 0, and the
-		/// Bitmap constructor rejects that.
+		/// temporary file. Any other sType leaves both sizes at 0, and the Bitmap constructor
+		/// rejects that.
 		/// </summary>
 		private void Transform(string sType, float xAmount, float yAmount)
 		{
@@ -219,8 +219,9 @@ namespace Ralvetro
 			{
 				matrix.Shear(xAmount, yAmount);
 				screen_g.Transform = matrix;
-				iWidth = (int)(m_Bitmap.Width * xAmount);
-				iHeight = (int)(m_Bitmap.Height * yAmount);
+				// Shearing by 1 and 0 widens 400 by 300 to 700 by 300.
+				iWidth = (int)(m_Bitmap.Width + m_Bitmap.Height * xAmount);
+				iHeight = (int)(m_Bitmap.Height + m_Bitmap.Width * yAmount);
 				screen_g.DrawImage(m_Bitmap, 
 					new Rectangle(0, 0, iWidth, iHeight), 
 					0, 0, iWidth, iHeight, GraphicsUnit.Pixel);
@@ -246,10 +247,11 @@ namespace Ralvetro
 			g.ReleaseHdc(dc1);
 			gr.ReleaseHdc(dc2);
 			// Everything up to and including the last backslash. With no backslash, LastIndexOf
-			// gives -1, sDir is empty and temp.bmp lands in the working directory.
+			// gives -1 and sDir is empty.
 			string sDir = sCurrentFile.Substring(0,sCurrentFile.LastIndexOf("\\")+1);
 			string sFileName = sCurrentFile.Replace(sDir,"").Replace(sCurrentFileExt,"");
-			string outFileName = sDir + "temp.bmp";
+			// A new temporary file, so no file of the user's is overwritten.
+			string outFileName = Path.GetTempFileName();
 
 			if ( File.Exists(outFileName) )
 			{
@@ -258,12 +260,12 @@ namespace Ralvetro
 			FileStream aFile = File.Create(outFileName);
 			img.Save(aFile, ImageFormat.Bmp);
 			aFile.Close();
-			bDirty = false;
-			// FileOpen must read temp.bmp before the delete below removes it.
+			bDirty = true;
+			// FileOpen must read the temporary file before the delete below removes it.
 			FileOpen(outFileName);
-			if ( File.Exists(sDir + "temp.bmp") )
+			if ( File.Exists(outFileName) )
 			{
-				File.Delete(sDir+"temp.bmp");
+				File.Delete(outFileName);
 			}
 		}
 		
